@@ -1,0 +1,33 @@
+Imports System.IO
+
+Friend NotInheritable Class Program
+	
+	Public Shared BetaMode As Boolean
+	
+	<STAThread> _
+	Private Shared Sub Main(ByVal args As String())
+		WriteLog("Käynnistetään AutoUpdate.")
+		
+		For Each arg As String In args
+			If arg.CompareTo("beta") = 0 Then
+				Program.BetaMode = True
+			End If
+		Next
+		
+		Application.EnableVisualStyles()
+		Application.SetCompatibleTextRenderingDefault(False)
+		Application.Run(New UpdateForm())
+		
+	End Sub
+	
+	Public Shared Sub WriteLog(ByVal txt As String)
+		Try
+			Dim aFile As FileStream = New FileStream("update_log.txt", FileMode.Append)
+			Dim sw As TextWriter = New StreamWriter(aFile)
+			sw.WriteLine(DateTime.Now.ToString("dd.MM.yyyy HH:mm:ss.fff") + " " + txt)
+			sw.Close()
+			aFile.Close()
+		Catch
+		End Try
+	End Sub
+End Class
