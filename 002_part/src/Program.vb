@@ -5,7 +5,7 @@ Friend NotInheritable Class Program
 	Public Shared BetaMode As Boolean
 	
 	<STAThread> _
-	Private Shared Sub Main(ByVal args As String())
+	Public Shared Sub Main(ByVal args As String())
 		WriteLog("Käynnistetään AutoUpdate.")
 		
 		For Each arg As String In args
