@@ -48,8 +48,12 @@ public class ChangeSaveDirectoryTests
     [Fact]
     public void SharedFolderStopsOnMonosMissingAclSupport()
     {
-        string output = Run("2");
-        Assert.Contains("PlatformNotSupportedException", output);
+        // A new shared folder gets access rights for all users, which Mono can't set.
+        string shared = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonApplicationData),
+            "AdminUtils", "AdminUtils", "1.0.0", LastFolder);
+        if (Directory.Exists(shared)) Directory.Delete(shared);
+        Assert.Contains("PlatformNotSupportedException", Run("2"));
+        Assert.True(Directory.Exists(shared));
     }
 
     [Fact]
