@@ -16,11 +16,11 @@ public class AbsencePresenter
 
     private List<Poissaolo> lista;
 
-    string latausteksti = Translator.Kaanna("Yleiset", "status_haku");
+    string latausteksti = Translator.Translate("Yleiset", "status_haku");
 
-    string valmisteksti = Translator.Kaanna("Yleiset", "status_normaalitila");
+    string valmisteksti = Translator.Translate("Yleiset", "status_normaalitila");
 
-    string talletusteksti = Translator.Kaanna("Poissaololomake", "status_talletetaan_tietoja");
+    string talletusteksti = Translator.Translate("Poissaololomake", "status_talletetaan_tietoja");
 
 
 
@@ -30,7 +30,7 @@ public class AbsencePresenter
     public AbsencePresenter(AbsenceForm lomake)
     {
         poissaololomake = lomake;
-        poissaolotdao = ServiceFactory.PoissaolonlippuDAO();
+        poissaolotdao = ServiceFactory.annaPoissaoloDAO();
     }
 
     /// <summary>
@@ -38,7 +38,7 @@ public class AbsencePresenter
     /// </summary>
     public AbsencePresenter(AbsenceForm lomake, List<Poissaolo> poissa)
     {
-        poissaolotdao = ServiceFactory.PoissaolonlippuDAO();
+        poissaolotdao = ServiceFactory.annaPoissaoloDAO();
         lista = poissa;
         poissaololomake = lomake;
 
@@ -102,7 +102,7 @@ public class AbsencePresenter
         // A null or empty list does nothing, so the indexing of element 0 below is always safe.
         if (poissaolopaivat != null && poissaolopaivat.Count >0 )
         {
-            string tarkteksti = Translator.Kaanna("Poissaololomake", "status_tarkastetaan_poissaoloja");
+            string tarkteksti = Translator.Translate("Poissaololomake", "status_tarkastetaan_poissaoloja");
 
             poissaololomake.suoritetaanToimintoa(30, tarkteksti);
 
@@ -127,7 +127,7 @@ public class AbsencePresenter
 
             pvm = pvm.Date;
 
-            varaukset = ServiceFactory.VarausLogiikka();
+            varaukset = ServiceFactory.GetReservationRepository();
 
             // The search is by the employee's names, so bookings for other employees sharing a
             // name can come back; the id check below filters them out.

@@ -576,9 +576,9 @@ public static class AppUtilities
         }
         catch
         {
-            MessageBoxEx msg = ServiceFactory.getMessageBoxExIstanssi();
-            msg.Text = Translator.haeString("Vakiotekstit", "stringDecimaliksi_vaara_muoto");
-            msg.Caption = Translator.haeString("Vakiotekstit", "stringDecimaliksi_vaara_muoto_caption");
+            MessageBoxEx msg = ServiceFactory.CreateMessageBox();
+            msg.Text = Translator.Translate("Vakiotekstit", "stringDecimaliksi_vaara_muoto");
+            msg.Caption = Translator.Translate("Vakiotekstit", "stringDecimaliksi_vaara_muoto_caption");
             msg.Show();
             return new decimal(-1, -1, -1, true, 0);
         }
@@ -685,18 +685,18 @@ public static class AppUtilities
         }
         if (font.Bold)
         {
-            lomakkeen_tieto += Translator.haeString("Lausuntolomake", "lihavoitu");
+            lomakkeen_tieto += Translator.Translate("Lausuntolomake", "lihavoitu");
             lomakkeen_tieto += " ";
         }
         if (font.Italic)
         {
-            lomakkeen_tieto += Translator.haeString("Lausuntolomake", "kursivoitu");
+            lomakkeen_tieto += Translator.Translate("Lausuntolomake", "kursivoitu");
             lomakkeen_tieto += " ";
 
         }
         if (font.Underline)
         {
-            lomakkeen_tieto += Translator.haeString("Lausuntolomake", "alleviivattu");
+            lomakkeen_tieto += Translator.Translate("Lausuntolomake", "alleviivattu");
             lomakkeen_tieto += " ";
         }
         return lomakkeen_tieto;

@@ -63,12 +63,12 @@ public class ArvioDao : EvaluationDao {
 				.SetParameter(0, asiakas_id, NHibernateUtil.Int32).List();
 			tx.Commit();
 		} catch (Exception e) {
-			ServiceFactory.rollback();
+			ServiceFactory.ResetSession();
 			if (tx != null)
 				tx.Rollback();
 			throw e;
 		} finally {
-			ServiceFactory.lopeta();
+			ServiceFactory.CloseSession();
 		}
 
 		// The untyped NHibernate result is copied into a typed list after the session has ended.

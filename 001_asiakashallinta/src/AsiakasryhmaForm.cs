@@ -161,7 +161,7 @@ public class AsiakasryhmaForm : BrivavikForm
 		Asiakasryhma ar = lista[listBox1.SelectedIndex];
 		
 		// Kysytään jatkovarmistus.
-		Utils.MessageBoxExLib.MessageBoxEx box = ServiceFactory.CreateYesNoMessageBox();
+		Utils.MessageBoxExLib.MessageBoxEx box = ServiceFactory.CreateConfirmMessageBox();
 		box.Caption = Translator.Translate("Asiakasryhmalomake", "poisto_vahvistus_otsikko");
 		box.Text = Translator.Translate("Asiakasryhmalomake", "poisto_vahvistus") + ar.Nimi + "?";
 		// Only the answer "ei" cancels. Any other return value goes on to mark the group deleted.

@@ -18,7 +18,7 @@ public class AukioloPresenter
     {
         // Adds one tab per storage the service returns and keeps them for enabling, saving and
         // reloading.
-        aukiolot = lomake.lisaaValilehdet(ServiceFactory.varastot(true));
+        aukiolot = lomake.lisaaValilehdet(ServiceFactory.GetBranches(true));
     }
 
     /// <summary>
@@ -57,9 +57,9 @@ public class AukioloPresenter
             Aukiolo ao = al.annaAukiolo();
             if (ao == null)
             {
-                Utils.MessageBoxExLib.MessageBoxEx viesti = ServiceFactory.msgBox();
-                viesti.Caption = Translator.annaString("Aukiolotlomake", "virheellinen_otsikko");
-                viesti.Text = Translator.annaString("Aukiolotlomake", "virheellinen");
+                Utils.MessageBoxExLib.MessageBoxEx viesti = ServiceFactory.CreateMessageBox();
+                viesti.Caption = Translator.Translate("Aukiolotlomake", "virheellinen_otsikko");
+                viesti.Text = Translator.Translate("Aukiolotlomake", "virheellinen");
                 viesti.Show();
                 return;
             }
@@ -68,9 +68,9 @@ public class AukioloPresenter
 
         // Kysytaan varmistus.
 
-        Utils.MessageBoxExLib.MessageBoxEx msgbox = ServiceFactory.kysymysBox();
-        msgbox.Caption = Translator.annaString("Aukiolotlomake", "varmistus_otsikko");
-        msgbox.Text = Translator.annaString("Aukiolotlomake", "varmistus");
+        Utils.MessageBoxExLib.MessageBoxEx msgbox = ServiceFactory.CreateConfirmMessageBox();
+        msgbox.Caption = Translator.Translate("Aukiolotlomake", "varmistus_otsikko");
+        msgbox.Text = Translator.Translate("Aukiolotlomake", "varmistus");
         string vastaus = msgbox.Show();
         // Nothing is saved unless the answer is exactly "kylla".
         if (vastaus != "kylla")
@@ -125,9 +125,9 @@ public class AukioloPresenter
 
 
         // Ilmioitetaan käyttäjälle, että tietojen tallennus onnistui.
-        Utils.MessageBoxExLib.MessageBoxEx msg = ServiceFactory.msgBox();
-        msg.Caption = Translator.annaString("Aukiolotlomake", "ok_otsikko");
-        msg.Text = Translator.annaString("Aukiolotlomake", "ok_teksti");
+        Utils.MessageBoxExLib.MessageBoxEx msg = ServiceFactory.CreateMessageBox();
+        msg.Caption = Translator.Translate("Aukiolotlomake", "ok_otsikko");
+        msg.Text = Translator.Translate("Aukiolotlomake", "ok_teksti");
         msg.Show();
     }
     /// <summary>

@@ -77,16 +77,16 @@ public class AukioloTab : UserControl
     }
     
     private void paivitaTekstit() {
-        label1.Text = Translator.KaannaLabelTekstiUser("Aukiolonakyma", "label_alkaen");
-       label3.Text = Translator.KaannaLabelTekstiUser("Aukiolonakyma", "label_paattyen");
-       label4.Text = Translator.KaannaLabelTekstiUser("Aukiolonakyma", "label_ei_auki");
-       label_maanantai.Text = Translator.KaannaLabelTekstiUser("Yleiset", "maanantai");
-       label_tiistai.Text = Translator.KaannaLabelTekstiUser("Yleiset", "tiistai");
-       label_keskiviikko.Text = Translator.KaannaLabelTekstiUser("Yleiset", "keskiviikko");
-       label_torstai.Text = Translator.KaannaLabelTekstiUser("Yleiset", "torstai");
-       label_perjantai.Text = Translator.KaannaLabelTekstiUser("Yleiset", "perjantai");
-       label_lauantai.Text = Translator.KaannaLabelTekstiUser("Yleiset", "lauantai");
-       label_sunnuntai.Text = Translator.KaannaLabelTekstiUser("Yleiset", "sunnuntai");
+        label1.Text = Translator.Translate("Aukiolonakyma", "label_alkaen");
+       label3.Text = Translator.Translate("Aukiolonakyma", "label_paattyen");
+       label4.Text = Translator.Translate("Aukiolonakyma", "label_ei_auki");
+       label_maanantai.Text = Translator.Translate("Yleiset", "maanantai");
+       label_tiistai.Text = Translator.Translate("Yleiset", "tiistai");
+       label_keskiviikko.Text = Translator.Translate("Yleiset", "keskiviikko");
+       label_torstai.Text = Translator.Translate("Yleiset", "torstai");
+       label_perjantai.Text = Translator.Translate("Yleiset", "perjantai");
+       label_lauantai.Text = Translator.Translate("Yleiset", "lauantai");
+       label_sunnuntai.Text = Translator.Translate("Yleiset", "sunnuntai");
     }
 
     /// <summary>

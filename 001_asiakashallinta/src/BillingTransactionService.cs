@@ -71,7 +71,7 @@ public class BillingTransactionService : IBillingTransactionService
                 catch (Exception e)
                 {
                     log.Error( e.Message );
-                    MainForm.Connection.yhdistetaanUudelleen();
+                    MainForm.Instance.yhdistetaanUudelleen();
                 }
             }
 
@@ -104,7 +104,7 @@ public class BillingTransactionService : IBillingTransactionService
         }
         finally
         {
-            ServiceFactory.ReleaseSession();
+            ServiceFactory.CloseSession();
         }
 
         foreach (Laskutapahtuma laskutap in result)
@@ -141,7 +141,7 @@ public class BillingTransactionService : IBillingTransactionService
                 catch (Exception e)
                 {
                     log.Error( e.Message );
-                    MainForm.Connection.yhdistetaanUudelleen();
+                    MainForm.Instance.yhdistetaanUudelleen();
                 }
             }
 
@@ -164,7 +164,7 @@ public class BillingTransactionService : IBillingTransactionService
         }
         finally
         {
-            ServiceFactory.ReleaseSession();
+            ServiceFactory.CloseSession();
         }
 
         foreach (Laskutapahtuma laskutap in result)

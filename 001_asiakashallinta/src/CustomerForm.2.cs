@@ -15,11 +15,11 @@ public partial class CustomerForm : BrivavikForm
 	{
 		if (ValittuAsiakas() == null)
 		{
-			MainForm.WaitCursor2.asetaValitunAsiakkaanNimi("");
+			MainForm.Instance.asetaValitunAsiakkaanNimi("");
 		}
 		else
 		{
-			MainForm.WaitCursor2.asetaValitunAsiakkaanNimi(Translator.Translate("MainForm", "valittu_asiakas_statusbarissa")
+			MainForm.Instance.asetaValitunAsiakkaanNimi(Translator.Translate("MainForm", "valittu_asiakas_statusbarissa")
 					+ ValittuAsiakas().ToString());
 		}
 	}

@@ -16,7 +16,7 @@ public partial class CustomerForm : BrivavikForm
     /// </summary>
     public void ShowSearchStatus()
     {
-        toolStripStatusLabel1.Text = Translator.annaKieliteksti("Yleiset", "status_haku");
+        toolStripStatusLabel1.Text = Translator.Translate("Yleiset", "status_haku");
         toolStripProgressBar1.Visible = true;
         toolStripProgressBar1.Value = 60;
         statusStrip1.Update();
@@ -28,7 +28,7 @@ public partial class CustomerForm : BrivavikForm
     public void HideSearchStatus()
     {
         toolStripProgressBar1.Visible = false;
-        toolStripStatusLabel1.Text = Translator.annaKieliteksti("Yleiset", "status_normaalitila");
+        toolStripStatusLabel1.Text = Translator.Translate("Yleiset", "status_normaalitila");
     }
 
     /// <summary>
@@ -53,7 +53,7 @@ public partial class CustomerForm : BrivavikForm
             {
                 try
                 {
-                    CustomerRepository2 dao = ServiceFactory.annaAsiakasDAO();
+                    CustomerRepository2 dao = ServiceFactory.GetCustomerRepository();
                     int ohitettava_id = 0;
                     if (asiakas != null)
                     { ohitettava_id = asiakas.Asiakas_id; }
@@ -61,9 +61,9 @@ public partial class CustomerForm : BrivavikForm
                     List<Asiakas> loydetyt = dao.haeHenkilotunnuksella(uusi.Teksti5, ohitettava_id, 11);
                     if (loydetyt.Count > 0)
                     {
-                        MessageBoxEx viesti = ServiceFactory.annaViestiboksi();
-                        viesti.Caption = Translator.annaKieliteksti("Asiakaslomake", "vanha_henkilotunnus_otsikko");
-                        viesti.Text = Translator.annaKieliteksti("Asiakaslomake", "vanha_henkilotunnus");
+                        MessageBoxEx viesti = ServiceFactory.CreateMessageBox();
+                        viesti.Caption = Translator.Translate("Asiakaslomake", "vanha_henkilotunnus_otsikko");
+                        viesti.Text = Translator.Translate("Asiakaslomake", "vanha_henkilotunnus");
                         viesti.Show();
                         return false;
                     }
@@ -81,9 +81,9 @@ public partial class CustomerForm : BrivavikForm
         if (asiakas == null)
         {
             TableGateway taulu = new TableGateway("asiakkaat");
-            if (LicenseForm.IsDemo && !Settings.IsRegistered() && taulu.CountRows() >= LicenseForm.DemoCustomerLimit)
+            if (LicenseForm.IsDemo && !Settings.IsWebBookingDatabase() && taulu.CountRows() >= LicenseForm.DemoCustomerLimit)
             {
-                MessageBox.Show(Translator.annaKieliteksti("Lisenssinhallinta", "demoraja_alku") + LicenseForm.DemoCustomerLimit + Translator.annaKieliteksti("Lisenssinhallinta", "demoraja_asiakkaat"));
+                MessageBox.Show(Translator.Translate("Lisenssinhallinta", "demoraja_alku") + LicenseForm.DemoCustomerLimit + Translator.Translate("Lisenssinhallinta", "demoraja_asiakkaat"));
                 Close();
             }
             else
@@ -108,7 +108,7 @@ public partial class CustomerForm : BrivavikForm
         //On siis tarpeen muuttaa nappulan nimi "Tallenna"->"Liitä".
         if (liittyy != null || myyntilomake != null || laskulomake != null || lahetelomake != null || fysioselvityslomake != null)
         {
-            nappula_tallenna.Text = Translator.annaKieliteksti("Asiakaslomake", "button_liita");
+            nappula_tallenna.Text = Translator.Translate("Asiakaslomake", "button_liita");
         }
 
         nappula_poista.Visible = false;
@@ -133,7 +133,7 @@ public partial class CustomerForm : BrivavikForm
     {
         if (liittyy != null || myyntilomake != null || laskulomake != null || lahetelomake != null || fysioselvityslomake != null)
         {
-            nappula_tallenna.Text = Translator.annaKieliteksti("Asiakaslomake", "button_liita");
+            nappula_tallenna.Text = Translator.Translate("Asiakaslomake", "button_liita");
             nappula_poista.Visible = false;
         }
 
@@ -183,23 +183,23 @@ public partial class CustomerForm : BrivavikForm
         // Annetaan tallenna nappulalle teksti, joka on riippuvainen luodaanko uusi asiakas vai tallennetaanko asiakkaan tietoja.
         if (liittyy != null || myyntilomake != null || laskulomake != null || lahetelomake != null || fysioselvityslomake != null)
         {
-            nappula_tallenna.Text = Translator.annaKieliteksti("Asiakaslomake", "button_liita");
+            nappula_tallenna.Text = Translator.Translate("Asiakaslomake", "button_liita");
         }
         else
-        { nappula_tallenna.Text = Translator.annaKieliteksti("Asiakaslomake", "button_tallenna"); }
+        { nappula_tallenna.Text = Translator.Translate("Asiakaslomake", "button_tallenna"); }
 
 
         if (asiakas.Poistettu == 0)
         { label_poistettu.Text = ""; }
         else if(asiakas.Poistettu == 1)
         {
-            nappula_tallenna.Text = Translator.annaKieliteksti("Asiakaslomake", "button_palauta");
-            label_poistettu.Text = Translator.annaKieliteksti("Asiakaslomake", "label_poistettu_1");
+            nappula_tallenna.Text = Translator.Translate("Asiakaslomake", "button_palauta");
+            label_poistettu.Text = Translator.Translate("Asiakaslomake", "label_poistettu_1");
             label_poistettu.ForeColor = Color.Red;
         }
         else
         {
-            label_poistettu.Text = Translator.annaKieliteksti("Asiakaslomake", "label_poistettu_2");
+            label_poistettu.Text = Translator.Translate("Asiakaslomake", "label_poistettu_2");
             label_poistettu.ForeColor = Color.Black;
         }
 
@@ -265,7 +265,7 @@ public partial class CustomerForm : BrivavikForm
         {
             try
             {
-                EvaluationDao arvioDAO = ServiceFactory.annaArvioDAO();
+                EvaluationDao arvioDAO = ServiceFactory.CreateEvaluationDao();
                 asiakasarviot = arvioDAO.haeAsiakkaanArviot(asiakas.Asiakas_id);
                 asiakasarviot.Sort((x, y) => -1 * DateTime.Compare(x.Paivamaara, y.Paivamaara));
             }
@@ -290,7 +290,7 @@ public partial class CustomerForm : BrivavikForm
         {
             try
             {
-                ILausuntoDAO lausuntoDAO = ServiceFactory.annaLausuntoDAO();
+                ILausuntoDAO lausuntoDAO = ServiceFactory.GetLausuntoDao();
                 asiakaslausunnot = lausuntoDAO.haeAsiakkaanLausunnot(asiakas.Asiakas_id);
                 asiakaslausunnot.Sort((x, y) => -1 * DateTime.Compare(x.Paivamaara, y.Paivamaara));
             }
@@ -347,7 +347,7 @@ public partial class CustomerForm : BrivavikForm
         {
             try
             {
-                IReferralService dao = ServiceFactory.annaValilaskuDAO();
+                IReferralService dao = ServiceFactory.GetReferralService();
                 asiakaslahetteet = dao.haeAsiakkaanLahetteet(asiakas.Asiakas_id);
                 asiakaslahetteet.Sort((x, y) => -1 * DateTime.Compare(x.Paivamaara, y.Paivamaara));
             }
@@ -436,7 +436,7 @@ public partial class CustomerForm : BrivavikForm
 
         kayntilista.Sort((x, y) => DateTime.Compare(y.Paivamaara, x.Paivamaara));
 
-        List<Palvelu> palvelulista = ServiceFactory.annaPalvelulista(true);
+        List<Palvelu> palvelulista = ServiceFactory.GetServices(true);
 
         // Lisätään asiakkaan kaikki käynnit boksiin, aikajärjestyksessä.
         foreach (Kaynti kaynti in kayntilista)
@@ -445,7 +445,7 @@ public partial class CustomerForm : BrivavikForm
             String palvelu = "";
             String teksti = "";
 
-            foreach (Tyontekija t in ServiceFactory.annaTyontekijaLista())
+            foreach (Tyontekija t in ServiceFactory.GetEmployees())
             {
                 if (kaynti.Tyontekija_id == t.Tyontekija_id)
                 {
@@ -488,7 +488,7 @@ public partial class CustomerForm : BrivavikForm
 
                 if (diboket)
                 {
-                    teksti += Translator.annaKieliteksti("Asiakaslomake", "kaynti_ei_laskulla");
+                    teksti += Translator.Translate("Asiakaslomake", "kaynti_ei_laskulla");
                 }
             }
 
@@ -637,7 +637,7 @@ public partial class CustomerForm : BrivavikForm
             {
                 try
                 {
-                    IDoctorService laakariDAO = ServiceFactory.annaLaakariDAO();
+                    IDoctorService laakariDAO = ServiceFactory.GetDoctorService();
                     Laakari laakari = laakariDAO.annaLaakari(lahete.Laakari_id);
                     if (laakari != null)
                     {

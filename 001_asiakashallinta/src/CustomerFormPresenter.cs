@@ -150,7 +150,7 @@ public class CustomerFormPresenter {
         List<Kaynti> kaynnit = null;
         Asiakas uusiAsiakas = null;
 
-        IKayntiDAO kDAO = ServiceFactory.GetVisitRepository();
+        IKayntiDAO kDAO = ServiceFactory.annaKayntiDAO();
         CustomerRepository2 aDAO = ServiceFactory.GetCustomerRepository();
 
         lomake.ShowSearchStatus();
@@ -173,10 +173,10 @@ public class CustomerFormPresenter {
         // A null customer means it was not found or loading failed; the user is told it was
         // deleted and the form closes without being filled.
         if (uusiAsiakas == null) {
-            Utils.MessageBoxExLib.MessageBoxEx ehkaIlmoitus = ServiceFactory.CreateNoticeBox();
+            Utils.MessageBoxExLib.MessageBoxEx ehkaIlmoitus = ServiceFactory.CreateMessageBox();
 
-            ehkaIlmoitus.Caption = Translator.Get("Asiakaslomake", "virhe_poistettu_otsikko");
-            ehkaIlmoitus.Text = Translator.Get("Asiakaslomake", "virhe_poistettu");
+            ehkaIlmoitus.Caption = Translator.Translate("Asiakaslomake", "virhe_poistettu_otsikko");
+            ehkaIlmoitus.Text = Translator.Translate("Asiakaslomake", "virhe_poistettu");
 
             ehkaIlmoitus.Show();
 
@@ -214,9 +214,9 @@ public class CustomerFormPresenter {
         // Validation is skipped when marking a deletion, so a customer whose fields no longer
         // validate can still be flagged deleted.
         if (!onkoPoisto && !asiakas.validoi()) {
-            Utils.MessageBoxExLib.MessageBoxEx virheilmoitus = ServiceFactory.CreateNoticeBox();
+            Utils.MessageBoxExLib.MessageBoxEx virheilmoitus = ServiceFactory.CreateMessageBox();
 
-            virheilmoitus.Caption = Translator.Get("Yleiset", "virhe_otsikko");
+            virheilmoitus.Caption = Translator.Translate("Yleiset", "virhe_otsikko");
             virheilmoitus.Text = asiakas.annaVirheIlmoitus();
 
             virheilmoitus.Show();
@@ -269,8 +269,8 @@ public class CustomerFormPresenter {
             } else {
                 Utils.MessageBoxExLib.MessageBoxEx tallennusilmoitus = ServiceFactory.CreateSavedNoticeBox();
 
-                tallennusilmoitus.Caption = Translator.Get("Asiakaslomake", "asiakas_tallennettu_otsikko");
-                tallennusilmoitus.Text = Translator.Get("Asiakaslomake", "asiakas_tallennettu");
+                tallennusilmoitus.Caption = Translator.Translate("Asiakaslomake", "asiakas_tallennettu_otsikko");
+                tallennusilmoitus.Text = Translator.Translate("Asiakaslomake", "asiakas_tallennettu");
 
                 string vastaus = tallennusilmoitus.Show();
 
@@ -290,10 +290,10 @@ public class CustomerFormPresenter {
     /// Asettaa asiakkaan poistetuksi. Varmistaa halutaanko asiakas poistaa.
     /// </summary>
     public void DeleteCustomer(Asiakas asiakas) {
-        Utils.MessageBoxExLib.MessageBoxEx ilmoitus = ServiceFactory.CreateConfirmBox();
+        Utils.MessageBoxExLib.MessageBoxEx ilmoitus = ServiceFactory.CreateConfirmMessageBox();
 
-        ilmoitus.Caption = Translator.Get("Asiakaslomake", "poisto_otsikko");
-        ilmoitus.Text = Translator.Get("Asiakaslomake", "haluatko_poistaa");
+        ilmoitus.Caption = Translator.Translate("Asiakaslomake", "poisto_otsikko");
+        ilmoitus.Text = Translator.Translate("Asiakaslomake", "haluatko_poistaa");
 
         string vastaus = ilmoitus.Show();
 
@@ -323,9 +323,9 @@ public class CustomerFormPresenter {
     /// <param name="asiakas">Asiakas, jonka tiedot tallennetaan.</param>
     public void CreateCustomer(Asiakas asiakas) {
         if (!asiakas.validoi()) {
-            Utils.MessageBoxExLib.MessageBoxEx virheilmoitus = ServiceFactory.CreateNoticeBox();
+            Utils.MessageBoxExLib.MessageBoxEx virheilmoitus = ServiceFactory.CreateMessageBox();
 
-            virheilmoitus.Caption = Translator.Get("Yleiset", "virhe_otsikko");
+            virheilmoitus.Caption = Translator.Translate("Yleiset", "virhe_otsikko");
             virheilmoitus.Text = asiakas.annaVirheIlmoitus();
 
             virheilmoitus.Show();
@@ -375,8 +375,8 @@ public class CustomerFormPresenter {
             } else {
                 Utils.MessageBoxExLib.MessageBoxEx tallennusilmoitus = ServiceFactory.CreateSavedNoticeBox();
 
-                tallennusilmoitus.Caption = Translator.Get("Asiakaslomake", "asiakas_tallennettu_otsikko");
-                tallennusilmoitus.Text = Translator.Get("Asiakaslomake", "asiakas_tallennettu");
+                tallennusilmoitus.Caption = Translator.Translate("Asiakaslomake", "asiakas_tallennettu_otsikko");
+                tallennusilmoitus.Text = Translator.Translate("Asiakaslomake", "asiakas_tallennettu");
 
                 string vastaus = tallennusilmoitus.Show();
 
@@ -403,10 +403,10 @@ public class CustomerFormPresenter {
         string vastaus = "kylla";
 
         if (ServiceFactory.NaytaVahvistukset) {
-            Utils.MessageBoxExLib.MessageBoxEx kaynninLisays = ServiceFactory.CreateConfirmBox();
+            Utils.MessageBoxExLib.MessageBoxEx kaynninLisays = ServiceFactory.CreateConfirmMessageBox();
 
-            kaynninLisays.Caption = Translator.Get("Asiakaslomake", "kaynnin_lisays_otsikko");
-            kaynninLisays.Text = Translator.Get("Asiakaslomake", "kaynnin_lisays");
+            kaynninLisays.Caption = Translator.Translate("Asiakaslomake", "kaynnin_lisays_otsikko");
+            kaynninLisays.Text = Translator.Translate("Asiakaslomake", "kaynnin_lisays");
 
             vastaus = kaynninLisays.Show();
         }
@@ -414,9 +414,9 @@ public class CustomerFormPresenter {
         if (vastaus == "kylla") {
             // Validation comes after the confirmation, so declining never shows validation errors.
             if (!asiakas.validoi()) {
-                Utils.MessageBoxExLib.MessageBoxEx virheilmoitus = ServiceFactory.CreateNoticeBox();
+                Utils.MessageBoxExLib.MessageBoxEx virheilmoitus = ServiceFactory.CreateMessageBox();
 
-                virheilmoitus.Caption = Translator.Get("Yleiset", "virhe_otsikko");
+                virheilmoitus.Caption = Translator.Translate("Yleiset", "virhe_otsikko");
                 virheilmoitus.Text = asiakas.annaVirheIlmoitus();
 
                 virheilmoitus.Show();

@@ -112,13 +112,13 @@ public class CustomerSearchForm : BrivavikForm
         // rather than on its id.
         Asiakasryhma defaultryhma = new Asiakasryhma();
         defaultryhma.Asiakasryhma_id = 0;
-        defaultryhma.Nimi = Translator.annaTeksti("Asiakashakulomake", "kaikki_asiakkaat");
+        defaultryhma.Nimi = Translator.Translate("Asiakashakulomake", "kaikki_asiakkaat");
         combo_asiakasryhma.Items.Add(defaultryhma);
         combo_asiakasryhma.SelectedIndex=0;
         
         try
         {
-            ICustomerGroupService helper = ServiceFactory.annaAsiakasryhmanAsiakasDAO();
+            ICustomerGroupService helper = ServiceFactory.GetCustomerGroupService();
             List<Asiakasryhma> asiakasryhmat = helper.annaKaikki();
             
             for (int i = 0; i < asiakasryhmat.Count; ++i)
@@ -143,28 +143,28 @@ public class CustomerSearchForm : BrivavikForm
     
     private void paivitaTekstit()
     {
-        this.Text = Translator.annaTeksti("Asiakashakulomake", "form_otsikko");
-        toolStripStatusLabel1.Text = Translator.annaTeksti("Yleiset", "status_normaalitila");
-        group_osoitetarrat.Text = Translator.annaTeksti("Asiakashakulomake", "group_osoitetarrat");
-        label1.Text = Translator.annaTeksti("Asiakashakulomake", "label_otsikko");
-        label2.Text = Translator.annaTeksti("Asiakashakulomake", "label_jata_tyhjaksi");
-        label_asiakasryhma.Text = Translator.annaTeksti("Asiakashakulomake", "label_asiakasryhma");
-        nappula_hae.Text = Translator.annaTeksti("Asiakashakulomake", "button_hae");
-        nappula_peruuta.Text = Translator.annaTeksti("Asiakashakulomake", "button_sulje");
-        nappula_valitse.Text = Translator.annaTeksti("Asiakashakulomake", "button_valitse");
-        button_osoitetarrat.Text = Translator.annaTeksti("Asiakashakulomake", "button_osoitetarrat");
-        button_valitse_kaikki.Text = Translator.annaTeksti("Asiakashakulomake", "button_valitse_kaikki");
-        button_poista_valinnat.Text = Translator.annaTeksti("Asiakashakulomake", "button_poista_valinnat");
-        button_poista_asiakkaat.Text = Translator.annaTeksti("Asiakashakulomake", "button_poista_asiakkaat");
-        check_tulosta_reunat.Text = Translator.annaTeksti("Asiakashakulomake", "check_tulosta_reunat");
-        check_normaalit.Text = Translator.annaTeksti("Asiakashakulomake", "check_normaalit");
-        check_vahvistamaton.Text = Translator.annaTeksti("Asiakashakulomake", "check_vahvistamattomat");
-        check_edistynyt.Text = Translator.annaTeksti("Asiakashakulomake", "check_edistynyt");
-        check_poistetut.Text = Translator.annaTeksti("Asiakashakulomake", "check_poistetut");
-        buttonPalauta.Text = Translator.annaTeksti("Asiakashakulomake", "button_palauta");
-        check_laskuttamattomat.Text = Translator.annaTeksti("Asiakashakulomake", "check_laskuttamattomat");
-        button_laskuta.Text = Translator.annaTeksti("Asiakashakulomake", "button_laskuta");
-        buttonEmail.Text = Translator.annaTeksti("Asiakashakulomake", "button_email");
+        this.Text = Translator.Translate("Asiakashakulomake", "form_otsikko");
+        toolStripStatusLabel1.Text = Translator.Translate("Yleiset", "status_normaalitila");
+        group_osoitetarrat.Text = Translator.Translate("Asiakashakulomake", "group_osoitetarrat");
+        label1.Text = Translator.Translate("Asiakashakulomake", "label_otsikko");
+        label2.Text = Translator.Translate("Asiakashakulomake", "label_jata_tyhjaksi");
+        label_asiakasryhma.Text = Translator.Translate("Asiakashakulomake", "label_asiakasryhma");
+        nappula_hae.Text = Translator.Translate("Asiakashakulomake", "button_hae");
+        nappula_peruuta.Text = Translator.Translate("Asiakashakulomake", "button_sulje");
+        nappula_valitse.Text = Translator.Translate("Asiakashakulomake", "button_valitse");
+        button_osoitetarrat.Text = Translator.Translate("Asiakashakulomake", "button_osoitetarrat");
+        button_valitse_kaikki.Text = Translator.Translate("Asiakashakulomake", "button_valitse_kaikki");
+        button_poista_valinnat.Text = Translator.Translate("Asiakashakulomake", "button_poista_valinnat");
+        button_poista_asiakkaat.Text = Translator.Translate("Asiakashakulomake", "button_poista_asiakkaat");
+        check_tulosta_reunat.Text = Translator.Translate("Asiakashakulomake", "check_tulosta_reunat");
+        check_normaalit.Text = Translator.Translate("Asiakashakulomake", "check_normaalit");
+        check_vahvistamaton.Text = Translator.Translate("Asiakashakulomake", "check_vahvistamattomat");
+        check_edistynyt.Text = Translator.Translate("Asiakashakulomake", "check_edistynyt");
+        check_poistetut.Text = Translator.Translate("Asiakashakulomake", "check_poistetut");
+        buttonPalauta.Text = Translator.Translate("Asiakashakulomake", "button_palauta");
+        check_laskuttamattomat.Text = Translator.Translate("Asiakashakulomake", "check_laskuttamattomat");
+        button_laskuta.Text = Translator.Translate("Asiakashakulomake", "button_laskuta");
+        buttonEmail.Text = Translator.Translate("Asiakashakulomake", "button_email");
     }
 
     #region System metodeja
@@ -625,7 +625,7 @@ public class CustomerSearchForm : BrivavikForm
         toolStripProgressBar1.Visible = true;
         // The bar is shown at a fixed 50 and does not track progress.
         toolStripProgressBar1.Value = 50;
-        toolStripStatusLabel1.Text = Translator.annaTeksti("Yleiset", "status_haku");
+        toolStripStatusLabel1.Text = Translator.Translate("Yleiset", "status_haku");
         statusStrip1.Update();
     }
 
@@ -639,7 +639,7 @@ public class CustomerSearchForm : BrivavikForm
         nappula_hae.Enabled = true;
 
         toolStripProgressBar1.Visible = false;
-        toolStripStatusLabel1.Text = Translator.annaTeksti("Yleiset", "status_normaalitila");
+        toolStripStatusLabel1.Text = Translator.Translate("Yleiset", "status_normaalitila");
     }
 
     /// <summary>
@@ -744,7 +744,7 @@ public class CustomerSearchForm : BrivavikForm
                     {
                         if (tapahtuma.Toimipiste_id > 0)
                         {
-                            rivi["huomioitavaa"] = Translator.annaTeksti("Asiakashakulomake", "laskuttamattomia_tapahtumia");
+                            rivi["huomioitavaa"] = Translator.Translate("Asiakashakulomake", "laskuttamattomia_tapahtumia");
                             break;
                         }
 
@@ -757,7 +757,7 @@ public class CustomerSearchForm : BrivavikForm
                 {
                     // This is one service call per row that has an employee, so a long result list
                     // makes as many name lookups.
-                    rivi["tyontekija"] = ServiceFactory.haeTyontekijanNimi(tyotekija_id);
+                    rivi["tyontekija"] = ServiceFactory.annaTyontekijaStr(tyotekija_id);
                 }
             }
         }
@@ -776,65 +776,65 @@ public class CustomerSearchForm : BrivavikForm
         }
 
         dataGrid_asiakas.Columns["etunimi"].Visible = true;
-        dataGrid_asiakas.Columns["etunimi"].HeaderText = Translator.annaTeksti("Asiakashakulomake", "column_etunimi");
+        dataGrid_asiakas.Columns["etunimi"].HeaderText = Translator.Translate("Asiakashakulomake", "column_etunimi");
 
         dataGrid_asiakas.Columns["sukunimi"].Visible = true;
-        dataGrid_asiakas.Columns["sukunimi"].HeaderText = Translator.annaTeksti("Asiakashakulomake", "column_sukunimi");
+        dataGrid_asiakas.Columns["sukunimi"].HeaderText = Translator.Translate("Asiakashakulomake", "column_sukunimi");
         
         dataGrid_asiakas.Columns["osoite"].Visible = true;
-        dataGrid_asiakas.Columns["osoite"].HeaderText = Translator.annaTeksti("Asiakashakulomake", "column_osoite");
+        dataGrid_asiakas.Columns["osoite"].HeaderText = Translator.Translate("Asiakashakulomake", "column_osoite");
         
         dataGrid_asiakas.Columns["puhelinnumero"].Visible = true;
-        dataGrid_asiakas.Columns["puhelinnumero"].HeaderText = Translator.annaTeksti("Asiakashakulomake", "column_puhelin");
+        dataGrid_asiakas.Columns["puhelinnumero"].HeaderText = Translator.Translate("Asiakashakulomake", "column_puhelin");
                     
         dataGrid_asiakas.Columns["teksti5"].Visible = true;
-        dataGrid_asiakas.Columns["teksti5"].HeaderText = Translator.annaTeksti("Asiakashakulomake", "column_syntymavuosi");
+        dataGrid_asiakas.Columns["teksti5"].HeaderText = Translator.Translate("Asiakashakulomake", "column_syntymavuosi");
         dataGrid_asiakas.Columns["teksti5"].Width = 90;
         
         dataGrid_asiakas.Columns["sahkoposti"].Visible = true;
-        dataGrid_asiakas.Columns["sahkoposti"].HeaderText = Translator.annaTeksti("Asiakashakulomake", "column_sahkoposti");
+        dataGrid_asiakas.Columns["sahkoposti"].HeaderText = Translator.Translate("Asiakashakulomake", "column_sahkoposti");
                     
         dataGrid_asiakas.Columns["varaukset"].Visible = true;
-        dataGrid_asiakas.Columns["varaukset"].HeaderText = Translator.annaTeksti("Asiakashakulomake", "column_varaukset");
+        dataGrid_asiakas.Columns["varaukset"].HeaderText = Translator.Translate("Asiakashakulomake", "column_varaukset");
         dataGrid_asiakas.Columns["varaukset"].Width = 60;
         
         dataGrid_asiakas.Columns["kaynnit"].Visible = true;
-        dataGrid_asiakas.Columns["kaynnit"].HeaderText = Translator.annaTeksti("Asiakashakulomake", "column_kaynnit");
+        dataGrid_asiakas.Columns["kaynnit"].HeaderText = Translator.Translate("Asiakashakulomake", "column_kaynnit");
         dataGrid_asiakas.Columns["kaynnit"].Width = 60;
 
         if (check_edistynyt.Checked)
         {
             dataGrid_asiakas.Columns["asiakas_id_naytettava"].Visible = true;
-            dataGrid_asiakas.Columns["asiakas_id_naytettava"].HeaderText = Translator.annaTeksti("Asiakashakulomake", "column_id");
+            dataGrid_asiakas.Columns["asiakas_id_naytettava"].HeaderText = Translator.Translate("Asiakashakulomake", "column_id");
             dataGrid_asiakas.Columns["asiakas_id_naytettava"].Width = 45;
             
             if (LicenseForm.AllowOnline)
             {
                 dataGrid_asiakas.Columns["aikatunniste"].Visible = true;
-                dataGrid_asiakas.Columns["aikatunniste"].HeaderText = Translator.annaTeksti("Asiakashakulomake", "column_aikatunniste");
+                dataGrid_asiakas.Columns["aikatunniste"].HeaderText = Translator.Translate("Asiakashakulomake", "column_aikatunniste");
                 dataGrid_asiakas.Columns["aikatunniste"].Width = 90;
             }
             
             dataGrid_asiakas.Columns["huomioitavaa"].Visible = true;
-            dataGrid_asiakas.Columns["huomioitavaa"].HeaderText = Translator.annaTeksti("Asiakashakulomake", "column_huomioitavaa");
+            dataGrid_asiakas.Columns["huomioitavaa"].HeaderText = Translator.Translate("Asiakashakulomake", "column_huomioitavaa");
             dataGrid_asiakas.Columns["huomioitavaa"].Width = 90;
             
             dataGrid_asiakas.Columns["tyontekija"].Visible = true;
-            dataGrid_asiakas.Columns["tyontekija"].HeaderText = Translator.annaTeksti("Asiakashakulomake", "column_tyontekija");
+            dataGrid_asiakas.Columns["tyontekija"].HeaderText = Translator.Translate("Asiakashakulomake", "column_tyontekija");
             dataGrid_asiakas.Columns["tyontekija"].Width = 90;
             
             dataGrid_asiakas.Columns["teksti6"].Visible = true;
-            dataGrid_asiakas.Columns["teksti6"].HeaderText = Translator.annaTeksti("Asiakashakulomake", "column_yritys");
+            dataGrid_asiakas.Columns["teksti6"].HeaderText = Translator.Translate("Asiakashakulomake", "column_yritys");
 
             dataGrid_asiakas.Columns["teksti7"].Visible = true;
-            dataGrid_asiakas.Columns["teksti7"].HeaderText = Translator.annaTeksti("Asiakashakulomake", "column_ytunnus");
+            dataGrid_asiakas.Columns["teksti7"].HeaderText = Translator.Translate("Asiakashakulomake", "column_ytunnus");
             dataGrid_asiakas.Columns["teksti7"].Width = 60;
         }
 
         // Valintaruutujen sarake
         DataGridViewCheckBoxColumn valintaruudut = new DataGridViewCheckBoxColumn();
         
-        valintaruudut.HeaderText = Translator.annaTeksti("Asiakashakulomake", "column_valinta");
+        valintaruudut.HeaderText = Translator.Translate("Asiakashakulomake", "column_valinta");
         valintaruudut.Name = "valinta";
         valintaruudut.Width = 45;
         
@@ -901,7 +901,7 @@ public class CustomerSearchForm : BrivavikForm
                 asiakas = new Asiakas(haettu);
 
                 CustomerForm asiakaslomake = new CustomerForm();
-                asiakaslomake.MdiParent = ServiceFactory.annaPaaikkuna();
+                asiakaslomake.MdiParent = ServiceFactory.GetMainForm();
                 asiakaslomake.OpenExistingCustomer(asiakas);
             }
         }
@@ -1133,7 +1133,7 @@ public class CustomerSearchForm : BrivavikForm
                 asiakas = new Asiakas(haettu);
 
                 CustomerForm asiakaslomake = new CustomerForm();
-                asiakaslomake.MdiParent = ServiceFactory.annaPaaikkuna();
+                asiakaslomake.MdiParent = ServiceFactory.GetMainForm();
                 asiakaslomake.OpenExistingCustomer(asiakas);
                 
                 if (Settings.Sulje_hakulomake_asiakasta_avattaessa)
@@ -1215,9 +1215,9 @@ public class CustomerSearchForm : BrivavikForm
         }
         // Poisto - loppu
         
-        MessageBoxEx kysymys = ServiceFactory.annaUusiKysymysMessageBox();
-        kysymys.Caption = Translator.annaTeksti("Asiakashakulomake", "poisto_otsikko");
-        kysymys.Text = Translator.annaTeksti("Asiakashakulomake", "poisto_1") + valitut.Count + Translator.annaTeksti("Asiakashakulomake", "poisto_2");
+        MessageBoxEx kysymys = ServiceFactory.CreateConfirmMessageBox();
+        kysymys.Caption = Translator.Translate("Asiakashakulomake", "poisto_otsikko");
+        kysymys.Text = Translator.Translate("Asiakashakulomake", "poisto_1") + valitut.Count + Translator.Translate("Asiakashakulomake", "poisto_2");
         // Only the answer "ei" cancels. Any other result goes ahead.
         if ("ei" == kysymys.Show())
         {
@@ -1225,7 +1225,7 @@ public class CustomerSearchForm : BrivavikForm
         }
         try
         {
-            CustomerRepository2 asiakas_helper = ServiceFactory.annaAsiakasDAO();
+            CustomerRepository2 asiakas_helper = ServiceFactory.GetCustomerRepository();
             foreach (Asiakas asiakas in valitut)
             {
                 // Deleting only sets the Poistettu flag, and restoring sets it back to 0. If one
@@ -1249,7 +1249,7 @@ public class CustomerSearchForm : BrivavikForm
         // The setting is saved on every toggle. The grid's columns follow the new mode only on the
         // next search.
         Settings.CustomerSearchFormAdvanced = check_edistynyt.Checked;
-        Settings.tallenna();
+        Settings.Save();
     }
 
     void ButtonPalautaClick(object sender, EventArgs e)
@@ -1295,16 +1295,16 @@ public class CustomerSearchForm : BrivavikForm
             return;
         }
         
-        MessageBoxEx kysymys = ServiceFactory.annaUusiKysymysMessageBox();
-        kysymys.Caption = Translator.annaTeksti("Asiakashakulomake", "vahv_palautus_otsikko");
-        kysymys.Text = Translator.annaTeksti("Asiakashakulomake", "vahv_palautus_1") + valitut.Count + Translator.annaTeksti("Asiakashakulomake", "vahv_palautus_2");
+        MessageBoxEx kysymys = ServiceFactory.CreateConfirmMessageBox();
+        kysymys.Caption = Translator.Translate("Asiakashakulomake", "vahv_palautus_otsikko");
+        kysymys.Text = Translator.Translate("Asiakashakulomake", "vahv_palautus_1") + valitut.Count + Translator.Translate("Asiakashakulomake", "vahv_palautus_2");
         if ("ei" == kysymys.Show())
         {
             return;
         }
         try
         {
-            CustomerRepository2 asiakas_helper = ServiceFactory.annaAsiakasDAO();
+            CustomerRepository2 asiakas_helper = ServiceFactory.GetCustomerRepository();
             foreach (Asiakas asiakas in valitut)
             {
                 asiakas.Poistettu = 0;
@@ -1347,17 +1347,17 @@ public class CustomerSearchForm : BrivavikForm
         
         if (0 == valitut.Count)
         {
-            MessageBoxEx huom_lomake = ServiceFactory.annaUusiMessageBox();
-            huom_lomake.Caption = Translator.annaTeksti("Asiakashakulomake", "ei_asiakkaita_valittu_otsikko");
-            huom_lomake.Text = Translator.annaTeksti("Asiakashakulomake", "ei_asiakkaita_valittu");
+            MessageBoxEx huom_lomake = ServiceFactory.CreateMessageBox();
+            huom_lomake.Caption = Translator.Translate("Asiakashakulomake", "ei_asiakkaita_valittu_otsikko");
+            huom_lomake.Text = Translator.Translate("Asiakashakulomake", "ei_asiakkaita_valittu");
             huom_lomake.Show();
             return;
         }
         
         try
         {
-            InvoiceRepository laskudao = ServiceFactory.annaLaskuDAO();
-            IBillingTransactionService laskutapahtumadao = ServiceFactory.annaLaskuntapahtumaDAO();
+            InvoiceRepository laskudao = ServiceFactory.GetInvoiceRepository();
+            IBillingTransactionService laskutapahtumadao = ServiceFactory.GetBillingTransactionService();
             
             List<Laskutapahtuma> laskettavat = new List<Laskutapahtuma>();
             foreach (Int32 idsikki in valitut)
@@ -1422,9 +1422,9 @@ public class CustomerSearchForm : BrivavikForm
         // Laskun luonti loppu
         if (laskut.Count > 0)
         {
-            MessageBoxEx huom_lomake = ServiceFactory.annaUusiKysymysMessageBox();
-            huom_lomake.Caption = Translator.annaTeksti("Asiakashakulomake", "laskuja_luotu_otsikko");
-            huom_lomake.Text = Translator.annaTeksti("Asiakashakulomake", "laskuja_luotu_1") + laskut.Count + Translator.annaTeksti("Asiakashakulomake", "laskuja_luotu_2");
+            MessageBoxEx huom_lomake = ServiceFactory.CreateConfirmMessageBox();
+            huom_lomake.Caption = Translator.Translate("Asiakashakulomake", "laskuja_luotu_otsikko");
+            huom_lomake.Text = Translator.Translate("Asiakashakulomake", "laskuja_luotu_1") + laskut.Count + Translator.Translate("Asiakashakulomake", "laskuja_luotu_2");
             // Answering "ei" only skips opening the ledger view. The invoices already exist.
             if ("ei" == huom_lomake.Show())
             {
@@ -1432,14 +1432,14 @@ public class CustomerSearchForm : BrivavikForm
             }
 
             LedgerForm naytalahetys = new LedgerForm(laskut);
-            naytalahetys.MdiParent = ServiceFactory.annaPaaikkuna();
+            naytalahetys.MdiParent = ServiceFactory.GetMainForm();
             naytalahetys.Show();
         }
         else
         {
-            MessageBoxEx huom_lomake = ServiceFactory.annaUusiMessageBox();
-            huom_lomake.Caption = Translator.annaTeksti("Asiakashakulomake", "ei_laskuja_luotu_otsikko");
-            huom_lomake.Text = Translator.annaTeksti("Asiakashakulomake", "ei_laskuja_luotu");
+            MessageBoxEx huom_lomake = ServiceFactory.CreateMessageBox();
+            huom_lomake.Caption = Translator.Translate("Asiakashakulomake", "ei_laskuja_luotu_otsikko");
+            huom_lomake.Text = Translator.Translate("Asiakashakulomake", "ei_laskuja_luotu");
             huom_lomake.Show();
         }
     }
@@ -1448,9 +1448,9 @@ public class CustomerSearchForm : BrivavikForm
     {
         if (!LicenseForm.SalliMassaPostitus)
         {
-            MessageBoxEx huom_uusi = ServiceFactory.annaUusiMessageBox();
-            huom_uusi.Caption = Translator.annaTeksti("Yleiset", "ei_oikeuksia_otsikko");
-            huom_uusi.Text = Translator.annaTeksti("Yleiset", "ei_oikeuksia");
+            MessageBoxEx huom_uusi = ServiceFactory.CreateMessageBox();
+            huom_uusi.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
+            huom_uusi.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
             huom_uusi.Show();
             return;
         }
@@ -1476,9 +1476,9 @@ public class CustomerSearchForm : BrivavikForm
         
         if (0 == valitutids.Count)
         {
-            MessageBoxEx huom_lomake = ServiceFactory.annaUusiMessageBox();
-            huom_lomake.Caption = Translator.annaTeksti("Asiakashakulomake", "ei_asiakkaita_valittu_otsikko");
-            huom_lomake.Text = Translator.annaTeksti("Asiakashakulomake", "ei_asiakkaita_valittu");
+            MessageBoxEx huom_lomake = ServiceFactory.CreateMessageBox();
+            huom_lomake.Caption = Translator.Translate("Asiakashakulomake", "ei_asiakkaita_valittu_otsikko");
+            huom_lomake.Text = Translator.Translate("Asiakashakulomake", "ei_asiakkaita_valittu");
             huom_lomake.Show();
             return;
         }
@@ -1527,9 +1527,9 @@ public class CustomerSearchForm : BrivavikForm
                 }
             }
         
-            MessageBoxEx kysymys = ServiceFactory.annaUusiKysymysMessageBox();
-            kysymys.Caption = Translator.annaTeksti("SahkopostiLomake", "asiakkaita_joilla_ei_sahkoposteja_otsikko");
-            kysymys.Text = Translator.annaTeksti("SahkopostiLomake", "asiakkaita_joilla_ei_sahkoposteja") + teksti;
+            MessageBoxEx kysymys = ServiceFactory.CreateConfirmMessageBox();
+            kysymys.Caption = Translator.Translate("SahkopostiLomake", "asiakkaita_joilla_ei_sahkoposteja_otsikko");
+            kysymys.Text = Translator.Translate("SahkopostiLomake", "asiakkaita_joilla_ei_sahkoposteja") + teksti;
             if ("ei" == kysymys.Show())
             {
                 return;

@@ -48,7 +48,7 @@ public class DatabaseBackupForm : BrivavikForm
         String tiedostonimi = alkuosa + System.DateTime.Now.ToShortDateString();
 
         /* Sqlite varmistustiedoston oletusnimeksi asetetaan .db */
-        if (Settings.LicenseSeats == 0)
+        if (Settings.SecurityLevel == 0)
         {
             tiedostonimi += ".db";
         }
@@ -167,7 +167,7 @@ public class DatabaseBackupForm : BrivavikForm
 
             // This must match the choice in the constructor: zero seats gives a plain .db copy,
             // and any other value gives an encrypted .dat file.
-            if (Settings.LicenseSeats == 0)
+            if (Settings.SecurityLevel == 0)
             {
                 File.Copy(lahde, kohde);
             }
@@ -702,14 +702,14 @@ public class DatabaseBackupForm : BrivavikForm
         }
 
         //pysäytetään taustasäie.
-        if (MainForm.WaitCursor2.Worker != null)
+        if (MainForm.Instance.Worker != null)
         {
             // Running = false asks the loop to stop, Interrupt wakes the thread from Sleep, Wait
             // or Join, and Join waits until it ends, so the thread is no longer running while the
             // files are renamed.
-            MainForm.WaitCursor2.Worker.Running = false;
-            MainForm.WaitCursor2.Worker.WorkerThread.Interrupt();
-            MainForm.WaitCursor2.Worker.WorkerThread.Join();
+            MainForm.Instance.Worker.IsRunning = false;
+            MainForm.Instance.Worker.WorkerThread.Interrupt();
+            MainForm.Instance.Worker.WorkerThread.Join();
         }
 
         if (MainForm.ConnectionOpen)

@@ -23,9 +23,9 @@ public class EmployeeFormPresenter
     /// Status texts are translated once when the presenter is created, so a language change
     /// afterwards does not reach them.
     /// </summary>
-    private string latausteksti = Translator.hae("Yleiset", "status_haku");
-    private string valmisteksti = Translator.hae("Yleiset", "status_normaalitila");
-    private string talletusteksti = Translator.hae("Tyontekijalomake", "status_talletetaan_tietoja");
+    private string latausteksti = Translator.Translate("Yleiset", "status_haku");
+    private string valmisteksti = Translator.Translate("Yleiset", "status_normaalitila");
+    private string talletusteksti = Translator.Translate("Tyontekijalomake", "status_talletetaan_tietoja");
 
     /// <summary>
     /// Konstruktori luo luokan alustaan tarvittavat muuttujat
@@ -39,7 +39,7 @@ public class EmployeeFormPresenter
     {
         //Haetaan työntekijät
         hoidettava_lomake.suoritetaanToimintoa(30,latausteksti);
-        this.tyontekijat = ServiceFactory.hanskaHaeTyontekija();
+        this.tyontekijat = ServiceFactory.GetEmployeeRepository();
         List<Tyontekija> lista = this.tyontekijat.annaKaikki();
 
         //Alustaan listbox työntekijöillä
@@ -48,7 +48,7 @@ public class EmployeeFormPresenter
         this.hoidettava_lomake.suoritetaanToimintoa(60, latausteksti);
 
         //haetaan toimipisteet
-        this.pistehanska = ServiceFactory.hanskaHaeToimipiste();
+        this.pistehanska = ServiceFactory.GetToimipisteDAO();
         List<Toimipiste> pisteet = this.pistehanska.annaKaikki();
 
         //alustetaan komboboxit toimipisteillä
@@ -58,7 +58,7 @@ public class EmployeeFormPresenter
 
         // The work group repository is kept in a local, unlike the employee and office
         // repositories, which are kept in fields.
-        ITyoryhmaDAO ryhmat = ServiceFactory.hanskaHaeTyoryhmat();
+        ITyoryhmaDAO ryhmat = ServiceFactory.GetTyoryhmaDAO();
         List<Tyoryhma> lista3 = ryhmat.annaKaikki();
 
         //Alustaan lista työryhmillä
@@ -76,7 +76,7 @@ public class EmployeeFormPresenter
     {
         hoidettava_lomake.suoritetaanToimintoa(30,latausteksti);
 
-        poissaolot = ServiceFactory.hanskaHaePoissaolo();
+        poissaolot = ServiceFactory.annaPoissaoloDAO();
         // Throws NullReferenceException when tekija is null, before the view gets any list, so the
         // view keeps showing the loading status.
         List<Poissaolo> lista = poissaolot.haeTekijalla(tekija.Tyontekija_id);
@@ -97,7 +97,7 @@ public class EmployeeFormPresenter
     {
         hoidettava_lomake.suoritetaanToimintoa(30,this.talletusteksti);
 
-        EmployeeRepository hanska = ServiceFactory.hanskaHaeTyontekija();
+        EmployeeRepository hanska = ServiceFactory.GetEmployeeRepository();
         // The returned id is passed back to the caller unchanged; the view is not told about the
         // new employee here.
         int id = hanska.tallenna(tekija);
@@ -117,7 +117,7 @@ public class EmployeeFormPresenter
     {
         hoidettava_lomake.suoritetaanToimintoa(30,this.talletusteksti);
 
-        EmployeeRepository hanska = ServiceFactory.hanskaHaeTyontekija();
+        EmployeeRepository hanska = ServiceFactory.GetEmployeeRepository();
         hanska.paivita(tekija);
 
         // The view is told about the change only after paivita returns; if the update throws, the

@@ -40,7 +40,7 @@ public class EmployeeRepository2 : EmployeeRepository {
         ITransaction transaction = null;
         IList result;
         try {
-            istunto = ServiceFactory.CurrentSession;
+            istunto = ServiceFactory.Session;
             for (int i = 0; i < 2; i++) {
                 try {
                     transaction = istunto.BeginTransaction();
@@ -48,7 +48,7 @@ public class EmployeeRepository2 : EmployeeRepository {
                 }
                 catch (Exception e) {
                     log.Error(e.Message);
-                    MainForm.WaitCursor2.yhdistetaanUudelleen();
+                    MainForm.Instance.yhdistetaanUudelleen();
                 }
             }
             IQuery sessionQuery = istunto.CreateQuery("from asiakashallinta.Tyontekija as tyontekija where tyontekija.Kayttajatunnus = ? and tyontekija.Salasana = ?");

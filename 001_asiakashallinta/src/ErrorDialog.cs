@@ -50,29 +50,29 @@ public class ErrorDialog : Form {
 			label_ohje.Visible = false;
 			label_pitka.Visible = false;
 			text_pitka.Visible = false;
-			label_otsikko.Text = Translator.GetText("Virhelomake", "label_otsikko_tulostus");
+			label_otsikko.Text = Translator.Translate("Virhelomake", "label_otsikko_tulostus");
 		}
 	}
 	
 	private void paivitaTekstit() {
 		// päivitä resurssien tekstit
 		// otsikot
-		this.Text = Translator.GetText("Virhelomake", "form_otsikko");
-		label_otsikko.Text = Translator.GetText("Virhelomake", "label_otsikko");
+		this.Text = Translator.Translate("Virhelomake", "form_otsikko");
+		label_otsikko.Text = Translator.Translate("Virhelomake", "label_otsikko");
 		
 		// virhekentät
-		label_lyhyt.Text = Translator.GetText("Virhelomake", "label_lyhyt");
-		label_pitka.Text = Translator.GetText("Virhelomake", "label_pitka");
+		label_lyhyt.Text = Translator.Translate("Virhelomake", "label_lyhyt");
+		label_pitka.Text = Translator.Translate("Virhelomake", "label_pitka");
 		
 		// raportin tekstit
-		label_ohje.Text = Translator.GetText("Virhelomake", "label_ohje");
-		radio_laaja.Text = Translator.GetText("Virhelomake", "radio_laaja");
-		radio_anonyymi.Text = Translator.GetText("Virhelomake", "radio_anonyymi");
+		label_ohje.Text = Translator.Translate("Virhelomake", "label_ohje");
+		radio_laaja.Text = Translator.Translate("Virhelomake", "radio_laaja");
+		radio_anonyymi.Text = Translator.Translate("Virhelomake", "radio_anonyymi");
 		
 		// buttonien tekstit
-		button_laheta.Text = Translator.GetText("Virhelomake", "button_laheta");
-		button_jatka.Text = Translator.GetText("Virhelomake", "button_jatka");
-		button_sulje.Text = Translator.GetText("Virhelomake", "button_sulje");
+		button_laheta.Text = Translator.Translate("Virhelomake", "button_laheta");
+		button_jatka.Text = Translator.Translate("Virhelomake", "button_jatka");
+		button_sulje.Text = Translator.Translate("Virhelomake", "button_sulje");
 	}
 	
 	void Button_jatkaClick(object sender, EventArgs e) {
@@ -90,13 +90,13 @@ public class ErrorDialog : Form {
 		// radio_laaja starts checked.
 		if(raportoiVirhe(virhe, radio_anonyymi.Checked, false) == true) {
 			viesti = ServiceFactory.CreateMessageBox();
-			viesti.Caption = Translator.GetText("Virhelomake", "lahetetty_otsikko");
-			viesti.Text = Translator.GetText("Virhelomake", "lahetetty");
+			viesti.Caption = Translator.Translate("Virhelomake", "lahetetty_otsikko");
+			viesti.Text = Translator.Translate("Virhelomake", "lahetetty");
 			viesti.Show();
 		} else {
 			viesti = ServiceFactory.CreateMessageBox();
-			viesti.Caption = Translator.GetText("Virhelomake", "virhe_otsikko");
-			viesti.Text = Translator.GetText("Virhelomake", "virhe");
+			viesti.Caption = Translator.Translate("Virhelomake", "virhe_otsikko");
+			viesti.Text = Translator.Translate("Virhelomake", "virhe");
 			viesti.Show();
 		}
 	}

@@ -174,57 +174,57 @@ public class EvaluationForm : BrivavikForm {
     }
     
     private void paivitaTekstit() {
-        Text = Translator.GetString("Arviolomake", "otsikko");
-        label_paivamaara.Text = Translator.GetString("Arviolomake", "label_paivamaara");
-        label_tyontekija.Text = Translator.GetString("Arviolomake", "label_tyontekija");
-        label_asiakasryhma.Text = Translator.GetString("Arviolomake", "label_asiakasryhma");
-        check_salli_muokkaus.Text = Translator.GetString("Arviolomake", "check_salli_muokkaus");
-        radio_suppea.Text = Translator.GetString("Arviolomake", "radio_suppea");
-        radio_laaja.Text = Translator.GetString("Arviolomake", "radio_laaja");
-        label_teksti1.Text = Translator.GetString("Arviolomake", "label_teksti1");
-        label_teksti2.Text = Translator.GetString("Arviolomake", "label_teksti2");
-        label_teksti3.Text = Translator.GetString("Arviolomake", "label_teksti3");
-        label_teksti4.Text = Translator.GetString("Arviolomake", "label_teksti4");
-        label_teksti5.Text = Translator.GetString("Arviolomake", "label_teksti5");
-        label_teksti6.Text = Translator.GetString("Arviolomake", "label_teksti6");
-        label_teksti7.Text = Translator.GetString("Arviolomake", "label_teksti7");
-        label_teksti8.Text = Translator.GetString("Arviolomake", "label_teksti8");
-        label_teksti9.Text = Translator.GetString("Arviolomake", "label_teksti9");
-        label_teksti10.Text = Translator.GetString("Arviolomake", "label_teksti10");
-        label_teksti11.Text = Translator.GetString("Arviolomake", "label_teksti11");
-        label_teksti12.Text = Translator.GetString("Arviolomake", "label_teksti12");
-        label_teksti13.Text = Translator.GetString("Arviolomake", "label_teksti13");
-        label_teksti14.Text = Translator.GetString("Arviolomake", "label_teksti14");
-        label_luku1.Text = Translator.GetString("Arviolomake", "label_luku1");
-        check_luku1_1.Text = Translator.GetString("Arviolomake", "check_luku1_1");
-        check_luku1_2.Text = Translator.GetString("Arviolomake", "check_luku1_2");
-        check_luku1_3.Text = Translator.GetString("Arviolomake", "check_luku1_3");
-        check_luku1_4.Text = Translator.GetString("Arviolomake", "check_luku1_4");
-        check_luku1_5.Text = Translator.GetString("Arviolomake", "check_luku1_5");
-        check_luku1_6.Text = Translator.GetString("Arviolomake", "check_luku1_6");
-        check_luku1_7.Text = Translator.GetString("Arviolomake", "check_luku1_7");
-        check_luku1_8.Text = Translator.GetString("Arviolomake", "check_luku1_8");
-        check_luku1_9.Text = Translator.GetString("Arviolomake", "check_luku1_9");
-        check_luku1_10.Text = Translator.GetString("Arviolomake", "check_luku1_10");
-        check_luku1_11.Text = Translator.GetString("Arviolomake", "check_luku1_11");
-        button_sulje.Text = Translator.GetString("Arviolomake", "button_sulje");
-        button_poista.Text = Translator.GetString("Arviolomake", "button_poista");
-        button_tallenna.Text = Translator.GetString("Arviolomake", "button_tallenna");
+        Text = Translator.Translate("Arviolomake", "otsikko");
+        label_paivamaara.Text = Translator.Translate("Arviolomake", "label_paivamaara");
+        label_tyontekija.Text = Translator.Translate("Arviolomake", "label_tyontekija");
+        label_asiakasryhma.Text = Translator.Translate("Arviolomake", "label_asiakasryhma");
+        check_salli_muokkaus.Text = Translator.Translate("Arviolomake", "check_salli_muokkaus");
+        radio_suppea.Text = Translator.Translate("Arviolomake", "radio_suppea");
+        radio_laaja.Text = Translator.Translate("Arviolomake", "radio_laaja");
+        label_teksti1.Text = Translator.Translate("Arviolomake", "label_teksti1");
+        label_teksti2.Text = Translator.Translate("Arviolomake", "label_teksti2");
+        label_teksti3.Text = Translator.Translate("Arviolomake", "label_teksti3");
+        label_teksti4.Text = Translator.Translate("Arviolomake", "label_teksti4");
+        label_teksti5.Text = Translator.Translate("Arviolomake", "label_teksti5");
+        label_teksti6.Text = Translator.Translate("Arviolomake", "label_teksti6");
+        label_teksti7.Text = Translator.Translate("Arviolomake", "label_teksti7");
+        label_teksti8.Text = Translator.Translate("Arviolomake", "label_teksti8");
+        label_teksti9.Text = Translator.Translate("Arviolomake", "label_teksti9");
+        label_teksti10.Text = Translator.Translate("Arviolomake", "label_teksti10");
+        label_teksti11.Text = Translator.Translate("Arviolomake", "label_teksti11");
+        label_teksti12.Text = Translator.Translate("Arviolomake", "label_teksti12");
+        label_teksti13.Text = Translator.Translate("Arviolomake", "label_teksti13");
+        label_teksti14.Text = Translator.Translate("Arviolomake", "label_teksti14");
+        label_luku1.Text = Translator.Translate("Arviolomake", "label_luku1");
+        check_luku1_1.Text = Translator.Translate("Arviolomake", "check_luku1_1");
+        check_luku1_2.Text = Translator.Translate("Arviolomake", "check_luku1_2");
+        check_luku1_3.Text = Translator.Translate("Arviolomake", "check_luku1_3");
+        check_luku1_4.Text = Translator.Translate("Arviolomake", "check_luku1_4");
+        check_luku1_5.Text = Translator.Translate("Arviolomake", "check_luku1_5");
+        check_luku1_6.Text = Translator.Translate("Arviolomake", "check_luku1_6");
+        check_luku1_7.Text = Translator.Translate("Arviolomake", "check_luku1_7");
+        check_luku1_8.Text = Translator.Translate("Arviolomake", "check_luku1_8");
+        check_luku1_9.Text = Translator.Translate("Arviolomake", "check_luku1_9");
+        check_luku1_10.Text = Translator.Translate("Arviolomake", "check_luku1_10");
+        check_luku1_11.Text = Translator.Translate("Arviolomake", "check_luku1_11");
+        button_sulje.Text = Translator.Translate("Arviolomake", "button_sulje");
+        button_poista.Text = Translator.Translate("Arviolomake", "button_poista");
+        button_tallenna.Text = Translator.Translate("Arviolomake", "button_tallenna");
         
         // The tab labels reuse the label_teksti keys, so both layouts show the same captions.
-        label_tab_teksti1.Text = Translator.GetString("Arviolomake", "label_teksti1");
-        label_tab_teksti2.Text = Translator.GetString("Arviolomake", "label_teksti2");
-        label_tab_teksti3.Text = Translator.GetString("Arviolomake", "label_teksti3");
-        label_tab_teksti4.Text = Translator.GetString("Arviolomake", "label_teksti4");
-        label_tab_teksti5.Text = Translator.GetString("Arviolomake", "label_teksti5");
-        label_tab_teksti6.Text = Translator.GetString("Arviolomake", "label_teksti6");
+        label_tab_teksti1.Text = Translator.Translate("Arviolomake", "label_teksti1");
+        label_tab_teksti2.Text = Translator.Translate("Arviolomake", "label_teksti2");
+        label_tab_teksti3.Text = Translator.Translate("Arviolomake", "label_teksti3");
+        label_tab_teksti4.Text = Translator.Translate("Arviolomake", "label_teksti4");
+        label_tab_teksti5.Text = Translator.Translate("Arviolomake", "label_teksti5");
+        label_tab_teksti6.Text = Translator.Translate("Arviolomake", "label_teksti6");
         
-        tabPage1.Text = Translator.GetString("Arviolomake", "tab_teksti1");
-        tabPage2.Text = Translator.GetString("Arviolomake", "tab_teksti2");
-        tabPage3.Text = Translator.GetString("Arviolomake", "tab_teksti3");
-        tabPage4.Text = Translator.GetString("Arviolomake", "tab_teksti4");
-        tabPage5.Text = Translator.GetString("Arviolomake", "tab_teksti5");
-        tabPage6.Text = Translator.GetString("Arviolomake", "tab_teksti6");
+        tabPage1.Text = Translator.Translate("Arviolomake", "tab_teksti1");
+        tabPage2.Text = Translator.Translate("Arviolomake", "tab_teksti2");
+        tabPage3.Text = Translator.Translate("Arviolomake", "tab_teksti3");
+        tabPage4.Text = Translator.Translate("Arviolomake", "tab_teksti4");
+        tabPage5.Text = Translator.Translate("Arviolomake", "tab_teksti5");
+        tabPage6.Text = Translator.Translate("Arviolomake", "tab_teksti6");
     }
     
     /// <summary>
@@ -488,8 +488,8 @@ public class EvaluationForm : BrivavikForm {
         // message, nothing is copied from the fields, and the form stays open.
         if( arvio.Tila != 2 && LicenseForm.Option5Enabled ) {
             MessageBoxEx msg = ServiceFactory.CreateMessageBox();
-            msg.Caption = Translator.GetString("Asiakaslomake","esta_muokkaus_otsikko");
-            msg.Text = Translator.GetString("Asiakaslomake","esta_muokkaus");
+            msg.Caption = Translator.Translate("Asiakaslomake","esta_muokkaus_otsikko");
+            msg.Text = Translator.Translate("Asiakaslomake","esta_muokkaus");
             msg.Show();
         }
         else {
@@ -524,8 +524,8 @@ public class EvaluationForm : BrivavikForm {
     void Button_poistaClick(object sender, EventArgs e)
     {
         MessageBoxEx msg = ServiceFactory.CreateConfirmMessageBox();
-        msg.Caption = Translator.GetString("Arviolomake","poisto_vahvistus_otsikko");
-        msg.Text = Translator.GetString("Arviolomake","poisto_vahvistus");
+        msg.Caption = Translator.Translate("Arviolomake","poisto_vahvistus_otsikko");
+        msg.Text = Translator.Translate("Arviolomake","poisto_vahvistus");
         // Only the "ei" result cancels; any other return value goes on with the delete.
         if( msg.Show() == "ei" ) {
             return;

@@ -233,7 +233,7 @@ public partial class InvoiceForm : BrivavikForm
 			// Editing is on when the service allows it globally or the security level is 1 with
 			// billing changes allowed; otherwise the controls are locked and the checkbox cannot
 			// unlock them.
-			if(ServiceFactory.EditingAllowed || (Settings.SecurityLevel == 1 && Settings.SecurityChangeBilling))
+			if(ServiceFactory.AllowExtras || (Settings.SecurityLevel == 1 && Settings.SecurityChangeBilling))
 			{
 				check_salli_muutokset.Checked = true;
 			}
@@ -302,7 +302,7 @@ public partial class InvoiceForm : BrivavikForm
       // happens is ignored.
       if(ForceRefresh) return;
       CustomerForm muutmas = new CustomerForm();
-      muutmas.MdiParent = (Form)ServiceFactory.GetMainWindow();
+      muutmas.MdiParent = (Form)ServiceFactory.GetMainForm();
       if(combo_asiakas.SelectedIndex < 0)
       {
         muutmas.OpenWithInvoice(this, false);

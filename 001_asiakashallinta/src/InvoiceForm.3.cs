@@ -86,12 +86,12 @@ public partial class InvoiceForm : BrivavikForm {
 
 		//Tapahtuma, tai tapahtuman nappi
 		if (lt.Tyyppi == 1 || lt.Tyyppi == 3) {
-			dgvr.Cells["column_nayta_nappi"].Value = Translator.txt("Laskulomake", "sarake_1");
+			dgvr.Cells["column_nayta_nappi"].Value = Translator.Translate("Laskulomake", "sarake_1");
 		} else {
 			dgvr.Cells["column_nayta_nappi"].Value = null;
 		}
-		dgvr.Cells["column_poista_nappi"].Value = Translator.txt("Laskulomake", "sarake_2");
-		dgvr.Cells["column_tapahtuma"].Value = lt.Tyyppi != 0 ? lt.ToString() : Translator.txt("Laskulomake", "muu_tapahtuma");
+		dgvr.Cells["column_poista_nappi"].Value = Translator.Translate("Laskulomake", "sarake_2");
+		dgvr.Cells["column_tapahtuma"].Value = lt.Tyyppi != 0 ? lt.ToString() : Translator.Translate("Laskulomake", "muu_tapahtuma");
 		dgvr.Cells["column_selite"].Value = lt.Selite;
 
 		// Type 7 rows show only their reimbursement basis and get no price, quantity or VAT cells,
@@ -136,9 +136,9 @@ public partial class InvoiceForm : BrivavikForm {
 			try {
 				ms.Summa = Convert.ToDouble(textBox_maksusuoritus_summa.Text);
 			} catch (Exception) {
-				MessageBoxEx messageBox = ServiceFactory.CreateErrorMessageBox();
-				messageBox.Caption = Translator.txt("Laskulomake", "virheellinen_summa_otsikko");
-				messageBox.Text = Translator.txt("Laskulomake", "virheellinen_summa");
+				MessageBoxEx messageBox = ServiceFactory.CreateMessageBox();
+				messageBox.Caption = Translator.Translate("Laskulomake", "virheellinen_summa_otsikko");
+				messageBox.Text = Translator.Translate("Laskulomake", "virheellinen_summa");
 				messageBox.Show();
 				return;
 			}
@@ -328,8 +328,8 @@ public partial class InvoiceForm : BrivavikForm {
 		}
 
 		MessageBoxEx messageBox = ServiceFactory.CreateConfirmMessageBox();
-		messageBox.Caption = Translator.txt("Laskulomake", "poisto_otsikko");
-		messageBox.Text = Translator.txt("Laskulomake", "lt_poisto_varmistus");
+		messageBox.Caption = Translator.Translate("Laskulomake", "poisto_otsikko");
+		messageBox.Text = Translator.Translate("Laskulomake", "lt_poisto_varmistus");
 		if (messageBox.Show() == "ei") {
 			return;
 		}
@@ -376,10 +376,10 @@ public partial class InvoiceForm : BrivavikForm {
 			}
 		}
 		#region Label teksit
-		label_veroton_yht.Text = Translator.txt("Laskulomake", "label_veroton_yht") + ": " + yht_veroton.ToString("f2");
-		label_verollinen_yht.Text = Translator.txt("Laskulomake", "label_verollinen_yht") + ": " + yht_verollinen.ToString("f2");
-		label_maksettu_yht.Text = Translator.txt("Laskulomake", "label_maksettu_yht") + ": " + maksu_yht.ToString("f2");
-		label_kelakorvaus_yht.Text = Translator.txt("Laskulomake", "label_kelakorvaus_yht") + ": " + (-kelakorvaus_yht).ToString("f2");
+		label_veroton_yht.Text = Translator.Translate("Laskulomake", "label_veroton_yht") + ": " + yht_veroton.ToString("f2");
+		label_verollinen_yht.Text = Translator.Translate("Laskulomake", "label_verollinen_yht") + ": " + yht_verollinen.ToString("f2");
+		label_maksettu_yht.Text = Translator.Translate("Laskulomake", "label_maksettu_yht") + ": " + maksu_yht.ToString("f2");
+		label_kelakorvaus_yht.Text = Translator.Translate("Laskulomake", "label_kelakorvaus_yht") + ": " + (-kelakorvaus_yht).ToString("f2");
 		#endregion Label teksit
 	}
 	#endregion Muut kontrollit
@@ -453,7 +453,7 @@ public partial class InvoiceForm : BrivavikForm {
 
 	private void LaskulomakeShown (object sender, EventArgs e) {
 		try {
-			IVarastotapahtumaDAO ltvdao = ServiceFactory.GetStockTransactionDao();
+			IVarastotapahtumaDAO ltvdao = ServiceFactory.GetVarastotapahtumaDAO();
 			vtapahtumat = ltvdao.annaKaikki();
 
 			EmployeeRepository tdao = ServiceFactory.GetEmployeeRepository();
@@ -510,7 +510,7 @@ public partial class InvoiceForm : BrivavikForm {
 
 		tyontekijat.Sort(CompareEmployeesByLastName);
 
-		combo_tyontekijat.Items.Add(Translator.txt("Laskulomake", "ei_tyontekijaa"));
+		combo_tyontekijat.Items.Add(Translator.Translate("Laskulomake", "ei_tyontekijaa"));
 		foreach (Tyontekija tyontekija in tyontekijat) { //Lisätään vain tyontekijat, jotka näkyvät "normaalisti" (eli ei poistettu, eikä päätoimipisteessä)
 			if (tyontekija.Poistettu == 0 && tyontekija.Toimipiste_id != 0 && tyontekija.Toimipiste_id != -1) {
 				combo_tyontekijat.Items.Add(tyontekija);
@@ -537,7 +537,7 @@ public partial class InvoiceForm : BrivavikForm {
 				}
 			}
 
-			label_otsikko.Text = Translator.txt("Laskulomake", "label_otsikko_vanha");
+			label_otsikko.Text = Translator.Translate("Laskulomake", "label_otsikko_vanha");
 
 			if (lasku.Tyontekija_id != 0 && lasku.Tyontekija_id != -1) {
 				for (int i = 1; i < combo_tyontekijat.Items.Count; i++) { //alotetaan 1sta koska 0 on "Ei väliä".

@@ -67,7 +67,7 @@ public partial class InvoiceForm : BrivavikForm
 		{
 			// jos kirjatut suoritukset yhteensä oli jo suurempi tai yhtäsuuri kuin maksettava summa,
 			// niin annetaan virheilmoitus "Lasku on jo kokonaisuudessaan maksettu."
-			MessageBoxEx milB = ServiceFactory.CreateErrorMessageBox();
+			MessageBoxEx milB = ServiceFactory.CreateMessageBox();
 			milB.Caption = Translator.Translate("Laskulomake","maksettu_ennestaan_otsikko");
 			milB.Text = Translator.Translate("Laskulomake","maksettu_ennestaan");
 			milB.Show();
@@ -420,7 +420,7 @@ public partial class InvoiceForm : BrivavikForm
 	
 	void luoPdf(Maksuhuomautus huomautus) {
         if (!LicenseForm.SalliLaskunSahkopostitus) {
-			MessageBoxEx milB = ServiceFactory.CreateErrorMessageBox();
+			MessageBoxEx milB = ServiceFactory.CreateMessageBox();
 			milB.Caption = Translator.Translate("Yleiset","ei_oikeuksia_otsikko");
 			milB.Text = Translator.Translate("Yleiset","ei_oikeuksia");
 			milB.Show();
@@ -447,7 +447,7 @@ public partial class InvoiceForm : BrivavikForm
 	
 	void lahetaSahkopostiin(Maksuhuomautus huomautus) {
         if (!LicenseForm.SalliLaskunSahkopostitus) {
-			MessageBoxEx milB = ServiceFactory.CreateErrorMessageBox();
+			MessageBoxEx milB = ServiceFactory.CreateMessageBox();
 			milB.Caption = Translator.Translate("Yleiset","ei_oikeuksia_otsikko");
 			milB.Text = Translator.Translate("Yleiset","ei_oikeuksia");
 			milB.Show();
@@ -461,7 +461,7 @@ public partial class InvoiceForm : BrivavikForm
 		// and it must contain '@'.
 		if ((maksaja != null && maksaja.Sahkoposti.IndexOf('@') < 0) ||
 		    (maksaja == null && (combo_asiakas.SelectedItem as Asiakas).Sahkoposti.IndexOf('@') < 0)) {
-			MessageBoxEx milB = ServiceFactory.CreateErrorMessageBox();
+			MessageBoxEx milB = ServiceFactory.CreateMessageBox();
 			milB.Caption = Translator.Translate("Laskulomake","mail_ei_mailia_otsikko");
 			milB.Text = Translator.Translate("Laskulomake","mail_ei_mailia");
 			milB.Show();

@@ -36,7 +36,7 @@ public class InvoiceService : InvoiceRepository
 
         try
         {
-            session = ServiceFactory.session;
+            session = ServiceFactory.Session;
             // Yhdistä tietokantaan uudelleen 2 kertaa
             for (int i = 0; i < 2; i++)
             {
@@ -48,7 +48,7 @@ public class InvoiceService : InvoiceRepository
                 catch (Exception connEx)
                 {
                     log.Error(connEx.Message);
-                    MainForm.jarjestelma.yhdistetaanUudelleen();
+                    MainForm.Instance.yhdistetaanUudelleen();
                 }
             }
 
@@ -79,7 +79,7 @@ public class InvoiceService : InvoiceRepository
         catch (Exception ex)
         {
             // The session is closed before Rollback, so Rollback runs against a closed session.
-            ServiceFactory.sulje();
+            ServiceFactory.ResetSession();
             if (transaction != null)
             {
                 transaction.Rollback();
@@ -89,7 +89,7 @@ public class InvoiceService : InvoiceRepository
         finally
         {
             // Runs on success and failure alike, so every query here ends with this shutdown call.
-            ServiceFactory.sammutaSQLite();
+            ServiceFactory.CloseSession();
         }
 
         // Results are copied only after the finally block, so the entities are read after the
@@ -115,7 +115,7 @@ public class InvoiceService : InvoiceRepository
 
         try
         {
-            session = ServiceFactory.session;
+            session = ServiceFactory.Session;
             // Yhdistä tietokantaan uudelleen 2 kertaa
             for (int i = 0; i < 2; i++)
             {
@@ -127,7 +127,7 @@ public class InvoiceService : InvoiceRepository
                 catch (Exception connEx)
                 {
                     log.Error(connEx.Message);
-                    MainForm.jarjestelma.yhdistetaanUudelleen();
+                    MainForm.Instance.yhdistetaanUudelleen();
                 }
             }
 
@@ -149,7 +149,7 @@ public class InvoiceService : InvoiceRepository
         }
         catch (Exception ex)
         {
-            ServiceFactory.sulje();
+            ServiceFactory.ResetSession();
             if (transaction != null)
             {
                 transaction.Rollback();
@@ -158,7 +158,7 @@ public class InvoiceService : InvoiceRepository
         }
         finally
         {
-            ServiceFactory.sammutaSQLite();
+            ServiceFactory.CloseSession();
         }
 
         foreach (Lasku lasku in results)

@@ -73,7 +73,7 @@ public class KayntiDAO : IKayntiDAO
         {
             // The connection is dropped before the rollback is tried; the exception is then
             // rethrown to the caller.
-            ServiceFactory.Disconnect();
+            ServiceFactory.ResetSession();
             if (tx != null)
                 tx.Rollback();
             throw e;
@@ -146,7 +146,7 @@ public class KayntiDAO : IKayntiDAO
         }
         catch (Exception e)
         {
-            ServiceFactory.Disconnect();
+            ServiceFactory.ResetSession();
             if (tx != null)
                 tx.Rollback();
             throw e;
@@ -196,7 +196,7 @@ public class KayntiDAO : IKayntiDAO
         }
         catch (Exception e)
         {
-            ServiceFactory.Disconnect();
+            ServiceFactory.ResetSession();
             if (tx != null)
                 tx.Rollback();
             throw e;

@@ -93,7 +93,7 @@ public class LedgerForm : BrivavikForm
 		
 		// The sent, paid and delete buttons stay enabled only for users with rights, or at
 		// security level 1 with billing changes allowed.
-		if (! ServiceFactory.KayttajaOnOikeudet && (Settings.SecurityLevel != 1 || ! Settings.SecurityChangeBilling))
+		if (! ServiceFactory.AllowExtras && (Settings.SecurityLevel != 1 || ! Settings.SecurityChangeBilling))
 		{
 			button_lahetetyiksi.Enabled = false;
 			button_maksetuiksi.Enabled = false;
@@ -109,55 +109,55 @@ public class LedgerForm : BrivavikForm
 	
 	void paivitaTekstit()
 	{
-		this.Text = Translator.getString("Laskuhakulomake", "form_otsikko");
-		label_haku_ohje.Text = Translator.getString("Laskuhakulomake", "label_haku_ohje");
-		group_haku.Text = Translator.getString("Laskuhakulomake", "group_haku");
-		group_muokkaa.Text = Translator.getString("Laskuhakulomake", "group_muokkaa");
-		checkAikavali.Text = Translator.getString("Laskuhakulomake", "check_aikavali");
-		check_lahetetyt.Text = Translator.getString("Laskuhakulomake", "check_lahetetyt");
-		check_maksetut.Text = Translator.getString("Laskuhakulomake", "check_maksetut");
-		checkPerinnassa.Text = Translator.getString("Laskuhakulomake", "check_perinnassa");
-		button_hae.Text = Translator.getString("Laskuhakulomake", "button_hae");
-		button_lahetetyiksi.Text = Translator.getString("Laskuhakulomake", "button_lahetetyiksi");
-		button_maksetuiksi.Text = Translator.getString("Laskuhakulomake", "button_maksetuiksi");
-		button_tulosta.Text = Translator.getString("Laskuhakulomake", "button_tulosta");
-		button_poista.Text = Translator.getString("Laskuhakulomake", "button_poista");
-		button_nayta.Text = Translator.getString("Laskuhakulomake", "button_nayta");
-		button_sulje.Text = Translator.getString("Laskuhakulomake", "button_sulje");
-		button_valitse_kaikki.Text = Translator.getString("Laskuhakulomake", "button_valitse_kaikki");
-		buttonPoistaValinnat.Text = Translator.getString("Laskuhakulomake", "button_poista_valinnat");
-		button_yhteenveto.Text = Translator.getString("Laskuhakulomake", "button_yhteenveto");
-		buttonPdf.Text = Translator.getString("Laskuhakulomake", "button_pdf");
-		buttonMail.Text = Translator.getString("Laskuhakulomake", "button_email");
+		this.Text = Translator.Translate("Laskuhakulomake", "form_otsikko");
+		label_haku_ohje.Text = Translator.Translate("Laskuhakulomake", "label_haku_ohje");
+		group_haku.Text = Translator.Translate("Laskuhakulomake", "group_haku");
+		group_muokkaa.Text = Translator.Translate("Laskuhakulomake", "group_muokkaa");
+		checkAikavali.Text = Translator.Translate("Laskuhakulomake", "check_aikavali");
+		check_lahetetyt.Text = Translator.Translate("Laskuhakulomake", "check_lahetetyt");
+		check_maksetut.Text = Translator.Translate("Laskuhakulomake", "check_maksetut");
+		checkPerinnassa.Text = Translator.Translate("Laskuhakulomake", "check_perinnassa");
+		button_hae.Text = Translator.Translate("Laskuhakulomake", "button_hae");
+		button_lahetetyiksi.Text = Translator.Translate("Laskuhakulomake", "button_lahetetyiksi");
+		button_maksetuiksi.Text = Translator.Translate("Laskuhakulomake", "button_maksetuiksi");
+		button_tulosta.Text = Translator.Translate("Laskuhakulomake", "button_tulosta");
+		button_poista.Text = Translator.Translate("Laskuhakulomake", "button_poista");
+		button_nayta.Text = Translator.Translate("Laskuhakulomake", "button_nayta");
+		button_sulje.Text = Translator.Translate("Laskuhakulomake", "button_sulje");
+		button_valitse_kaikki.Text = Translator.Translate("Laskuhakulomake", "button_valitse_kaikki");
+		buttonPoistaValinnat.Text = Translator.Translate("Laskuhakulomake", "button_poista_valinnat");
+		button_yhteenveto.Text = Translator.Translate("Laskuhakulomake", "button_yhteenveto");
+		buttonPdf.Text = Translator.Translate("Laskuhakulomake", "button_pdf");
+		buttonMail.Text = Translator.Translate("Laskuhakulomake", "button_email");
 		
 		// Grid indexes follow the column order in the grid, not the ColumnN names. For example,
 		// index 5 is Column11. Index 0 is the hidden invoice id. lisaaGridiin fills cells by these
 		// same indexes.
-		dataGridView1.Columns[1].HeaderText = Translator.getString("Laskuhakulomake", "column_paiva");
-		dataGridView1.Columns[2].HeaderText = Translator.getString("Laskuhakulomake", "column_erapaiva");
-		dataGridView1.Columns[3].HeaderText = Translator.getString("Laskuhakulomake", "column_viitenro");
-		dataGridView1.Columns[4].HeaderText = Translator.getString("Laskuhakulomake", "column_tilinro");
-		dataGridView1.Columns[5].HeaderText = Translator.getString("Laskuhakulomake", "column_summa");
-		dataGridView1.Columns[6].HeaderText = Translator.getString("Laskuhakulomake", "column_maksettu");
-		dataGridView1.Columns[7].HeaderText = Translator.getString("Laskuhakulomake", "column_saaja");
-		dataGridView1.Columns[8].HeaderText = Translator.getString("Laskuhakulomake", "column_asiakas");
-		dataGridView1.Columns[9].HeaderText = Translator.getString("Laskuhakulomake", "column_maksaja");
-		dataGridView1.Columns[10].HeaderText = Translator.getString("Laskuhakulomake", "column_lahetetty");
-		dataGridView1.Columns[11].HeaderText = Translator.getString("Laskuhakulomake", "column_perinnassa");
-		dataGridView1.Columns[12].HeaderText = Translator.getString("Laskuhakulomake", "column_valinta");
+		dataGridView1.Columns[1].HeaderText = Translator.Translate("Laskuhakulomake", "column_paiva");
+		dataGridView1.Columns[2].HeaderText = Translator.Translate("Laskuhakulomake", "column_erapaiva");
+		dataGridView1.Columns[3].HeaderText = Translator.Translate("Laskuhakulomake", "column_viitenro");
+		dataGridView1.Columns[4].HeaderText = Translator.Translate("Laskuhakulomake", "column_tilinro");
+		dataGridView1.Columns[5].HeaderText = Translator.Translate("Laskuhakulomake", "column_summa");
+		dataGridView1.Columns[6].HeaderText = Translator.Translate("Laskuhakulomake", "column_maksettu");
+		dataGridView1.Columns[7].HeaderText = Translator.Translate("Laskuhakulomake", "column_saaja");
+		dataGridView1.Columns[8].HeaderText = Translator.Translate("Laskuhakulomake", "column_asiakas");
+		dataGridView1.Columns[9].HeaderText = Translator.Translate("Laskuhakulomake", "column_maksaja");
+		dataGridView1.Columns[10].HeaderText = Translator.Translate("Laskuhakulomake", "column_lahetetty");
+		dataGridView1.Columns[11].HeaderText = Translator.Translate("Laskuhakulomake", "column_perinnassa");
+		dataGridView1.Columns[12].HeaderText = Translator.Translate("Laskuhakulomake", "column_valinta");
 			
 		// The filters below depend on index 0 being "no" and index 1 being "yes". Sent defaults to
 		// yes, while paid and in collection default to no.
-		comboLahetetyt.Items.Add(Translator.getString("Yleiset", "ei"));
-		comboLahetetyt.Items.Add(Translator.getString("Yleiset", "kylla"));
+		comboLahetetyt.Items.Add(Translator.Translate("Yleiset", "ei"));
+		comboLahetetyt.Items.Add(Translator.Translate("Yleiset", "kylla"));
 		comboLahetetyt.SelectedIndex = 1;
 		
-		comboMaksetut.Items.Add(Translator.getString("Yleiset", "ei"));
-		comboMaksetut.Items.Add(Translator.getString("Yleiset", "kylla"));
+		comboMaksetut.Items.Add(Translator.Translate("Yleiset", "ei"));
+		comboMaksetut.Items.Add(Translator.Translate("Yleiset", "kylla"));
 		comboMaksetut.SelectedIndex = 0;
 		
-		comboPerinnassa.Items.Add(Translator.getString("Yleiset", "ei"));
-		comboPerinnassa.Items.Add(Translator.getString("Yleiset", "kylla"));
+		comboPerinnassa.Items.Add(Translator.Translate("Yleiset", "ei"));
+		comboPerinnassa.Items.Add(Translator.Translate("Yleiset", "kylla"));
 		comboPerinnassa.SelectedIndex = 0;
 	}
 	
@@ -169,7 +169,7 @@ public class LedgerForm : BrivavikForm
 		
 		try
 		{
-			InvoiceRepository ldao = ServiceFactory.newLaskuDAO();
+			InvoiceRepository ldao = ServiceFactory.GetInvoiceRepository();
 			
 			if (checkAikavali.Checked)
 			{
@@ -185,7 +185,7 @@ public class LedgerForm : BrivavikForm
 			// No invoices means no events or payments are fetched, so both lists stay empty.
 			if (laskut.Count > 0)
 			{
-				IBillingTransactionService ltdao = ServiceFactory.newLaskutapahtumaDAO();
+				IBillingTransactionService ltdao = ServiceFactory.GetBillingTransactionService();
 				laskutapahtumat = ltdao.haeLaskuilla(laskut);
 				
 				IMaksusuoritusDAO msdao = ServiceFactory.annaMaksusuoritusDAO();
@@ -265,8 +265,8 @@ public class LedgerForm : BrivavikForm
 		else
 			val[9] = "";
 		
-		val[10] = lasku.Lahetetty == 0 ? Translator.getString("Yleiset", "ei") : Translator.getString("Yleiset", "kylla");
-		val[11] = lasku.Perinnassa == 0 ? Translator.getString("Yleiset", "ei") : Translator.getString("Yleiset", "kylla");
+		val[10] = lasku.Lahetetty == 0 ? Translator.Translate("Yleiset", "ei") : Translator.Translate("Yleiset", "kylla");
+		val[11] = lasku.Perinnassa == 0 ? Translator.Translate("Yleiset", "ei") : Translator.Translate("Yleiset", "kylla");
 		
 		// The selection box starts unticked, and Convert.ToBoolean reads "False" as false.
 		val[12] = "False";
@@ -310,7 +310,7 @@ public class LedgerForm : BrivavikForm
 			if (valittu != null)
 			{
 				InvoiceForm lomake = new InvoiceForm(valittu);
-				lomake.MdiParent = (Form)ServiceFactory.annaValikko();
+				lomake.MdiParent = (Form)ServiceFactory.GetMainForm();
 				lomake.Show();
 			}
 		}
@@ -327,11 +327,11 @@ public class LedgerForm : BrivavikForm
 			if (Convert.ToBoolean(row.Cells[12].Value))
 			{
 				lahetettavat.Add(Convert.ToInt32(row.Cells[0].Value));
-				row.Cells[10].Value = Translator.getString("Yleiset", "kylla");
+				row.Cells[10].Value = Translator.Translate("Yleiset", "kylla");
 			}
 		}
 		
-		InvoiceRepository ldao = ServiceFactory.newLaskuDAO();
+		InvoiceRepository ldao = ServiceFactory.GetInvoiceRepository();
 		
 		foreach (int id in lahetettavat)
 		{
@@ -548,19 +548,19 @@ public class LedgerForm : BrivavikForm
 		Utils.MessageBoxExLib.MessageBoxEx box = Utils.MessageBoxExLib.MessageBoxExManager.CreateMessageBox(null);
 		box.PlayAlsertSound = false;
 		box.Font = new Font("Tahoma", 9);
-		box.Caption = Translator.getString("Laskuhakulomake", "vapauta_laskutapahtumat_otsikko");
-		box.Text = Translator.getString("Laskuhakulomake", "vapauta_laskutapahtumat");
+		box.Caption = Translator.Translate("Laskuhakulomake", "vapauta_laskutapahtumat_otsikko");
+		box.Text = Translator.Translate("Laskuhakulomake", "vapauta_laskutapahtumat");
 		
 		Utils.MessageBoxExLib.MessageBoxExButton poista = new Utils.MessageBoxExLib.MessageBoxExButton();
-		poista.Text = Translator.getString("Laskuhakulomake", "vapauta_laskutapahtumat_poista");
+		poista.Text = Translator.Translate("Laskuhakulomake", "vapauta_laskutapahtumat_poista");
 		poista.Value = "poista";
 		
 		Utils.MessageBoxExLib.MessageBoxExButton vapauta = new Utils.MessageBoxExLib.MessageBoxExButton();
-		vapauta.Text = Translator.getString("Laskuhakulomake", "vapauta_laskutapahtumat_vapauta");
+		vapauta.Text = Translator.Translate("Laskuhakulomake", "vapauta_laskutapahtumat_vapauta");
 		vapauta.Value = "vapauta";
 		
 		Utils.MessageBoxExLib.MessageBoxExButton peruuta = new Utils.MessageBoxExLib.MessageBoxExButton();
-		peruuta.Text = Translator.getString("Laskuhakulomake", "vapauta_laskutapahtumat_peruuta");
+		peruuta.Text = Translator.Translate("Laskuhakulomake", "vapauta_laskutapahtumat_peruuta");
 		peruuta.Value = "peruuta";
 		
 		box.AddButton(vapauta);
@@ -572,8 +572,8 @@ public class LedgerForm : BrivavikForm
 		if (vastaus == "peruuta")
 			return;
 		
-		InvoiceRepository ldao = ServiceFactory.newLaskuDAO();
-		IBillingTransactionService ltdao = ServiceFactory.newLaskutapahtumaDAO();
+		InvoiceRepository ldao = ServiceFactory.GetInvoiceRepository();
+		IBillingTransactionService ltdao = ServiceFactory.GetBillingTransactionService();
 		IMaksusuoritusDAO mdao = ServiceFactory.annaMaksusuoritusDAO();
 		
 		foreach (int id in poistettavat)
@@ -649,7 +649,7 @@ public class LedgerForm : BrivavikForm
 			if (valittu != null)
 			{
 				InvoiceForm lomake = new InvoiceForm(valittu);
-				lomake.MdiParent = (Form)ServiceFactory.annaValikko();
+				lomake.MdiParent = (Form)ServiceFactory.GetMainForm();
 				lomake.Show();
 			}
 		}			
@@ -668,7 +668,7 @@ public class LedgerForm : BrivavikForm
 			{
 				if (liitettavat.Count > 0)
 				{
-					IBillingTransactionService ltdao = ServiceFactory.newLaskutapahtumaDAO();
+					IBillingTransactionService ltdao = ServiceFactory.GetBillingTransactionService();
 					laskutapahtumat = ltdao.haeLaskuilla(liitettavat);
 					
 					IMaksusuoritusDAO msdao = ServiceFactory.annaMaksusuoritusDAO();
@@ -722,7 +722,7 @@ public class LedgerForm : BrivavikForm
 		}
 		
 		LaskuYhteenvetolomake lomake = new LaskuYhteenvetolomake(valitut, laskutapahtumat, suoritukset);
-		lomake.MdiParent = (Form)ServiceFactory.annaValikko();
+		lomake.MdiParent = (Form)ServiceFactory.GetMainForm();
 		lomake.Show();
 	}
 	
@@ -766,9 +766,9 @@ public class LedgerForm : BrivavikForm
 				// by its reference number.
 				if (lasku.annaLaskunSahkoposti().IndexOf('@') < 0)
 				{
-					Utils.MessageBoxExLib.MessageBoxEx box2 = ServiceFactory.annaLomakeKehys();
-					box2.Caption = Translator.getString("Laskuhakulomake", "mail_ei_mailia_otsikko");
-					box2.Text = Translator.getString("Laskuhakulomake", "mail_ei_mailia_1") + lasku.tulostaViitenumero() + Translator.getString("Laskuhakulomake", "mail_ei_mailia_2");
+					Utils.MessageBoxExLib.MessageBoxEx box2 = ServiceFactory.CreateMessageBox();
+					box2.Caption = Translator.Translate("Laskuhakulomake", "mail_ei_mailia_otsikko");
+					box2.Text = Translator.Translate("Laskuhakulomake", "mail_ei_mailia_1") + lasku.tulostaViitenumero() + Translator.Translate("Laskuhakulomake", "mail_ei_mailia_2");
 					box2.Show();
 					return null;
 				}
@@ -777,7 +777,7 @@ public class LedgerForm : BrivavikForm
 		
 		try
 		{
-			InvoiceRepository ldao = ServiceFactory.newLaskuDAO();
+			InvoiceRepository ldao = ServiceFactory.GetInvoiceRepository();
 			
 			foreach (Lasku lasku in tulostettavat)
 			{
@@ -789,7 +789,7 @@ public class LedgerForm : BrivavikForm
 			{
 				if (Convert.ToBoolean(row.Cells[12].Value))
 				{
-					row.Cells[10].Value = Translator.getString("Yleiset", "kylla");
+					row.Cells[10].Value = Translator.Translate("Yleiset", "kylla");
 				}
 			}
 		}
@@ -809,9 +809,9 @@ public class LedgerForm : BrivavikForm
 		// PDF export and mail both require the invoice-mailing license.
 		if (! LicenseForm.SalliLaskunSahkopostitus)
 		{
-			Utils.MessageBoxExLib.MessageBoxEx box2 = ServiceFactory.annaLomakeKehys();
-			box2.Caption = Translator.getString("Yleiset", "ei_oikeuksia_otsikko");
-			box2.Text = Translator.getString("Yleiset", "ei_oikeuksia");
+			Utils.MessageBoxExLib.MessageBoxEx box2 = ServiceFactory.CreateMessageBox();
+			box2.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
+			box2.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
 			box2.Show();
 			return;
 		}
@@ -823,9 +823,9 @@ public class LedgerForm : BrivavikForm
 	{
 		if (! LicenseForm.SalliLaskunSahkopostitus)
 		{
-			Utils.MessageBoxExLib.MessageBoxEx box2 = ServiceFactory.annaLomakeKehys();
-			box2.Caption = Translator.getString("Yleiset", "ei_oikeuksia_otsikko");
-			box2.Text = Translator.getString("Yleiset", "ei_oikeuksia");
+			Utils.MessageBoxExLib.MessageBoxEx box2 = ServiceFactory.CreateMessageBox();
+			box2.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
+			box2.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
 			box2.Show();
 			return;
 		}

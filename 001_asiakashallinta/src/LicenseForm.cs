@@ -42,10 +42,10 @@ public class LicenseForm : System.Windows.Forms.Form
 
     private void paivitaTekstit()
     {
-        Text = Translator.Get("Lisenssinhallinta", "form_otsikko");
-		label_lisenssikoodi.Text = Translator.Get("Lisenssinhallinta", "label_lisenssi");
-		button_lisenssilomake_vaihda.Text = Translator.Get("Lisenssinhallinta", "button_vaihda");
-		button_sulje.Text = Translator.Get("Lisenssinhallinta", "button_sulje");
+        Text = Translator.Translate("Lisenssinhallinta", "form_otsikko");
+		label_lisenssikoodi.Text = Translator.Translate("Lisenssinhallinta", "label_lisenssi");
+		button_lisenssilomake_vaihda.Text = Translator.Translate("Lisenssinhallinta", "button_vaihda");
+		button_sulje.Text = Translator.Translate("Lisenssinhallinta", "button_sulje");
     }
 
     /// <summary>
@@ -60,8 +60,8 @@ public class LicenseForm : System.Windows.Forms.Form
 		if (!lueLisenssi())
 		{
 			MessageBoxEx mb = ServiceFactory.CreateMessageBox();
-			mb.Caption = Translator.Get("Lisenssinhallinta", "luku_virhe_otsikko");
-			mb.Text =  Translator.Get("Lisenssinhallinta", "luku_virhe");
+			mb.Caption = Translator.Translate("Lisenssinhallinta", "luku_virhe_otsikko");
+			mb.Text =  Translator.Translate("Lisenssinhallinta", "luku_virhe");
 			mb.Show();
 			
             return true;
@@ -75,15 +75,15 @@ public class LicenseForm : System.Windows.Forms.Form
 			if (lisenssikoodi.Length == 31 && lisenssikoodi.Substring(22, 9) != "0000-0000")
 			{
 				MessageBoxEx mb = ServiceFactory.CreateMessageBox();
-				mb.Caption = Translator.Get("Lisenssinhallinta", "vaara_lisenssi_otsikko");
-				mb.Text =  Translator.Get("Lisenssinhallinta", "vaara_lisenssi");
+				mb.Caption = Translator.Translate("Lisenssinhallinta", "vaara_lisenssi_otsikko");
+				mb.Text =  Translator.Translate("Lisenssinhallinta", "vaara_lisenssi");
 				mb.Show();
 			}
 			return true;
 		}
 		
 		// aseta kieli
-        Translator.ChaneCurrentLanguage(oletuskieli);
+        Translator.CurrentLanguage = oletuskieli;
 		
 		return true;
     }
@@ -293,8 +293,8 @@ public class LicenseForm : System.Windows.Forms.Form
         if (!ValidateLicense(textBox_lisenssikoodi.Text.Trim(), true))
         {
         	MessageBoxEx mb = ServiceFactory.CreateMessageBox();
-			mb.Caption = Translator.Get("Lisenssinhallinta", "vaara_uusi_lisenssi_otsikko");
-			mb.Text =  Translator.Get("Lisenssinhallinta", "vaara_uusi_lisenssi");
+			mb.Caption = Translator.Translate("Lisenssinhallinta", "vaara_uusi_lisenssi_otsikko");
+			mb.Text =  Translator.Translate("Lisenssinhallinta", "vaara_uusi_lisenssi");
 			mb.Show();
 
             return;
@@ -305,15 +305,15 @@ public class LicenseForm : System.Windows.Forms.Form
         if (!SaveLicense())
         {
         	MessageBoxEx mb = ServiceFactory.CreateMessageBox();
-				mb.Caption = Translator.Get("Lisenssinhallinta", "tallennus_virhe_otsikko");
-				mb.Text =  Translator.Get("Lisenssinhallinta", "tallennus_virhe");
+				mb.Caption = Translator.Translate("Lisenssinhallinta", "tallennus_virhe_otsikko");
+				mb.Text =  Translator.Translate("Lisenssinhallinta", "tallennus_virhe");
 				mb.Show();
 			return;
         }
 
 		MessageBoxEx mb2 = ServiceFactory.CreateMessageBox();
-			mb2.Caption = Translator.Get("Lisenssinhallinta", "onnistui_otsikko");
-			mb2.Text =  Translator.Get("Lisenssinhallinta", "onnistui");
+			mb2.Caption = Translator.Translate("Lisenssinhallinta", "onnistui_otsikko");
+			mb2.Text =  Translator.Translate("Lisenssinhallinta", "onnistui");
 			mb2.Show();		
     }
 

@@ -68,7 +68,7 @@ public class LisapalveluDAO : IAdditionalServiceManager
         {
             // Disconnects, rolls back if a transaction began and rethrows; the session is closed
             // in finally either way.
-            ServiceFactory.Disconnect();
+            ServiceFactory.ResetSession();
             if (tx != null)
                 tx.Rollback();
             throw e;

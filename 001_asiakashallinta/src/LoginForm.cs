@@ -27,11 +27,11 @@ public class LoginForm
 	private Label label_kayttajatunnus;
 	private Label label_kirjautuminen;
 
-    public string FailureCaption = Translator.haeTeksti("Kirjautumislomake", "eitasmaa_otsikko");
-    public string FailureText = Translator.haeTeksti("Kirjautumislomake", "eitasmaa");
-    public string SuccessCaption = Translator.haeTeksti("Kirjautumislomake", "onnistui_otsikko");
-    public string SuccessText = Translator.haeTeksti("Kirjautumislomake", "onnistui");
-    public string onnistui_tekija = Translator.haeTeksti("Kirjautumislomake", "onnistui_tyontekija");
+    public string FailureCaption = Translator.Translate("Kirjautumislomake", "eitasmaa_otsikko");
+    public string FailureText = Translator.Translate("Kirjautumislomake", "eitasmaa");
+    public string SuccessCaption = Translator.Translate("Kirjautumislomake", "onnistui_otsikko");
+    public string SuccessText = Translator.Translate("Kirjautumislomake", "onnistui");
+    public string onnistui_tekija = Translator.Translate("Kirjautumislomake", "onnistui_tyontekija");
 
 	
 	public LoginForm()
@@ -46,12 +46,12 @@ public class LoginForm
     /// </summary>
     private void paivitaTekstit()
     {
-        this.Text = Translator.haeTeksti("Kirjautumislomake", "form_otsikko");
-        label_kirjautuminen.Text = Translator.haeTeksti("Kirjautumislomake", "label_otsikko");
-        label_kayttajatunnus.Text = Translator.haeTeksti("Kirjautumislomake", "label_kayttajatunnus");
-        label_salasana.Text = Translator.haeTeksti("Kirjautumislomake", "label_salasana");
-        nappula_kirjaudu.Text = Translator.haeTeksti("Kirjautumislomake", "button_kirjaudu");
-        nappula_sulje.Text = Translator.haeTeksti("Kirjautumislomake", "button_sulje");
+        this.Text = Translator.Translate("Kirjautumislomake", "form_otsikko");
+        label_kirjautuminen.Text = Translator.Translate("Kirjautumislomake", "label_otsikko");
+        label_kayttajatunnus.Text = Translator.Translate("Kirjautumislomake", "label_kayttajatunnus");
+        label_salasana.Text = Translator.Translate("Kirjautumislomake", "label_salasana");
+        nappula_kirjaudu.Text = Translator.Translate("Kirjautumislomake", "button_kirjaudu");
+        nappula_sulje.Text = Translator.Translate("Kirjautumislomake", "button_sulje");
     }
 
     /// <summary>
@@ -63,12 +63,12 @@ public class LoginForm
     private void KirjautumislomakeFormClosing(object sender, System.Windows.Forms.FormClosingEventArgs e)
     {
         if (Settings.SecurityLevel == Settings.LicenseSeats.KORKEA &&
-                !ServiceFactory.IsTrial || 
+                !LicenseForm.IsDemo || 
 
             Settings.SecurityLevel < Settings.LicenseSeats.KORKEA &&
                 Settings.Turv_tyontekijan_kirjautuminen && 
                 ServiceFactory.KirjautunutTyontekija == null && 
-                !ServiceFactory.IsTrial)
+                !LicenseForm.IsDemo)
         {
             e.Cancel = true;
         }
@@ -91,7 +91,7 @@ public class LoginForm
 			boxi_kayttajatunnus.Text.CompareTo(kayttajatunnus) == 0)
         {
             //onnistui
-			Utils.MessageBoxExLib.MessageBoxEx popOna = ServiceFactory.ProtoMessageBox();
+			Utils.MessageBoxExLib.MessageBoxEx popOna = ServiceFactory.CreateMessageBox();
 			popOna.Caption = SuccessCaption;
 			popOna.Text = SuccessText;
 			popOna.Show();
@@ -111,7 +111,7 @@ public class LoginForm
 					{
 						//ei onnistu
 
-						Utils.MessageBoxExLib.MessageBoxEx popEi = ServiceFactory.ProtoMessageBox();
+						Utils.MessageBoxExLib.MessageBoxEx popEi = ServiceFactory.CreateMessageBox();
 
 						popEi.Caption = FailureCaption;
 						popEi.Text = FailureText;
@@ -124,7 +124,7 @@ public class LoginForm
 					{
 						ServiceFactory.KirjautunutTyontekija = tyontekija;
 
-						Utils.MessageBoxExLib.MessageBoxEx popOno = ServiceFactory.ProtoMessageBox();
+						Utils.MessageBoxExLib.MessageBoxEx popOno = ServiceFactory.CreateMessageBox();
 
 						popOno.Caption = SuccessCaption;
 						popOno.Text = onnistui_tekija + tyontekija.ToString() + ".";
@@ -157,7 +157,7 @@ public class LoginForm
 			{
 				//ei onnistu
 
-				Utils.MessageBoxExLib.MessageBoxEx popEi = ServiceFactory.ProtoMessageBox();
+				Utils.MessageBoxExLib.MessageBoxEx popEi = ServiceFactory.CreateMessageBox();
 				popEi.Caption = FailureCaption;
 				popEi.Text = FailureText;
 				popEi.Show();
@@ -177,7 +177,7 @@ public class LoginForm
 	void Nappula_suljeClick(object sender, System.EventArgs e)
 	{
         if (Settings.SecurityLevel == Settings.LicenseSeats.KORKEA &&
-                !ServiceFactory.IsTrial ||
+                !LicenseForm.IsDemo ||
 
             Settings.SecurityLevel < Settings.LicenseSeats.KORKEA &&
                 Settings.Turv_tyontekijan_kirjautuminen &&

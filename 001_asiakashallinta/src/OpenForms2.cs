@@ -63,28 +63,28 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 	 * Päivittää hakulomakkeen tekstit oikean kielisiksi
 	 */
 	private void paivitaTekstit() {
-		Text = Translator.hae("Hakulomake", "form_otsikko");
-		toolStripStatusLabel1.Text = Translator.hae("Yleiset", "status_normaalitila");
-		label_otsikko.Text = Translator.hae("Hakulomake", "label_otsikko");
-		label_harmaat.Text = Translator.hae("Hakulomake", "label_harmaat");
-		radio_asiakas.Text = Translator.hae("Hakulomake", "radio_asiakas");
-		radio_tyontekija.Text = Translator.hae("Hakulomake", "radio_tyontekija");
-		label2.Text = Translator.hae("Hakulomake", "label_jata_tyhjaksi");
-		check_paallek.Text = Translator.hae("Hakulomake", "check_paallek");
-		checkBox_menneet.Text = Translator.hae("Hakulomake", "check_menneet");
-		check_edistynyt.Text = Translator.hae("Hakulomake", "check_edistynyt");
-		nappula_avaa.Text = Translator.hae("Hakulomake", "button_avaa");
-		nappula_hae.Text = Translator.hae("Hakulomake", "button_hae");
-		nappula_mene_kohtaan.Text = Translator.hae("Hakulomake", "button_mene_kohtaan");
-		nappula_peruuta.Text = Translator.hae("Hakulomake", "button_sulje");
-		button_tulosta.Text = Translator.hae("Hakulomake", "button_tulosta");
-		check_poistetut.Text = Translator.hae("Hakulomake", "check_poistetut");
-		check_aikavali.Text = Translator.hae("Hakulomake", "check_aikavali");
+		Text = Translator.Translate("Hakulomake", "form_otsikko");
+		toolStripStatusLabel1.Text = Translator.Translate("Yleiset", "status_normaalitila");
+		label_otsikko.Text = Translator.Translate("Hakulomake", "label_otsikko");
+		label_harmaat.Text = Translator.Translate("Hakulomake", "label_harmaat");
+		radio_asiakas.Text = Translator.Translate("Hakulomake", "radio_asiakas");
+		radio_tyontekija.Text = Translator.Translate("Hakulomake", "radio_tyontekija");
+		label2.Text = Translator.Translate("Hakulomake", "label_jata_tyhjaksi");
+		check_paallek.Text = Translator.Translate("Hakulomake", "check_paallek");
+		checkBox_menneet.Text = Translator.Translate("Hakulomake", "check_menneet");
+		check_edistynyt.Text = Translator.Translate("Hakulomake", "check_edistynyt");
+		nappula_avaa.Text = Translator.Translate("Hakulomake", "button_avaa");
+		nappula_hae.Text = Translator.Translate("Hakulomake", "button_hae");
+		nappula_mene_kohtaan.Text = Translator.Translate("Hakulomake", "button_mene_kohtaan");
+		nappula_peruuta.Text = Translator.Translate("Hakulomake", "button_sulje");
+		button_tulosta.Text = Translator.Translate("Hakulomake", "button_tulosta");
+		check_poistetut.Text = Translator.Translate("Hakulomake", "check_poistetut");
+		check_aikavali.Text = Translator.Translate("Hakulomake", "check_aikavali");
 		// The item order matters: the search passes the selected index on, and index 1 is the slow
 		// search that asks for confirmation. This runs only once, from the constructor, because
 		// each call adds the items again.
-		combo_paallek.Items.Add(Translator.hae("Hakulomake", "combo_paallek_0"));
-		combo_paallek.Items.Add(Translator.hae("Hakulomake", "combo_paallek_1"));
+		combo_paallek.Items.Add(Translator.Translate("Hakulomake", "combo_paallek_0"));
+		combo_paallek.Items.Add(Translator.Translate("Hakulomake", "combo_paallek_1"));
 		combo_paallek.SelectedIndex = 0;
 	}
 
@@ -101,7 +101,7 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 		// indikoi jotenkin edistymistä
 		toolStripProgressBar1.Value = 50;
 
-		toolStripStatusLabel1.Text = Translator.hae("Yleiset", "status_haku");
+		toolStripStatusLabel1.Text = Translator.Translate("Yleiset", "status_haku");
 		// Update repaints the strip at once, so the status shows while the UI thread is busy with
 		// the search.
 		statusStrip1.Update();
@@ -115,7 +115,7 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 		nappula_hae.Enabled = true;
 		toolStripProgressBar1.Visible = false;
 
-		toolStripStatusLabel1.Text = Translator.hae("Yleiset", "status_normaalitila");
+		toolStripStatusLabel1.Text = Translator.Translate("Yleiset", "status_normaalitila");
 	}
 
 	/**
@@ -140,8 +140,8 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 		combo_paallek.Visible = false;
 
 		// muutetaan ikkunan tekstit
-		Text = Translator.hae("Hakulomake", "form_otsikko_paallekkaiset");
-		label_otsikko.Text = Translator.hae("Hakulomake", "label_otsikko_paallekkaiset");
+		Text = Translator.Translate("Hakulomake", "form_otsikko_paallekkaiset");
+		label_otsikko.Text = Translator.Translate("Hakulomake", "label_otsikko_paallekkaiset");
 
 		asetaVarausListaGridiin(lista);	
 	}
@@ -235,7 +235,7 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 				continue;
 			}
 
-			toimipiste = ServiceFactory.annaCacheToimipiste(toimipiste_id);
+			toimipiste = ServiceFactory.annaToimipiste(toimipiste_id);
 			rivi["toimipiste"] = toimipiste.ToString();
             
 			try {
@@ -245,11 +245,11 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 				continue;
 			}
 
-			palvelu = ServiceFactory.annaCachePalvelu(palvelu_id);
+			palvelu = ServiceFactory.annaPalvelu(palvelu_id);
 			rivi["palvelu"] = palvelu.ToString();
             
 			asiakas_id = Convert.ToInt32(rivi["asiakas_id"].ToString());
-			Asiakas asiakas = ServiceFactory.annaCacheAsiakas(asiakas_id);
+			Asiakas asiakas = ServiceFactory.annaAsiakas(asiakas_id);
 			rivi["asiakas"] = asiakas;
             
 			// The shown id is the absolute value, e.g. -42 shows as 42.
@@ -276,45 +276,45 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 
 		// laitetaan näkyville vain se mitä halutaan
 		dataGrid_varaus.Columns["aika_alkaa"].Visible = true;
-		dataGrid_varaus.Columns["aika_alkaa"].HeaderText = Translator.hae("Hakulomake", "column_aika_alkaa");
+		dataGrid_varaus.Columns["aika_alkaa"].HeaderText = Translator.Translate("Hakulomake", "column_aika_alkaa");
 
 		dataGrid_varaus.Columns["aika_paattyy"].Visible = true;
-		dataGrid_varaus.Columns["aika_paattyy"].HeaderText = Translator.hae("Hakulomake", "column_aika_paattyy");
+		dataGrid_varaus.Columns["aika_paattyy"].HeaderText = Translator.Translate("Hakulomake", "column_aika_paattyy");
 
 		dataGrid_varaus.Columns["toimipiste"].Visible = true;
-		dataGrid_varaus.Columns["toimipiste"].HeaderText = Translator.hae("Hakulomake", "column_toimipiste");
+		dataGrid_varaus.Columns["toimipiste"].HeaderText = Translator.Translate("Hakulomake", "column_toimipiste");
 
 		dataGrid_varaus.Columns["tyontekijan_nimi"].Visible = true;
-		dataGrid_varaus.Columns["tyontekijan_nimi"].HeaderText = Translator.hae("Hakulomake", "column_tyontekija");
+		dataGrid_varaus.Columns["tyontekijan_nimi"].HeaderText = Translator.Translate("Hakulomake", "column_tyontekija");
 
 		dataGrid_varaus.Columns["asiakas"].Visible = true;
-		dataGrid_varaus.Columns["asiakas"].HeaderText = Translator.hae("Hakulomake", "column_asiakas");
+		dataGrid_varaus.Columns["asiakas"].HeaderText = Translator.Translate("Hakulomake", "column_asiakas");
 
 		dataGrid_varaus.Columns["palvelu"].Visible = true;
-		dataGrid_varaus.Columns["palvelu"].HeaderText = Translator.hae("Hakulomake", "column_palvelu");
+		dataGrid_varaus.Columns["palvelu"].HeaderText = Translator.Translate("Hakulomake", "column_palvelu");
 
 		// edistynyt
 		if (check_edistynyt.Checked) {
 			dataGrid_varaus.Columns["aikatunniste"].Visible = true;
-			dataGrid_varaus.Columns["aikatunniste"].HeaderText = Translator.hae("Hakulomake", "column_aikatunniste");
+			dataGrid_varaus.Columns["aikatunniste"].HeaderText = Translator.Translate("Hakulomake", "column_aikatunniste");
 
 			dataGrid_varaus.Columns["asiakas_id_naytettava"].Visible = true;
-			dataGrid_varaus.Columns["asiakas_id_naytettava"].HeaderText = Translator.hae("Hakulomake", "column_asiakas_id");
+			dataGrid_varaus.Columns["asiakas_id_naytettava"].HeaderText = Translator.Translate("Hakulomake", "column_asiakas_id");
 
 			dataGrid_varaus.Columns["asiakas_puhelin"].Visible = true;
-			dataGrid_varaus.Columns["asiakas_puhelin"].HeaderText = Translator.hae("Hakulomake", "column_asiakas_puhelin");
+			dataGrid_varaus.Columns["asiakas_puhelin"].HeaderText = Translator.Translate("Hakulomake", "column_asiakas_puhelin");
 
 			dataGrid_varaus.Columns["asiakas_sahkoposti"].Visible = true;
-			dataGrid_varaus.Columns["asiakas_sahkoposti"].HeaderText = Translator.hae("Hakulomake", "column_asiakas_sahkoposti");
+			dataGrid_varaus.Columns["asiakas_sahkoposti"].HeaderText = Translator.Translate("Hakulomake", "column_asiakas_sahkoposti");
 
 			dataGrid_varaus.Columns["asiakas_osoite"].Visible = true;
-			dataGrid_varaus.Columns["asiakas_osoite"].HeaderText = Translator.hae("Hakulomake", "column_asiakas_osoite");
+			dataGrid_varaus.Columns["asiakas_osoite"].HeaderText = Translator.Translate("Hakulomake", "column_asiakas_osoite");
 
 			dataGrid_varaus.Columns["asiakas_htunnus"].Visible = true;
-			dataGrid_varaus.Columns["asiakas_htunnus"].HeaderText = Translator.hae("Hakulomake", "column_asiakas_htunnus");
+			dataGrid_varaus.Columns["asiakas_htunnus"].HeaderText = Translator.Translate("Hakulomake", "column_asiakas_htunnus");
 
 			dataGrid_varaus.Columns["teksti2"].Visible = true;
-			dataGrid_varaus.Columns["teksti2"].HeaderText = Translator.hae("Hakulomake", "column_teksti2");
+			dataGrid_varaus.Columns["teksti2"].HeaderText = Translator.Translate("Hakulomake", "column_teksti2");
 		}
 
 		// korostaa erikoissolut
@@ -385,7 +385,7 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 
 			// avataan varauslomake edellisellä varauksella
 			ReservationForm lomake = new ReservationForm();
-			lomake.MdiParent = (Form)ServiceFactory.annaStartLomake();
+			lomake.MdiParent = (Form)ServiceFactory.GetMainForm();
 			ReservationViewController factory = new ReservationViewController();
 			factory.BuildReservationTable(varaus.Aika_alkaa.Date, varaus.Toimipiste_id);
 			lomake.alustaVanha(varaus);
@@ -407,9 +407,9 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 			// end date is passed as midnight after the chosen day so the whole last day is
 			// included.
 			if (combo_paallek.SelectedIndex == 1) {
-				MessageBoxEx box = ServiceFactory.createMsgBox();
-				box.Caption = Translator.hae("Hakulomake", "hidas_toiminto_otsikko");
-				box.Text = Translator.hae("Hakulomake", "hidas_toiminto");
+				MessageBoxEx box = ServiceFactory.CreateConfirmMessageBox();
+				box.Caption = Translator.Translate("Hakulomake", "hidas_toiminto_otsikko");
+				box.Text = Translator.Translate("Hakulomake", "hidas_toiminto");
 				if (box.Show() == "ei") {
 					return;
 				}
@@ -436,12 +436,12 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 		// valittu vain yksi
 		if (dataGrid_varaus.SelectedRows.Count == 1) {
 			string tyontekija = (string)dataGrid_varaus.SelectedRows[0].Cells["tyontekijan_nimi"].Value;
-			string tyontekijaOtsikko = Translator.hae("Hakulomake", "virhe_tyontekija_otsikko");
-			string toimipisteOtsikko = Translator.hae("Hakulomake", "virhe_toimipiste_otsikko");
+			string tyontekijaOtsikko = Translator.Translate("Hakulomake", "virhe_tyontekija_otsikko");
+			string toimipisteOtsikko = Translator.Translate("Hakulomake", "virhe_toimipiste_otsikko");
 
 			// ei työntekijää
 			if (tyontekija.Length < 1) {
-				MessageBox.Show(Translator.hae("Hakulomake", "virhe_ei_tyontekijaa"),
+				MessageBox.Show(Translator.Translate("Hakulomake", "virhe_ei_tyontekijaa"),
 				                tyontekijaOtsikko,
 				                MessageBoxButtons.OK);
 				return;
@@ -449,7 +449,7 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 
 			// poistettu, aloittaa '('
 			if (tyontekija.Substring(0, 1).Equals("(")) {
-				MessageBox.Show(Translator.hae("Hakulomake", "virhe_tyontekija_poistettu"),
+				MessageBox.Show(Translator.Translate("Hakulomake", "virhe_tyontekija_poistettu"),
 				                tyontekijaOtsikko,
 				                MessageBoxButtons.OK);
 				return;
@@ -460,7 +460,7 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 
 			// ei toimipistettä
 			if (toimipiste.Length < 1) {
-				MessageBox.Show(Translator.hae("Hakulomake", "virhe_ei_toimipistetta"),
+				MessageBox.Show(Translator.Translate("Hakulomake", "virhe_ei_toimipistetta"),
 				                toimipisteOtsikko,
 				                MessageBoxButtons.OK);
 				return;
@@ -468,7 +468,7 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 
 			// poistettu, aloitta '('
 			if (toimipiste.Substring(0, 1).Equals("(")) {
-				MessageBox.Show(Translator.hae("Hakulomake", "virhe_toimipiste_poistettu"),
+				MessageBox.Show(Translator.Translate("Hakulomake", "virhe_toimipiste_poistettu"),
 				                toimipisteOtsikko,
 				                MessageBoxButtons.OK);
 				return;
@@ -593,10 +593,10 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 		Pen normaaliViiva = new Pen(Color.Black, 1);
         
 		// tulostetaan otsikko
-		g.DrawString(Translator.hae("Hakulomake", "tulostus_otsikko"), otsikkoFontti, Brushes.Black, 20, 20);
+		g.DrawString(Translator.Translate("Hakulomake", "tulostus_otsikko"), otsikkoFontti, Brushes.Black, 20, 20);
   
 		// sivunumerointi oikeassa laidassa
-		string sivu = Translator.hae("Hakulomake", "tulostus_sivu") + nykyinenSivu + " / " + sivujaYhteensa;
+		string sivu = Translator.Translate("Hakulomake", "tulostus_sivu") + nykyinenSivu + " / " + sivujaYhteensa;
 		g.DrawString(sivu, otsikkoFontti, Brushes.Black, e.PageBounds.Width - 80, 20);
 
 		// yhdysviiva
@@ -629,26 +629,26 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
             
             
 			// tulostetaan kaikki stringit
-			g.DrawString(Translator.hae("Hakulomake", "tulostus_paiva"), normaaliFontti1, Brushes.Black, 40, yPosition);
+			g.DrawString(Translator.Translate("Hakulomake", "tulostus_paiva"), normaaliFontti1, Brushes.Black, 40, yPosition);
 			g.DrawString(pit_str, normaaliFontti2, Brushes.Black, 200, yPosition);
 			yPosition = yPosition + fontinkorkeus;
             
-			g.DrawString(Translator.hae("Hakulomake", "tulostus_asiakas"), normaaliFontti1, Brushes.Black, 40, yPosition);
+			g.DrawString(Translator.Translate("Hakulomake", "tulostus_asiakas"), normaaliFontti1, Brushes.Black, 40, yPosition);
 			g.DrawString(asiakas, normaaliFontti2, Brushes.Black, 200, yPosition);
 			yPosition = yPosition + fontinkorkeus;
             
             
-			g.DrawString(Translator.hae("Hakulomake", "tulostus_tyontekija"), normaaliFontti1, Brushes.Black, 40, yPosition);
+			g.DrawString(Translator.Translate("Hakulomake", "tulostus_tyontekija"), normaaliFontti1, Brushes.Black, 40, yPosition);
 			g.DrawString(tyontekija, normaaliFontti2, Brushes.Black, 200, yPosition);
 			yPosition = yPosition + fontinkorkeus;
             
             
-			g.DrawString(Translator.hae("Hakulomake", "tulostus_toimipiste"), normaaliFontti1, Brushes.Black, 40, yPosition);
+			g.DrawString(Translator.Translate("Hakulomake", "tulostus_toimipiste"), normaaliFontti1, Brushes.Black, 40, yPosition);
 			g.DrawString(toimipiste, normaaliFontti2, Brushes.Black, 200, yPosition);
 			yPosition = yPosition + fontinkorkeus;
             
             
-			g.DrawString(Translator.hae("Hakulomake", "tulostus_palvelu"), normaaliFontti1, Brushes.Black, 40, yPosition);
+			g.DrawString(Translator.Translate("Hakulomake", "tulostus_palvelu"), normaaliFontti1, Brushes.Black, 40, yPosition);
 			g.DrawString(palvelu, normaaliFontti2, Brushes.Black, 200, yPosition);
 			yPosition = yPosition + fontinkorkeus;
             
@@ -677,7 +677,7 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 	private void Check_edistynytCheckedChanged(object sender, EventArgs e) {
 		Settings.Lomake_varaushaku_kehittynyt = check_edistynyt.Checked;
 		// Settings are written to disk on every toggle.
-		Settings.kirjoitaKonfit();
+		Settings.Save();
 	}
 	
 	// focus

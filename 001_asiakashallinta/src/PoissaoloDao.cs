@@ -41,7 +41,7 @@ public class PoissaoloDao : AbsenceRepository{
         IList poissaolotLista = null;
         try
         {
-            istunto = ServiceFactory.sessioTehdas;
+            istunto = ServiceFactory.Session;
             // Tries to begin a transaction at most twice and reconnects after each failure. If
             // both tries fail, transaktio stays null and the Commit below throws.
             for (int i = 0; i < 2; i++)
@@ -54,7 +54,7 @@ public class PoissaoloDao : AbsenceRepository{
                 catch (Exception e)
                 {
                     log.Error(e.Message);
-                    MainForm.Reconnector.yhdistetaanUudelleen();
+                    MainForm.Instance.yhdistetaanUudelleen();
                 }
             }
             IQuery q = istunto.CreateQuery(
@@ -67,7 +67,7 @@ public class PoissaoloDao : AbsenceRepository{
         {            
             // The session factory is renewed before the rollback, and the exception is thrown
             // again for the caller to handle.
-            ServiceFactory.paivitaSessioFactory();
+            ServiceFactory.ResetSession();
             if (transaktio != null)
             {
                 transaktio.Rollback();
@@ -76,7 +76,7 @@ public class PoissaoloDao : AbsenceRepository{
         }
         finally
         {
-            ServiceFactory.suljeSessio();
+            ServiceFactory.CloseSession();
         }
         // The list is walked after the session is closed, so only its already loaded fields can be
         // used here.
@@ -102,7 +102,7 @@ public class PoissaoloDao : AbsenceRepository{
         IList poissaolotLista = null;
         try
         {
-            istunto = ServiceFactory.sessioTehdas;
+            istunto = ServiceFactory.Session;
             
             for (int i = 0; i < 2; i++)
             {
@@ -114,7 +114,7 @@ public class PoissaoloDao : AbsenceRepository{
                 catch (Exception e)
                 {
                     log.Error(e.Message);
-                    MainForm.Reconnector.yhdistetaanUudelleen();
+                    MainForm.Instance.yhdistetaanUudelleen();
                 }
             }
             IQuery q = istunto.CreateQuery(
@@ -125,7 +125,7 @@ public class PoissaoloDao : AbsenceRepository{
         }
         catch (Exception e)
         {            
-            ServiceFactory.paivitaSessioFactory();
+            ServiceFactory.ResetSession();
             if (transaktio != null)
             {
                 transaktio.Rollback();
@@ -134,7 +134,7 @@ public class PoissaoloDao : AbsenceRepository{
         }
         finally
         {
-            ServiceFactory.suljeSessio();
+            ServiceFactory.CloseSession();
         }
         foreach (Poissaolo poissaolo in poissaolotLista)
         {
@@ -158,7 +158,7 @@ public class PoissaoloDao : AbsenceRepository{
         IList poissaolotLista = null;
         try
         {
-            istunto = ServiceFactory.sessioTehdas;
+            istunto = ServiceFactory.Session;
             
             for (int i = 0; i < 2; i++)
             {
@@ -170,7 +170,7 @@ public class PoissaoloDao : AbsenceRepository{
                 catch (Exception e)
                 {
                     log.Error(e.Message);
-                    MainForm.Reconnector.yhdistetaanUudelleen();
+                    MainForm.Instance.yhdistetaanUudelleen();
                 }
             }
             IQuery q = istunto.CreateQuery(
@@ -183,7 +183,7 @@ public class PoissaoloDao : AbsenceRepository{
         }
         catch (Exception e)
         {            
-            ServiceFactory.paivitaSessioFactory();
+            ServiceFactory.ResetSession();
             if (transaktio != null)
             {
                 transaktio.Rollback();
@@ -192,7 +192,7 @@ public class PoissaoloDao : AbsenceRepository{
         }
         finally
         {
-            ServiceFactory.suljeSessio();
+            ServiceFactory.CloseSession();
         }
         foreach (Poissaolo poissaolo in poissaolotLista)
         {

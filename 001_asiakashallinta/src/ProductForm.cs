@@ -46,7 +46,7 @@ public partial class ProductForm : BrivavikForm {
 		tekstin_vari = textHinta.ForeColor;
 
 		try {
-			ITuoteDAO dao = ServiceFactory.getTuoteDao();
+			ITuoteDAO dao = ServiceFactory.GetTuoteDAO();
 			tuote_lista = dao.annaKaikki();
 		}
 		catch(Exception ex)
@@ -84,32 +84,32 @@ public partial class ProductForm : BrivavikForm {
 	}
 	
 	void paivitaTekstit() {
-		this.Text = Translator.data("Tuotteidenhallintalomake", "form_otsikko");
+		this.Text = Translator.Translate("Tuotteidenhallintalomake", "form_otsikko");
 		
-		labelNimi.Text = Translator.data("Tuotteidenhallintalomake", "label_nimi");
-		labelHinta.Text = Translator.data("Tuotteidenhallintalomake", "label_hinta");
-		label_veroton_hinta.Text = Translator.data("Tuotteidenhallintalomake", "label_veroton_hinta");
-		labelLisatiedot.Text = Translator.data("Tuotteidenhallintalomake", "label_lisatiedot");
-		labelAlv.Text = Translator.data("Tuotteidenhallintalomake", "label_alv");
+		labelNimi.Text = Translator.Translate("Tuotteidenhallintalomake", "label_nimi");
+		labelHinta.Text = Translator.Translate("Tuotteidenhallintalomake", "label_hinta");
+		label_veroton_hinta.Text = Translator.Translate("Tuotteidenhallintalomake", "label_veroton_hinta");
+		labelLisatiedot.Text = Translator.Translate("Tuotteidenhallintalomake", "label_lisatiedot");
+		labelAlv.Text = Translator.Translate("Tuotteidenhallintalomake", "label_alv");
 		
-		buttonEdellinen.Text = Translator.data("Tuotteidenhallintalomake", "button_edellinen");
-		buttonSeuraava.Text = Translator.data("Tuotteidenhallintalomake", "button_seuraava");
-		buttonPoista.Text = Translator.data("Tuotteidenhallintalomake", "button_poista");
-		buttonTallenna.Text = Translator.data("Tuotteidenhallintalomake", "button_tallenna");
-		buttonLisaa.Text = Translator.data("Tuotteidenhallintalomake", "button_lisaa");
-		buttonSulje.Text = Translator.data("Tuotteidenhallintalomake", "button_sulje");
+		buttonEdellinen.Text = Translator.Translate("Tuotteidenhallintalomake", "button_edellinen");
+		buttonSeuraava.Text = Translator.Translate("Tuotteidenhallintalomake", "button_seuraava");
+		buttonPoista.Text = Translator.Translate("Tuotteidenhallintalomake", "button_poista");
+		buttonTallenna.Text = Translator.Translate("Tuotteidenhallintalomake", "button_tallenna");
+		buttonLisaa.Text = Translator.Translate("Tuotteidenhallintalomake", "button_lisaa");
+		buttonSulje.Text = Translator.Translate("Tuotteidenhallintalomake", "button_sulje");
 
-		groupTiedot.Text = Translator.data("Tuotteidenhallintalomake", "group_tiedot");
+		groupTiedot.Text = Translator.Translate("Tuotteidenhallintalomake", "group_tiedot");
 		
-		radio_aineellinen_0.Text = Translator.data("Tuotteidenhallintalomake", "radio_aineellinen_0");
-		radio_aineellinen_1.Text = Translator.data("Tuotteidenhallintalomake", "radio_aineellinen_1");
-		radio_aineellinen_2.Text = Translator.data("Tuotteidenhallintalomake", "radio_aineellinen_2");
+		radio_aineellinen_0.Text = Translator.Translate("Tuotteidenhallintalomake", "radio_aineellinen_0");
+		radio_aineellinen_1.Text = Translator.Translate("Tuotteidenhallintalomake", "radio_aineellinen_1");
+		radio_aineellinen_2.Text = Translator.Translate("Tuotteidenhallintalomake", "radio_aineellinen_2");
 	}
 
 	void paivitaSisalto()
 	{
 		// The label shows a 1-based position, for example index 0 of 5 shows "1 / 5".
-		labelTuote.Text = Translator.data("Tuotteidenhallintalomake", "label_tuote") + (comboTuote.SelectedIndex + 1) + " / "
+		labelTuote.Text = Translator.Translate("Tuotteidenhallintalomake", "label_tuote") + (comboTuote.SelectedIndex + 1) + " / "
 			+ tuote_lista.Count;
 		textNimi.Text = tuote_lista[comboTuote.SelectedIndex].Nimi;
 		textHinta.Text = tuote_lista[comboTuote.SelectedIndex].A_hinta.ToString("f2");
@@ -143,7 +143,7 @@ public partial class ProductForm : BrivavikForm {
 		buttonPoista.Enabled=arvo;
 		buttonTallenna.Enabled=arvo;
 		// Restricted users outside trial keep navigation but lose delete, save and add.
-		if (Settings.SecurityLevel>0 && !ServiceFactory.IsTrial) { 
+		if (Settings.SecurityLevel>0 && !LicenseForm.IsDemo) { 
 			buttonPoista.Enabled=false;
 			buttonTallenna.Enabled=false;
 			buttonLisaa.Enabled=false;
@@ -176,8 +176,8 @@ public partial class ProductForm : BrivavikForm {
 		int id = comboTuote.SelectedIndex;
 		Tuote tuote = tuote_lista[id];
 		
-		Utils.MessageBoxExLib.MessageBoxEx varmistus_poistosta = ServiceFactory.CreateConfirmBox();
-		varmistus_poistosta.Text= Translator.data("Tuotteidenhallintalomake", "poiston_varmistus") + tuote.Nimi + "?";
+		Utils.MessageBoxExLib.MessageBoxEx varmistus_poistosta = ServiceFactory.CreateConfirmMessageBox();
+		varmistus_poistosta.Text= Translator.Translate("Tuotteidenhallintalomake", "poiston_varmistus") + tuote.Nimi + "?";
 		if (varmistus_poistosta.Show() == "ei") {return;}
 		
 		tuote_lista.Remove(tuote);
@@ -199,10 +199,10 @@ public partial class ProductForm : BrivavikForm {
 		// rows, are marked with Poistettu = 1 instead of being deleted.
 		if (tuote.Uusi_tuote!=true) {
 			try {
-				ITuoteDAO tdao = ServiceFactory.getTuoteDao();
+				ITuoteDAO tdao = ServiceFactory.GetTuoteDAO();
 				tuote.Poistettu=1;
 				tdao.paivita(tuote);
-				IVarastoDAO varasto_dao = ServiceFactory.getVarastoDao();
+				IVarastoDAO varasto_dao = ServiceFactory.GetVarastoDAO();
 				List<Varasto> varasto_lista = varasto_dao.annaKaikki();
 				foreach (Varasto v in varasto_lista) {
 					if (v.Tuote_id==tuote.Tuote_id) {
@@ -239,7 +239,7 @@ public partial class ProductForm : BrivavikForm {
 		textHinta.ForeColor = tekstin_vari;
 
 		try {
-			ITuoteDAO dao = ServiceFactory.getTuoteDao();
+			ITuoteDAO dao = ServiceFactory.GetTuoteDAO();
 
 			// Tallenna tieto
 			if (tuote.Uusi_tuote==true)
@@ -263,16 +263,16 @@ public partial class ProductForm : BrivavikForm {
 	void ButtonLisaaPainettu(object sender, EventArgs e)
 	{
 		// The demo limit counts list entries, including new products that are not yet saved.
-		if (LicenseForm.IsDemo && !Settings.HasLicense() && tuote_lista.Count >= LicenseForm.DemoStockLimit) {
-			MessageBox.Show(Translator.data("Lisenssinhallinta", "demoraja_alku") + LicenseForm.DemoStockLimit
-				+ Translator.data("Lisenssinhallinta", "demoraja_tuotteet"));
+		if (LicenseForm.IsDemo && !Settings.IsWebBookingDatabase() && tuote_lista.Count >= LicenseForm.DemoStockLimit) {
+			MessageBox.Show(Translator.Translate("Lisenssinhallinta", "demoraja_alku") + LicenseForm.DemoStockLimit
+				+ Translator.Translate("Lisenssinhallinta", "demoraja_tuotteet"));
 			return;
 		}
 		
 		Tuote tuote = new Tuote();
 		tuote.Uusi_tuote=true;
 		
-		tuote.Nimi=Translator.data("Tuotteidenhallintalomake", "uuden_tuotteen_nimi");
+		tuote.Nimi=Translator.Translate("Tuotteidenhallintalomake", "uuden_tuotteen_nimi");
 		
 		tuote_lista.Add(tuote);
 		comboTuote.Items.Add(tuote.Nimi);

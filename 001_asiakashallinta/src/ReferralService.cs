@@ -73,7 +73,7 @@ public class ReferralService : IReferralService
                 catch (Exception e)
                 {
                     log.Error( e.Message );
-                    MainForm.Connection.yhdistetaanUudelleen();
+                    MainForm.Instance.yhdistetaanUudelleen();
                 }
             }
 
@@ -98,7 +98,7 @@ public class ReferralService : IReferralService
         }
         finally
         {
-            ServiceFactory.ReleaseSession();
+            ServiceFactory.CloseSession();
         }
 
         // The ORM list is copied into a typed list after the session has been released.

@@ -38,7 +38,7 @@ public class ReservationController
         if (lomake == null) { return; }
         lomake.tietoaHaetaan();
 
-        CustomerRepository2 dao = ServiceFactory.haeAsiakasDAO();
+        CustomerRepository2 dao = ServiceFactory.GetCustomerRepository();
         Asiakas asiakas;
         try
         {
@@ -73,13 +73,13 @@ public class ReservationController
         // In demo mode, every booking row counts against the limit, soft-deleted ones included.
         // The check runs before any loading indicator is shown, so nothing has to be cleared when
         // it rejects.
-        if(LicenseForm.IsDemo && !Settings.vainLukuoikeus())
+        if(LicenseForm.IsDemo && !Settings.IsWebBookingDatabase())
         {
             TableGateway dao = new TableGateway("varaukset");
             if (dao.CountRows() >= LicenseForm.DemoAppointmentLimit)
             {
-                MessageBoxEx msgb = ServiceFactory.messageBoxExInstance();
-                msgb.Text = Translator.getString("Lisenssinhallinta", "demoraja_alku") + LicenseForm.DemoAppointmentLimit + Translator.getString("Lisenssinhallinta", "demoraja_varaukset");
+                MessageBoxEx msgb = ServiceFactory.CreateMessageBox();
+                msgb.Text = Translator.Translate("Lisenssinhallinta", "demoraja_alku") + LicenseForm.DemoAppointmentLimit + Translator.Translate("Lisenssinhallinta", "demoraja_varaukset");
                 msgb.Show();
                 return false;
             }
@@ -99,8 +99,8 @@ public class ReservationController
         // skip the validation message.
         if (!varaus.validoi() && varaus.Tauko == 0)
         {
-            MessageBoxEx msgb = ServiceFactory.messageBoxExInstance();
-            msgb.Caption = Translator.getString("Yleiset", "virhe_otsikko");
+            MessageBoxEx msgb = ServiceFactory.CreateMessageBox();
+            msgb.Caption = Translator.Translate("Yleiset", "virhe_otsikko");
             msgb.Text = varaus.annaVirheilmoitus();
             msgb.Show();
             if (lomake != null)
@@ -112,9 +112,9 @@ public class ReservationController
 
         if (!tarkistaPaallekkaisyydet(varaus))
         {
-            MessageBoxEx msgb = ServiceFactory.messageBoxExInstance();
-            msgb.Caption = Translator.getString("Yleiset", "virhe_otsikko");
-            msgb.Text = Translator.getString("Varauslomake", "paallekkainen_varaus");
+            MessageBoxEx msgb = ServiceFactory.CreateMessageBox();
+            msgb.Caption = Translator.Translate("Yleiset", "virhe_otsikko");
+            msgb.Text = Translator.Translate("Varauslomake", "paallekkainen_varaus");
             msgb.Show();
             if (lomake != null)
             {
@@ -127,8 +127,8 @@ public class ReservationController
         {
             if (!asiakas.validoi())
             {
-                MessageBoxEx msgb = ServiceFactory.messageBoxExInstance();
-                msgb.Caption = Translator.getString("Yleiset", "virhe_otsikko");
+                MessageBoxEx msgb = ServiceFactory.CreateMessageBox();
+                msgb.Caption = Translator.Translate("Yleiset", "virhe_otsikko");
                 msgb.Text = asiakas.annaVirheIlmoitus();
                 msgb.Show();
                 if (lomake != null)
@@ -137,7 +137,7 @@ public class ReservationController
                 }
                 return false;
             }
-            CustomerRepository2 dao = ServiceFactory.haeAsiakasDAO();
+            CustomerRepository2 dao = ServiceFactory.GetCustomerRepository();
             try
             {
                 // An Asiakas_id of -1 marks a customer not yet stored. Saving it returns the new
@@ -170,7 +170,7 @@ public class ReservationController
         }
         // When no customer object is passed in, the booking keeps the Asiakas_id it came with.
         varaus.Asiakas_id = asiakas_id;
-        ReservationRepository varausDAO = ServiceFactory.haeVarausDAO();
+        ReservationRepository varausDAO = ServiceFactory.GetReservationRepository();
         try
         {
             // A Varaus_id of -1 means insert. The generated id is written back so the caller's
@@ -198,15 +198,15 @@ public class ReservationController
 
         if (naytaMessageBoksi)
         {
-            MessageBoxEx uusiVaraus = ServiceFactory.messageBoxExInstance();
-            uusiVaraus.Caption = Translator.getString("Varauslomake", "varaus_onnistunut_otsikko");
+            MessageBoxEx uusiVaraus = ServiceFactory.CreateMessageBox();
+            uusiVaraus.Caption = Translator.Translate("Varauslomake", "varaus_onnistunut_otsikko");
             String teksti;
             if (varaus_id < 0)
             {
-                teksti = Translator.getString("Varauslomake", "varaus_onnistunut");
+                teksti = Translator.Translate("Varauslomake", "varaus_onnistunut");
             } else
             {
-                teksti = Translator.getString("Varauslomake", "tiedot_paivitetty");
+                teksti = Translator.Translate("Varauslomake", "tiedot_paivitetty");
             }
             teksti = teksti + " " +  varaus.Aika_alkaa.ToString("ddd dd.MM klo HH:mm") + " - ";
             if (varaus.Aika_alkaa.Date == varaus.Aika_paattyy.Date)
@@ -218,11 +218,11 @@ public class ReservationController
             }
             if (asiakas != null)
             {
-                teksti = teksti + "\r\n" + Translator.getString("Yleiset", "asiakas") + ": " + asiakas.ToString();
+                teksti = teksti + "\r\n" + Translator.Translate("Yleiset", "asiakas") + ": " + asiakas.ToString();
             }
             if (tekija != null)
             {
-                teksti = teksti + "\r\n" + Translator.getString("Yleiset", "tyontekija") + ": " + tekija.ToString();
+                teksti = teksti + "\r\n" + Translator.Translate("Yleiset", "tyontekija") + ": " + tekija.ToString();
             }
             uusiVaraus.Text = teksti;
             uusiVaraus.Show();
@@ -245,7 +245,7 @@ public class ReservationController
         String[] arguments = new String[1];
         arguments[0] = "";
         List<Varaus> res = null;
-        ReservationRepository dao = ServiceFactory.haeVarausDAO();
+        ReservationRepository dao = ServiceFactory.GetReservationRepository();
         try
         {
             // The single empty search word leaves the search unfiltered by text, so only the time
@@ -312,12 +312,12 @@ public class ReservationController
                 log.Error(e.ToString());
             }
         }
-        MessageBoxEx msgb = ServiceFactory.kysymysMessageBoxExInstance();
-        msgb.Caption = Translator.getString("Varauslomake", "poisto_otsikko");
+        MessageBoxEx msgb = ServiceFactory.CreateConfirmMessageBox();
+        msgb.Caption = Translator.Translate("Varauslomake", "poisto_otsikko");
         // The delete prompt, the success notice and the save notice all share one time format:
         // when start and end fall on the same date, only the end's clock time is shown after the
         // dash.
-        String teksti = Translator.getString("Varauslomake", "poisto");
+        String teksti = Translator.Translate("Varauslomake", "poisto");
         teksti = teksti + " " +  varaus.Aika_alkaa.ToString("ddd dd.MM klo HH:mm") + " - ";
         if (varaus.Aika_alkaa.Date == varaus.Aika_paattyy.Date)
         {
@@ -328,11 +328,11 @@ public class ReservationController
         }
         if (asiakas != null)
         {
-            teksti = teksti + "\r\n" + Translator.getString("Yleiset", "asiakas") + ": " + asiakas.ToString();
+            teksti = teksti + "\r\n" + Translator.Translate("Yleiset", "asiakas") + ": " + asiakas.ToString();
         }
         if (tyontekija != null)
         {
-            teksti = teksti + "\r\n" + Translator.getString("Yleiset", "tyontekija") + ": " + tyontekija.ToString();
+            teksti = teksti + "\r\n" + Translator.Translate("Yleiset", "tyontekija") + ": " + tyontekija.ToString();
         }
         msgb.Text = teksti;
 
@@ -345,7 +345,7 @@ public class ReservationController
             }
             try
             {
-                ReservationRepository dao = ServiceFactory.haeVarausDAO();
+                ReservationRepository dao = ServiceFactory.GetReservationRepository();
                 // Deletion is soft: the row is kept with Poistettu = 1. Later searches and the
                 // overlap check skip rows marked this way.
                 varaus.Poistettu = 1;
@@ -354,9 +354,9 @@ public class ReservationController
                 // follow-up question is asked.
                 if (varaus.Toistuva_id != 0)
                 {
-                    MessageBoxEx toistuvatTaiVain = ServiceFactory.kysymysMessageBoxExInstance();
-                    toistuvatTaiVain.Caption = Translator.getString("Varauslomake", "poista_toistuvat_otsikko");
-                    toistuvatTaiVain.Text = Translator.getString("Varauslomake", "poista_toistuvat");
+                    MessageBoxEx toistuvatTaiVain = ServiceFactory.CreateConfirmMessageBox();
+                    toistuvatTaiVain.Caption = Translator.Translate("Varauslomake", "poista_toistuvat_otsikko");
+                    toistuvatTaiVain.Text = Translator.Translate("Varauslomake", "poista_toistuvat");
                     result = toistuvatTaiVain.Show();
                     if (result == "kylla")
                     {
@@ -394,9 +394,9 @@ public class ReservationController
             // notice is shown.
             return;
         }
-        MessageBoxEx msgbw = ServiceFactory.messageBoxExInstance();
-        msgbw.Caption = Translator.getString("Varauslomake", "poistettu_otsikko");
-        teksti = Translator.getString("Varauslomake", "poistettu");
+        MessageBoxEx msgbw = ServiceFactory.CreateMessageBox();
+        msgbw.Caption = Translator.Translate("Varauslomake", "poistettu_otsikko");
+        teksti = Translator.Translate("Varauslomake", "poistettu");
         teksti = teksti + " " +  varaus.Aika_alkaa.ToString("ddd dd.MM klo HH:mm") + " - ";
         if (varaus.Aika_alkaa.Date == varaus.Aika_paattyy.Date)
         {
@@ -407,11 +407,11 @@ public class ReservationController
         }
         if (asiakas != null)
         {
-            teksti = teksti + "\r\n" + Translator.getString("Yleiset", "asiakas") + ": " + asiakas.ToString();
+            teksti = teksti + "\r\n" + Translator.Translate("Yleiset", "asiakas") + ": " + asiakas.ToString();
         }
         if (tyontekija != null)
         {
-            teksti = teksti + "\r\n" + Translator.getString("Yleiset", "tyontekija") + ": " + tyontekija.ToString();
+            teksti = teksti + "\r\n" + Translator.Translate("Yleiset", "tyontekija") + ": " + tyontekija.ToString();
         }
         msgbw.Text = teksti;
         msgbw.Show();
@@ -445,7 +445,7 @@ public class ReservationController
             return null;
         } else
         {
-            String teksti = Translator.getString("Varauslomake", "label_saapumatta_kertoja_1") + peruuttamattomat_kertaa.ToString() + Translator.getString("Varauslomake", "label_saapumatta_kertoja_2");
+            String teksti = Translator.Translate("Varauslomake", "label_saapumatta_kertoja_1") + peruuttamattomat_kertaa.ToString() + Translator.Translate("Varauslomake", "label_saapumatta_kertoja_2");
             return teksti;
         }
 

@@ -112,7 +112,7 @@ public partial class ReservationView : UserControl
         // the click is on empty cells.
         toolStripTextBox_varauksen_lisatiedot.Text = "";
 
-        varaaValitulleToolStripMenuItem.Text = Translator.hae("Varausnakyma", "valikko_varaa_valitulle");
+        varaaValitulleToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_varaa_valitulle");
 
         if (!LicenseForm.AllowExtendedAccess || !Settings.ShowEditable1)
         {
@@ -163,7 +163,7 @@ public partial class ReservationView : UserControl
         // open to admins, or to security level 1 when the shift right is set.
         if (LicenseForm.AllowFeatureAccess && Settings.AllowQuickShifts)
         {
-            if (ServiceFactory.Admin || (Settings.SecurityLevel == 1 && Settings.Turv_tyovuorot))
+            if (ServiceFactory.AllowExtras || (Settings.SecurityLevel == 1 && Settings.Turv_tyovuorot))
             {
 
                 poistaRyhmanListatToolStripMenuItem.Enabled = true;
@@ -373,7 +373,7 @@ public partial class ReservationView : UserControl
             {
                 // The label names the customer open in the customer form. The item is shown only
                 // when the translation flag for it is set.
-                varaaValitulleToolStripMenuItem.Text = Translator.hae("Varausnakyma", "valikko_varaa_valitulle_asiakas") + " " + CustomerForm.annaAsiakas().Etunimi + " " + CustomerForm.annaAsiakas().Sukunimi;
+                varaaValitulleToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_varaa_valitulle_asiakas") + " " + CustomerForm.annaAsiakas().Etunimi + " " + CustomerForm.annaAsiakas().Sukunimi;
                 if (Translator.haeBooli("Varausnakyma", "valikko_varaa_valitulle"))
                 {
                     varaaValitulleToolStripMenuItem.Visible = true;
@@ -463,7 +463,7 @@ public partial class ReservationView : UserControl
                 }
                 laskutaVarausToolStripMenuItem.Enabled = true;
                 merkitseMaksetuksiToolStripMenuItem.Enabled = true;
-                laskutaVarausToolStripMenuItem.Text = Translator.hae("Varausnakyma", "valikko_laskuta_varaus");
+                laskutaVarausToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_laskuta_varaus");
                 // Invoice becomes "show invoice" when any live billing event of the booking is on
                 // a live invoice. Mark paid is disabled once such an invoice is fully paid. A
                 // lookup error is logged and shown to the user but does not stop the menu from
@@ -481,7 +481,7 @@ public partial class ReservationView : UserControl
                             Lasku lasku = lasku_dao.annaLasku(tapahtuma.Lasku_id);
                             if (lasku != null && lasku.Poistettu != 1)
                             {
-                                laskutaVarausToolStripMenuItem.Text = Translator.hae("Varausnakyma", "valikko_laskuta_varaus_nayta");
+                                laskutaVarausToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_laskuta_varaus_nayta");
                                 List<Maksusuoritus> maksut = maksu_dao.haeLaskulla(lasku.Lasku_id);
                                 // The loop stops at the first fully paid invoice. Invoices further
                                 // on can still switch the label but cannot re-enable mark paid.
@@ -554,7 +554,7 @@ public partial class ReservationView : UserControl
 
             if (Settings.WeekView)
             {
-                dataGridView_Tekijat.Columns[0].HeaderText = Translator.hae("Yleiset", "viikonpaiva");
+                dataGridView_Tekijat.Columns[0].HeaderText = Translator.Translate("Yleiset", "viikonpaiva");
             }
 
         }
@@ -713,7 +713,7 @@ public partial class ReservationView : UserControl
         // The form is handed the time range, date, worker, toimipiste and customer, which is null
         // when called from the plain menu item.
         ReservationForm add = new ReservationForm();
-        add.MdiParent = (Form)ServiceFactory.annaPaaohjelma();
+        add.MdiParent = (Form)ServiceFactory.GetMainForm();
         add.alustaUusi(time1, time2, paivanmaara_maanantai, varaaja, toimipiste, ask);
     }
 
@@ -739,7 +739,7 @@ public partial class ReservationView : UserControl
             }
             leikattu = dataGridView_Varaukset.SelectedCells[0].Value as Varaus;
             LeikePoyta forml = new LeikePoyta(leikattu);
-            forml.MdiParent = (Form)MainForm.kalenteriohjelma;
+            forml.MdiParent = (Form)MainForm.Instance;
             forml.Show();
             leikepoyta = forml;
 
@@ -819,9 +819,9 @@ public partial class ReservationView : UserControl
         if ((ylin + paljon) >= dataGridView_Varaukset.Columns.Count && Settings.LandscapeView
             || (ylin + paljon) >= dataGridView_Varaukset.Rows.Count && !Settings.LandscapeView)
         {
-            Utils.MessageBoxExLib.MessageBoxEx forms = ServiceFactory.Huomio();
-            forms.Caption = Translator.hae("Yleiset", "virhe_otsikko");
-            forms.Text = Translator.hae("Varausnakyma", "ei_tilaa");//ei vain tilaa tällä tekijällä
+            Utils.MessageBoxExLib.MessageBoxEx forms = ServiceFactory.CreateMessageBox();
+            forms.Caption = Translator.Translate("Yleiset", "virhe_otsikko");
+            forms.Text = Translator.Translate("Varausnakyma", "ei_tilaa");//ei vain tilaa tällä tekijällä
             forms.Show();
             return;
         }
@@ -853,9 +853,9 @@ public partial class ReservationView : UserControl
             if (Settings.LandscapeView && dataGridView_Varaukset.Rows[index].Cells[ylin].Value != DBNull.Value ||
                 !Settings.LandscapeView && dataGridView_Varaukset.Rows[ylin].Cells[index].Value != DBNull.Value)
             {
-                Utils.MessageBoxExLib.MessageBoxEx forms = ServiceFactory.Huomio();
-                forms.Caption = Translator.hae("Yleiset", "virhe_otsikko");
-                forms.Text = Translator.hae("Varausnakyma", "ei_tilaa");
+                Utils.MessageBoxExLib.MessageBoxEx forms = ServiceFactory.CreateMessageBox();
+                forms.Caption = Translator.Translate("Yleiset", "virhe_otsikko");
+                forms.Text = Translator.Translate("Varausnakyma", "ei_tilaa");
                 forms.Show();
                 return;
             }
@@ -881,7 +881,7 @@ public partial class ReservationView : UserControl
         if (dataGridView_Varaukset.SelectedCells[0].Value != DBNull.Value) //varaus löyty tästä cellistä
         {
             ReservationForm avaa = new ReservationForm();
-            avaa.MdiParent = (Form)ServiceFactory.annaPaaohjelma();
+            avaa.MdiParent = (Form)ServiceFactory.GetMainForm();
             avaa.alustaVanha(dataGridView_Varaukset.SelectedCells[0].Value as Varaus);
         }
     }

@@ -48,12 +48,12 @@ public partial class ReservationView : UserControl
                     // Tauko values 1 to 4 mark breaks and user-defined blocks. These show only
                     // their label and any extra text. Any other value is a customer booking.
                     if (tama.Tauko == 1) {
-                        matka = Translator.Anna("Yleiset", "ruokatauko");
+                        matka = Translator.Translate("Yleiset", "ruokatauko");
                         if (tama.Teksti2 != null && tama.Teksti2.Length > 0) {
                             matka = matka + "\r\nLisätiedot: " + tama.Teksti2;
                         }
                     } else if (tama.Tauko == 2) {
-                        matka = Translator.Anna("Yleiset", "tauko");
+                        matka = Translator.Translate("Yleiset", "tauko");
                         if (tama.Teksti2 != null && tama.Teksti2.Length > 0) {
                             matka = matka + "\r\nLisätiedot: " + tama.Teksti2;
                         }
@@ -75,7 +75,7 @@ public partial class ReservationView : UserControl
                             // Jos asiakaslistan asiakas ei ole ladannut tietoja, ladataan yksittäinen tieto erikseen
                             Asiakas.haeLokaalista(tama.Asiakas_id);
                         }
-                        Palvelu servu = ServiceFactory.palveluLista(tama.Palvelu_id);
+                        Palvelu servu = ServiceFactory.annaPalvelu(tama.Palvelu_id);
 
                         matka = "Asiakas: " + (asiakas1 == null ? "" : asiakas1.Etunimi) + " " + (asiakas1 == null ? "" : asiakas1.Sukunimi) + "\r\n";
                         // Palvelu ids 0 and -1 mean no service, so the service line is left out.
@@ -89,14 +89,14 @@ public partial class ReservationView : UserControl
 
                         if (asiakas1 != null) {
                             if (asiakas1.Poistettu == 1) {
-                                matka = matka + "\r\n* " + Translator.Anna("Varausnakyma", "tooltip_asiakas_poistettu_1");
+                                matka = matka + "\r\n* " + Translator.Translate("Varausnakyma", "tooltip_asiakas_poistettu_1");
                             } else if (asiakas1.Poistettu == 2) {
-                                matka = matka + "\r\n* " + Translator.Anna("Varausnakyma", "tooltip_asiakas_poistettu_2");
+                                matka = matka + "\r\n* " + Translator.Translate("Varausnakyma", "tooltip_asiakas_poistettu_2");
                             }
                         }
                         // Toistuva_id values 0 and -1 mean the booking is not part of a series.
                         if (tama.Toistuva_id != 0 && tama.Toistuva_id != -1) {
-                            matka = matka + "\r\n* " + Translator.Anna("Varausnakyma", "tooltip_toistuva_varaus");
+                            matka = matka + "\r\n* " + Translator.Translate("Varausnakyma", "tooltip_toistuva_varaus");
                         }
                     }
                 }
@@ -123,7 +123,7 @@ public partial class ReservationView : UserControl
             if ((dataGridView_Varaukset.Rows[e.RowIndex].Cells[e.ColumnIndex].Value as Varaus).Tauko != 0) return;
             // Ajanvarauksen muokkaus
             ReservationForm varauksenMuokkaus = new ReservationForm();
-            varauksenMuokkaus.MdiParent = (Form)ServiceFactory.Paaikkuna();
+            varauksenMuokkaus.MdiParent = (Form)ServiceFactory.GetMainForm();
             varauksenMuokkaus.alustaVanha(dataGridView_Varaukset.Rows[e.RowIndex].Cells[e.ColumnIndex].Value as Varaus);
         } else {
             if (Settings.Salli_ajanvaraus_kaksoisklikkauksella) {
@@ -199,7 +199,7 @@ public partial class ReservationView : UserControl
                 }
 
                 ReservationForm varauksenMuokkaus = new ReservationForm();
-                varauksenMuokkaus.MdiParent = (Form)ServiceFactory.Paaikkuna();
+                varauksenMuokkaus.MdiParent = (Form)ServiceFactory.GetMainForm();
 
                 varauksenMuokkaus.alustaUusi(valittuAlkaa, valittuLoppuu, paiva, nykyinen_tyopiste_id, toimipiste);
             }
@@ -482,7 +482,7 @@ public partial class ReservationView : UserControl
                             solu.Style.ForeColor = Settings.TextNotArrived;
                             ei_valittu_vielä = true;
 
-                            varaus.tooltip_lisat = varaus.tooltip_lisat + "\r\n* " + Translator.Anna("Varausnakyma", "tooltip_asiakas_ei_saapunut");
+                            varaus.tooltip_lisat = varaus.tooltip_lisat + "\r\n* " + Translator.Translate("Varausnakyma", "tooltip_asiakas_ei_saapunut");
                         }
                         if (varaus.Poistettu == 2) { // Nettivaraus
                             if (ei_valittu_vielä) {
@@ -493,7 +493,7 @@ public partial class ReservationView : UserControl
                                 ei_valittu_vielä = true;
                             }
 
-                            varaus.tooltip_lisat = varaus.tooltip_lisat + "\r\n* " + Translator.Anna("Varausnakyma", "tooltip_nettivaraus");
+                            varaus.tooltip_lisat = varaus.tooltip_lisat + "\r\n* " + Translator.Translate("Varausnakyma", "tooltip_nettivaraus");
                         }
                         if (varaus.VapaaValintainen(0)) {
                             if (ei_valittu_vielä) {
@@ -539,7 +539,7 @@ public partial class ReservationView : UserControl
                                         ei_valittu_vielä = true;
                                     }
 
-                                    varaus.tooltip_lisat = varaus.tooltip_lisat + "\r\n* " + Translator.Anna("Varausnakyma", "tooltip_maksettu");
+                                    varaus.tooltip_lisat = varaus.tooltip_lisat + "\r\n* " + Translator.Translate("Varausnakyma", "tooltip_maksettu");
                                     break;
                                 } else {
                                     if (ei_valittu_vielä) {
@@ -550,7 +550,7 @@ public partial class ReservationView : UserControl
                                         ei_valittu_vielä = true;
                                     }
 
-                                    varaus.tooltip_lisat = varaus.tooltip_lisat + "\r\n* " + Translator.Anna("Varausnakyma", "tooltip_laskutettu");
+                                    varaus.tooltip_lisat = varaus.tooltip_lisat + "\r\n* " + Translator.Translate("Varausnakyma", "tooltip_laskutettu");
                                     break;
                                 }
                             }
@@ -564,7 +564,7 @@ public partial class ReservationView : UserControl
                                     solu.Style.ForeColor = Settings.TextVisit;
                                     ei_valittu_vielä = true;
                                 }
-                                varaus.tooltip_lisat = varaus.tooltip_lisat + "\r\n* " + Translator.Anna("Varausnakyma", "tooltip_varaus_kaynti");
+                                varaus.tooltip_lisat = varaus.tooltip_lisat + "\r\n* " + Translator.Translate("Varausnakyma", "tooltip_varaus_kaynti");
                                 break;
                             }
                         }

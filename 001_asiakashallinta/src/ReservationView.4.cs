@@ -138,9 +138,9 @@ public partial class ReservationView : UserControl
         }
 
         Varaus v = dataGridView_Varaukset.SelectedCells[0].Value as Varaus;
-        Palvelu p = ServiceFactory.haeVarausnakymanPalvelu(v.Palvelu_id);
+        Palvelu p = ServiceFactory.annaPalvelu(v.Palvelu_id);
         VisitForm pv = new VisitForm();
-        pv.MdiParent = (Form)ServiceFactory.annaVarauksenhallinta();
+        pv.MdiParent = (Form)ServiceFactory.GetMainForm();
         pv.OpenNew();
         pv.ladataTiedot(v.Asiakas_id, v.Tyontekija_id, v.Toimipiste_id, p.Palvelu_id, v.Varaus_id, v.Aika_alkaa,
                         p.Hinta);
@@ -158,12 +158,12 @@ public partial class ReservationView : UserControl
         }
 
         Varaus varaus = (dataGridView_Varaukset.SelectedCells[0].Value as Varaus);
-        Palvelu p = ServiceFactory.haeVarausnakymanPalvelu(varaus.Palvelu_id);
+        Palvelu p = ServiceFactory.annaPalvelu(varaus.Palvelu_id);
 
         try
         {
-            IBillingTransactionService ltdao = ServiceFactory.annaLaskutapahtumaDAO();
-            InvoiceRepository ldao = ServiceFactory.annaLaskuDAO();
+            IBillingTransactionService ltdao = ServiceFactory.GetBillingTransactionService();
+            InvoiceRepository ldao = ServiceFactory.GetInvoiceRepository();
             List<Lasku> laskut = ldao.annaKaikki();
             List<Laskutapahtuma> tapahtumat = ltdao.annaKaikki();
 
@@ -188,7 +188,7 @@ public partial class ReservationView : UserControl
                         {
                             InvoiceForm l = new InvoiceForm(lasku);
                             l.paivitaVarausnakymaSuljettaessa = true;
-                            l.MdiParent = (Form)ServiceFactory.annaVarauksenhallinta();
+                            l.MdiParent = (Form)ServiceFactory.GetMainForm();
                             l.Show();
                             return;
                         }
@@ -219,7 +219,7 @@ public partial class ReservationView : UserControl
 
             InvoiceForm mv = new InvoiceForm();
             mv.paivitaVarausnakymaSuljettaessa = true;
-            mv.MdiParent = (Form)ServiceFactory.annaVarauksenhallinta();
+            mv.MdiParent = (Form)ServiceFactory.GetMainForm();
             mv.SelectedCustomer = a;
             mv.SelectedWorker = tt;
             mv.SelectedTransaction = lt;
@@ -244,12 +244,12 @@ public partial class ReservationView : UserControl
         }
 
         Varaus varaus = (dataGridView_Varaukset.SelectedCells[0].Value as Varaus);
-        Palvelu p = ServiceFactory.haeVarausnakymanPalvelu(varaus.Palvelu_id);
+        Palvelu p = ServiceFactory.annaPalvelu(varaus.Palvelu_id);
 
         try
         {
-            IBillingTransactionService ltdao = ServiceFactory.annaLaskutapahtumaDAO();
-            InvoiceRepository ldao = ServiceFactory.annaLaskuDAO();
+            IBillingTransactionService ltdao = ServiceFactory.GetBillingTransactionService();
+            InvoiceRepository ldao = ServiceFactory.GetInvoiceRepository();
             IMaksusuoritusDAO mdao = ServiceFactory.annaMaksusuoritusDAO();
             List<Lasku> laskut = ldao.annaKaikki();
             List<Laskutapahtuma> tapahtumat = ltdao.annaKaikki();
@@ -351,9 +351,9 @@ public partial class ReservationView : UserControl
         // this method.
         if (Settings.LandscapeView)
         {
-            MessageBoxEx messageBoxEx = ServiceFactory.ShowNotSupportedMessageBox();
-            messageBoxEx.Caption = Translator.Hae("Varausnakyma", "vaakatulostus_otsikko");
-            messageBoxEx.Text = Translator.Hae("Varausnakyma", "vaakatulostus");
+            MessageBoxEx messageBoxEx = ServiceFactory.CreateMessageBox();
+            messageBoxEx.Caption = Translator.Translate("Varausnakyma", "vaakatulostus_otsikko");
+            messageBoxEx.Text = Translator.Translate("Varausnakyma", "vaakatulostus");
             messageBoxEx.Show();
             return;
         }
@@ -424,7 +424,7 @@ public partial class ReservationView : UserControl
     // pikavaraus
     private void PikaVarausValikkoOpening(object sender, System.ComponentModel.CancelEventArgs e)
     {
-        pikaVaraus.ToolTipText = Translator.Hae("Varausnakyma", "tooltip_haku_" + Settings.NameSearchMode);
+        pikaVaraus.ToolTipText = Translator.Translate("Varausnakyma", "tooltip_haku_" + Settings.NameSearchMode);
 
         if (Settings.Palvelut_pikavarauksessa)
         {
@@ -454,12 +454,12 @@ public partial class ReservationView : UserControl
 
         pikavarausPalvelut.Items.Clear();
 
-        List<Palvelu> palvelut = ServiceFactory.annaVarausnakymanPalvelut(false);
+        List<Palvelu> palvelut = ServiceFactory.GetServices(false);
         AppUtilities.SortPalveluList(palvelut);
 
         // The first entry stands for no service and is the default selection.
         Palvelu pt = new Palvelu();
-        pt.Nimi = Translator.Hae("Varausnakyma", "ei_palvelua");
+        pt.Nimi = Translator.Translate("Varausnakyma", "ei_palvelua");
         pikavarausPalvelut.Items.Add(pt);
 
         foreach (Palvelu p in palvelut)
@@ -623,11 +623,11 @@ public partial class ReservationView : UserControl
 
         if (vanhaPoissaolo == null)
         {
-            merkitsePoissaolevaksiToolStripMenuItem.Text = Translator.Hae("Varausnakyma", "merkitse_poissaolevaksi");
+            merkitsePoissaolevaksiToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "merkitse_poissaolevaksi");
         }
         else
         {
-            merkitsePoissaolevaksiToolStripMenuItem.Text = Translator.Hae("Varausnakyma", "poista_poissaolo");
+            merkitsePoissaolevaksiToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "poista_poissaolo");
         }
     }
 
@@ -823,10 +823,10 @@ public partial class ReservationView : UserControl
                 switch (tyyppi)
                 {
                     case 1:
-                        v.Teksti1 = Translator.Hae("Varausnakyma", "ruokatauko");
+                        v.Teksti1 = Translator.Translate("Varausnakyma", "ruokatauko");
                         break;
                     case 2:
-                        v.Teksti1 = Translator.Hae("Varausnakyma", "tauko");
+                        v.Teksti1 = Translator.Translate("Varausnakyma", "tauko");
                         break;
                     case 3:
                         v.Teksti1 = Settings.Editable1;

@@ -435,7 +435,7 @@ public partial class ReservationView : UserControl
                     // was left unchanged.
                     if (ananEiTallentua)
                     {
-                        Utils.MessageBoxExLib.MessageBoxEx msgbox7 = ServiceFactory.CreateInfoMessageBox();
+                        Utils.MessageBoxExLib.MessageBoxEx msgbox7 = ServiceFactory.CreateMessageBox();
                         msgbox7.Caption = Translator.Translate("Varausnakyma", "vanha_tyovuorolista_vehto_kopio_otsikko");
                         msgbox7.Text = Translator.Translate("Varausnakyma", "vanha_tyovuorolista_vehto_kopio");
                         msgbox7.Show();
@@ -749,7 +749,7 @@ public partial class ReservationView : UserControl
 
                     if (ananEiTallentua)
                     {
-                        Utils.MessageBoxExLib.MessageBoxEx msgbox7 = ServiceFactory.CreateInfoMessageBox();
+                        Utils.MessageBoxExLib.MessageBoxEx msgbox7 = ServiceFactory.CreateMessageBox();
                         msgbox7.Caption = Translator.Translate("Varausnakyma", "vanha_tyovuorolista_vehto_kopio_otsikko");
                         msgbox7.Text = Translator.Translate("Varausnakyma", "vanha_tyovuorolista_vehto_kopio");
                         msgbox7.Show();

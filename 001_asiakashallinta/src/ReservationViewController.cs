@@ -221,13 +221,13 @@ public class ReservationViewController
             
             string[] viikonpaivat = new string[] 
             {
-                Translator.GetMessage("Yleiset","maanantai"),
-                Translator.GetMessage("Yleiset","tiistai"),
-                Translator.GetMessage("Yleiset","keskiviikko"),
-                Translator.GetMessage("Yleiset","torstai"),
-                Translator.GetMessage("Yleiset","perjantai"),
-                Translator.GetMessage("Yleiset","lauantai"),
-                Translator.GetMessage("Yleiset","sunnuntai")
+                Translator.Translate("Yleiset","maanantai"),
+                Translator.Translate("Yleiset","tiistai"),
+                Translator.Translate("Yleiset","keskiviikko"),
+                Translator.Translate("Yleiset","torstai"),
+                Translator.Translate("Yleiset","perjantai"),
+                Translator.Translate("Yleiset","lauantai"),
+                Translator.Translate("Yleiset","sunnuntai")
             };
 
             // With no employee selected, id stays 0, so absences and reservations are matched only

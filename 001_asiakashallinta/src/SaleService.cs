@@ -149,7 +149,7 @@ public class SaleService
                 //poistetaan tuhoamismerkki asiakkaalta
                 asiakas.Poistettu = 0;
                 //päivitetään asiakas tietokantaan
-                CustomerRepository2 asiakasDAO = ServiceFactory.GetAsiakasDAO();
+                CustomerRepository2 asiakasDAO = ServiceFactory.GetCustomerRepository();
                 asiakasDAO.paivita(asiakas);
             }
         }

@@ -112,38 +112,38 @@ public class SalesForm : BrivavikForm
 	void paivitaTekstit()
 	{
 		// Formin otsikko:
-		Text = Translator.mt("Tuotteidenmyyntilomake", "form_otsikko");
+		Text = Translator.Translate("Tuotteidenmyyntilomake", "form_otsikko");
 		
 		// Muut labelit:
-		labelToimipiste.Text = Translator.mt("Tuotteidenmyyntilomake", "label_toimipiste");
-		labelTuote.Text = Translator.mt("Tuotteidenmyyntilomake", "label_tuote");
-		labelHinta.Text = Translator.mt("Tuotteidenmyyntilomake", "label_hinta");
-		labelMaara.Text = Translator.mt("Tuotteidenmyyntilomake", "label_maara");
-		labelSelite.Text = Translator.mt("Tuotteidenmyyntilomake", "label_selite");
-		labelYhteensa.Text = Translator.mt("Tuotteidenmyyntilomake", "label_yhteensa");
-		labelAsiakas.Text = Translator.mt("Tuotteidenmyyntilomake", "label_asiakas");
-		labelTyontekija.Text = Translator.mt("Tuotteidenmyyntilomake", "label_tyontekija");
+		labelToimipiste.Text = Translator.Translate("Tuotteidenmyyntilomake", "label_toimipiste");
+		labelTuote.Text = Translator.Translate("Tuotteidenmyyntilomake", "label_tuote");
+		labelHinta.Text = Translator.Translate("Tuotteidenmyyntilomake", "label_hinta");
+		labelMaara.Text = Translator.Translate("Tuotteidenmyyntilomake", "label_maara");
+		labelSelite.Text = Translator.Translate("Tuotteidenmyyntilomake", "label_selite");
+		labelYhteensa.Text = Translator.Translate("Tuotteidenmyyntilomake", "label_yhteensa");
+		labelAsiakas.Text = Translator.Translate("Tuotteidenmyyntilomake", "label_asiakas");
+		labelTyontekija.Text = Translator.Translate("Tuotteidenmyyntilomake", "label_tyontekija");
 		
 		// Napit:
-		buttonLisaa.Text = Translator.mt("Tuotteidenmyyntilomake", "button_lisaa");
-		buttonPoista.Text = Translator.mt("Tuotteidenmyyntilomake", "button_poista");
-		buttonMyy.Text = Translator.mt("Tuotteidenmyyntilomake", "button_myy");
-		buttonSulje.Text = Translator.mt("Tuotteidenmyyntilomake", "button_sulje");
-		buttonHaeAsiakas.Text = Translator.mt("Tuotteidenmyyntilomake", "button_hae_asiakas");
-		buttonPoistaAsiakas.Text = Translator.mt("Tuotteidenmyyntilomake", "button_poista_asiakas");
+		buttonLisaa.Text = Translator.Translate("Tuotteidenmyyntilomake", "button_lisaa");
+		buttonPoista.Text = Translator.Translate("Tuotteidenmyyntilomake", "button_poista");
+		buttonMyy.Text = Translator.Translate("Tuotteidenmyyntilomake", "button_myy");
+		buttonSulje.Text = Translator.Translate("Tuotteidenmyyntilomake", "button_sulje");
+		buttonHaeAsiakas.Text = Translator.Translate("Tuotteidenmyyntilomake", "button_hae_asiakas");
+		buttonPoistaAsiakas.Text = Translator.Translate("Tuotteidenmyyntilomake", "button_poista_asiakas");
 		
 		// Group boxit:
-		groupTyontekija.Text = Translator.mt("Tuotteidenmyyntilomake", "group_tyontekija");
-		groupAsiakas.Text = Translator.mt("Tuotteidenmyyntilomake", "group_asiakas");
-		groupLisaa.Text = Translator.mt("Tuotteidenmyyntilomake", "group_lisaa");
-		groupMyytavat.Text = Translator.mt("Tuotteidenmyyntilomake", "group_myytavat");
+		groupTyontekija.Text = Translator.Translate("Tuotteidenmyyntilomake", "group_tyontekija");
+		groupAsiakas.Text = Translator.Translate("Tuotteidenmyyntilomake", "group_asiakas");
+		groupLisaa.Text = Translator.Translate("Tuotteidenmyyntilomake", "group_lisaa");
+		groupMyytavat.Text = Translator.Translate("Tuotteidenmyyntilomake", "group_myytavat");
 		
 		// Tekstiboksit:
-		textAsiakas.Text = Translator.mt("Tuotteidenmyyntilomake", "ei_asiakasta");
+		textAsiakas.Text = Translator.Translate("Tuotteidenmyyntilomake", "ei_asiakasta");
 		
 		// Check boxit:
-		check_lasku.Text = Translator.mt("Tuotteidenmyyntilomake", "check_lasku");
-		check_lasku_heti.Text = Translator.mt("Tuotteidenmyyntilomake", "check_lasku_heti");
+		check_lasku.Text = Translator.Translate("Tuotteidenmyyntilomake", "check_lasku");
+		check_lasku_heti.Text = Translator.Translate("Tuotteidenmyyntilomake", "check_lasku_heti");
 	}
 
 	void alkuhommat()
@@ -227,7 +227,7 @@ public class SalesForm : BrivavikForm
 		}
 		);
 		// Index 0 is "no employee", so employee n sits at combo index n+1.
-		comboTyontekija.Items.Add(Translator.mt("Tuotteidenmyyntilomake", "ei_tyontekijaa"));
+		comboTyontekija.Items.Add(Translator.Translate("Tuotteidenmyyntilomake", "ei_tyontekijaa"));
 		foreach (Tyontekija tty in tyontekijat)
 		{
 			string tyo_nimi = tty.Etunimi + " " + tty.Sukunimi;
@@ -290,7 +290,7 @@ public class SalesForm : BrivavikForm
 				string tuote_lukuna = tuote.Nimi;
 				if(tuote.Aineellinen != 0)
 				{
-					tuote_lukuna += " (" + varasto.Varastossa + " " + Translator.mt("Tuotteidenmyyntilomake", "teksti_kappaleita") + ")";
+					tuote_lukuna += " (" + varasto.Varastossa + " " + Translator.Translate("Tuotteidenmyyntilomake", "teksti_kappaleita") + ")";
 				}
 				
 				comboTuote.Items.Add(tuote_lukuna);
@@ -381,7 +381,7 @@ public class SalesForm : BrivavikForm
 		
 		myynnit.Add(uusi_myynti);
 		
-		String li = tuote.Nimi + ",  " + maara + " " + Translator.mt("Tuotteidenmyyntilomake", "teksti_kappaleita") +
+		String li = tuote.Nimi + ",  " + maara + " " + Translator.Translate("Tuotteidenmyyntilomake", "teksti_kappaleita") +
 		",  " + yhthinta.ToString("f2") + " €";
 		
 		listMyytavat.Items.Add(li);
@@ -475,8 +475,8 @@ public class SalesForm : BrivavikForm
 				if(loginId != 0)
 				{
 					MessageBoxEx lbox = ServiceFactory.CreateMessageBox();
-					lbox.Caption = Translator.mt("Varastonhallinta", "varasto_virhe_otsikko");
-					lbox.Text = Translator.mt("Varastonhallinta", "varasto_virhe");
+					lbox.Caption = Translator.Translate("Varastonhallinta", "varasto_virhe_otsikko");
+					lbox.Text = Translator.Translate("Varastonhallinta", "varasto_virhe");
 					lbox.Show();
 					virheita = true;
 				}else if(LicenseForm.AllowInvoicing && check_lasku.Checked && myyja != null)
@@ -511,8 +511,8 @@ public class SalesForm : BrivavikForm
 		if(!virheita)
 		{  
 			MessageBoxEx lbox = ServiceFactory.CreateMessageBox();
-			lbox.Caption = Translator.mt("Tuotteidenmyyntilomake", "tuotteet_myyty_otsikko");
-			lbox.Text = Translator.mt("Tuotteidenmyyntilomake", "tuotteet_myyty");
+			lbox.Caption = Translator.Translate("Tuotteidenmyyntilomake", "tuotteet_myyty_otsikko");
+			lbox.Text = Translator.Translate("Tuotteidenmyyntilomake", "tuotteet_myyty");
 			lbox.Show();
 		}
 		
@@ -523,7 +523,7 @@ public class SalesForm : BrivavikForm
 		if(LicenseForm.AllowInvoicing && check_lasku_heti.Checked && maks_nimet.Count > 0)
 		{
 			InvoiceForm ln = new InvoiceForm();
-			ln.MdiParent = (Form)ServiceFactory.GetMainWindow();
+			ln.MdiParent = (Form)ServiceFactory.GetMainForm();
 			ln.SelectedCustomer = asiakas;
 			ln.SelectedTransactions = maks_nimet;
 			ln.SelectedWorker = thejussa_tyontekija;
@@ -570,7 +570,7 @@ public class SalesForm : BrivavikForm
 	void ButtonHaeAsiakasClick(object sender, EventArgs e)
 	{
 		CustomerForm ahaku = new CustomerForm();
-		ahaku.MdiParent = (Form)ServiceFactory.GetMainWindow();
+		ahaku.MdiParent = (Form)ServiceFactory.GetMainForm();
 		ahaku.Location = new Point(this.Location.X + this.Size.Width, this.Location.Y);
 		
 		if(valittu_asiakas == null)
@@ -582,7 +582,7 @@ public class SalesForm : BrivavikForm
 	void ButtonPoistaAsiakasClick(object sender, EventArgs e)
 	{
 		valittu_asiakas = null;
-		textAsiakas.Text = Translator.mt("Tuotteidenmyyntilomake", "ei_asiakasta");
+		textAsiakas.Text = Translator.Translate("Tuotteidenmyyntilomake", "ei_asiakasta");
 		buttonPoistaAsiakas.Enabled = false;
 		
 		// Unchecking fires Check_laskuCheckedChanged, which also disables the immediate-invoice

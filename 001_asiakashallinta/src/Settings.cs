@@ -16,6 +16,13 @@ public static class Settings
         if (LicenseForm.Brivavik2011 || LicenseForm.BusinessType == 4) asiakaslomake_uusi_nakyma = true;
     }
 
+    /// <summary>Security levels of SecurityLevel: 0 none, 1 restricted rights, 2 login required.</summary>
+    public static class LicenseSeats
+    {
+        public const int RAJOITETTU = 1;
+        public const int KORKEA = 2;
+    }
+
 	public static string GetConnectionString()
     {
         // Values are joined without escaping, so a server, database, user or password containing
@@ -802,7 +809,7 @@ public static class Settings
 
         // Runs after every field has been read, so it receives the language loaded from the file.
         // If the file has no "kieli" column, it receives the default.
-        Translator.ᙎᙂ( kieli );
+        Translator.CurrentLanguage = kieli;
 
         return true;
     }

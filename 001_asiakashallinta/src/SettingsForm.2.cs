@@ -285,7 +285,7 @@ public partial class SettingsForm : Form
 
         // varmistetaan
 
-        MessageBoxEx varmistusBoxi = ServiceFactory.CreateConfirmBox();
+        MessageBoxEx varmistusBoxi = ServiceFactory.CreateConfirmMessageBox();
         varmistusBoxi.Caption = Translator.Translate("Asetuksetlomake", "varmistus_otsikko");
         varmistusBoxi.Text = Translator.Translate("Asetuksetlomake", "varmistus");
         // A change of security level swaps in a different confirmation text, so the user is warned

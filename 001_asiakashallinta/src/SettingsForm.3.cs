@@ -467,7 +467,7 @@ public partial class SettingsForm : Form {
         Close();
     }
     /// <summary>
-    /// The combo lists only languages whose LanguageType is 0, so its index is counted over that
+    /// The combo lists only languages whose Type is 0, so its index is counted over that
     /// filtered sequence and not over Translator.Languages as a whole. The combo items must
     /// therefore be in the same order as those languages. For example, index 2 selects the third
     /// type-0 language, however many other languages come before it. If no language matches, the
@@ -476,9 +476,9 @@ public partial class SettingsForm : Form {
     private void ComboBox_kieliSelectedIndexChanged(object sender, EventArgs e) {
         int temp = 0;
         foreach (Translator kaleriks in Translator.Languages) {
-            if (kaleriks.LanguageType == 0) {
+            if (kaleriks.Type == 0) {
                 if (temp == comboBox_kieli.SelectedIndex) {
-                    Translator.SetLanguage(kaleriks.LanguageId);
+                    Translator.CurrentLanguage = kaleriks.Id;
                     paivitaTekstit();
                     break;
                 }
@@ -492,7 +492,7 @@ public partial class SettingsForm : Form {
     /// form opened. The main window's shift definitions are then refreshed.
     /// </summary>
     private void AsetuksetlomakeFormClosed(object sender, FormClosedEventArgs e) {
-        Translator.SetLanguage(alkuperainen_kieli);
+        Translator.CurrentLanguage = alkuperainen_kieli;
         paa_ikkuna.paivitaTyovuoromaaritteet();
     }
     /// <summary>

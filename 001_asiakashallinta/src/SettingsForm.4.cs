@@ -418,7 +418,7 @@ public partial class SettingsForm : Form
 		// The flush worker is paused for the whole dialog and image work, and re-enabled below
 		// whether or not a file was chosen. When DatabaseThreadDelay is positive, this polls every
 		// 100 ms until State is no longer 0.
-		BufferFlushWorker puskuri = ServiceFactory.ci().FlushWorker; 
+		BufferFlushWorker puskuri = MainForm.Instance.Worker; 
 		if (puskuri != null) {
 			puskuri.FlushEnabled = false;
 			if (Settings.DatabaseThreadDelay > 0) {

@@ -64,9 +64,9 @@ public class StartupWizard : System.Windows.Forms.Form
     /// </summary>
     private void paivitaTekstit()
     {
-        Text = Translator.GetText("Aloituswizard", "form_otsikko");
-        button_seuraava.Text = Translator.GetText("Aloituswizard", "button_seuraava");
-        button_edellinen.Text = Translator.GetText("Aloituswizard", "button_edellinen");
+        Text = Translator.Translate("Aloituswizard", "form_otsikko");
+        button_seuraava.Text = Translator.Translate("Aloituswizard", "button_seuraava");
+        button_edellinen.Text = Translator.Translate("Aloituswizard", "button_edellinen");
     }
 
     private void naytaKohta()
@@ -80,8 +80,8 @@ public class StartupWizard : System.Windows.Forms.Form
                 // textBox1 is shared by every step, so masking is reset on each page. textBox2 is
                 // always masked by the designer.
                 textBox1.UseSystemPasswordChar = false;
-                label_kuvaus.Text = Translator.GetText("Aloituswizard", "kieli_kuvaus");
-                label_otsikko.Text = Translator.GetText("Aloituswizard", "kieli_otsikko");
+                label_kuvaus.Text = Translator.Translate("Aloituswizard", "kieli_kuvaus");
+                label_otsikko.Text = Translator.Translate("Aloituswizard", "kieli_otsikko");
                 comboBox1.Items.Clear();
                 int i = 0;
                 // The index counts only Language-type entries, so combo index n is the n-th such
@@ -106,8 +106,8 @@ public class StartupWizard : System.Windows.Forms.Form
                 textBox1.Visible = true;
                 textBox2.Visible = false;
                 textBox1.UseSystemPasswordChar = false;
-                label_kuvaus.Text = Translator.GetText("Aloituswizard", "lisenssi_kuvaus");
-                label_otsikko.Text = Translator.GetText("Aloituswizard", "lisenssi_otsikko");
+                label_kuvaus.Text = Translator.Translate("Aloituswizard", "lisenssi_kuvaus");
+                label_otsikko.Text = Translator.Translate("Aloituswizard", "lisenssi_otsikko");
                 textBox1.Text = temp_lisenssi;
                 break;
             case 2:
@@ -115,8 +115,8 @@ public class StartupWizard : System.Windows.Forms.Form
                 textBox1.Visible = true;
                 textBox2.Visible = false;
                 textBox1.UseSystemPasswordChar = false;
-                label_kuvaus.Text = Translator.GetText("Aloituswizard", "ynimi_kuvaus");
-                label_otsikko.Text = Translator.GetText("Aloituswizard", "ynimi_otsikko");
+                label_kuvaus.Text = Translator.Translate("Aloituswizard", "ynimi_kuvaus");
+                label_otsikko.Text = Translator.Translate("Aloituswizard", "ynimi_otsikko");
                 textBox1.Text = temp_ynimi;
                 break;
             case 3:
@@ -124,8 +124,8 @@ public class StartupWizard : System.Windows.Forms.Form
                 textBox1.Visible = true;
                 textBox2.Visible = false;
                 textBox1.UseSystemPasswordChar = false;
-                label_kuvaus.Text = Translator.GetText("Aloituswizard", "ytunnus_kuvaus");
-                label_otsikko.Text = Translator.GetText("Aloituswizard", "ytunnus_otsikko");
+                label_kuvaus.Text = Translator.Translate("Aloituswizard", "ytunnus_kuvaus");
+                label_otsikko.Text = Translator.Translate("Aloituswizard", "ytunnus_otsikko");
                 textBox1.Text = temp_ytunnus;
                 break;
             case 4:
@@ -133,8 +133,8 @@ public class StartupWizard : System.Windows.Forms.Form
                 textBox1.Visible = true;
                 textBox2.Visible = false;
                 textBox1.UseSystemPasswordChar = false;
-                label_kuvaus.Text = Translator.GetText("Aloituswizard", "yemail_kuvaus");
-                label_otsikko.Text = Translator.GetText("Aloituswizard", "yemail_otsikko");
+                label_kuvaus.Text = Translator.Translate("Aloituswizard", "yemail_kuvaus");
+                label_otsikko.Text = Translator.Translate("Aloituswizard", "yemail_otsikko");
                 textBox1.Text = temp_yemail;
                 break;
             case 5:
@@ -142,8 +142,8 @@ public class StartupWizard : System.Windows.Forms.Form
                 textBox1.Visible = true;
                 textBox2.Visible = false;
                 textBox1.UseSystemPasswordChar = false;
-                label_kuvaus.Text = Translator.GetText("Aloituswizard", "tilinro_kuvaus");
-                label_otsikko.Text = Translator.GetText("Aloituswizard", "tilinro_otsikko");
+                label_kuvaus.Text = Translator.Translate("Aloituswizard", "tilinro_kuvaus");
+                label_otsikko.Text = Translator.Translate("Aloituswizard", "tilinro_otsikko");
                 textBox1.Text = temp_tilinro;
                 break;
             case 6:
@@ -151,8 +151,8 @@ public class StartupWizard : System.Windows.Forms.Form
                 textBox1.Visible = true;
                 textBox2.Visible = false;
                 textBox1.UseSystemPasswordChar = false;
-                label_kuvaus.Text = Translator.GetText("Aloituswizard", "db_osoite_kuvaus");
-                label_otsikko.Text = Translator.GetText("Aloituswizard", "db_osoite_otsikko");
+                label_kuvaus.Text = Translator.Translate("Aloituswizard", "db_osoite_kuvaus");
+                label_otsikko.Text = Translator.Translate("Aloituswizard", "db_osoite_otsikko");
                 textBox1.Text = temp_db_osoite;
                 break;
             case 7:
@@ -160,8 +160,8 @@ public class StartupWizard : System.Windows.Forms.Form
                 textBox1.Visible = true;
                 textBox2.Visible = false;
                 textBox1.UseSystemPasswordChar = false;
-                label_kuvaus.Text = Translator.GetText("Aloituswizard", "db_db_kuvaus");
-                label_otsikko.Text = Translator.GetText("Aloituswizard", "db_db_otsikko");
+                label_kuvaus.Text = Translator.Translate("Aloituswizard", "db_db_kuvaus");
+                label_otsikko.Text = Translator.Translate("Aloituswizard", "db_db_otsikko");
                 textBox1.Text = temp_db_db;
                 break;
             case 8:
@@ -169,8 +169,8 @@ public class StartupWizard : System.Windows.Forms.Form
                 textBox1.Visible = true;
                 textBox2.Visible = false;
                 textBox1.UseSystemPasswordChar = false;
-                label_kuvaus.Text = Translator.GetText("Aloituswizard", "db_kayttaja_kuvaus");
-                label_otsikko.Text = Translator.GetText("Aloituswizard", "db_kayttaja_otsikko");
+                label_kuvaus.Text = Translator.Translate("Aloituswizard", "db_kayttaja_kuvaus");
+                label_otsikko.Text = Translator.Translate("Aloituswizard", "db_kayttaja_otsikko");
                 textBox1.Text = temp_db_user;
                 break;
             case 9:
@@ -178,8 +178,8 @@ public class StartupWizard : System.Windows.Forms.Form
                 textBox1.Visible = true;
                 textBox2.Visible = true;
                 textBox1.UseSystemPasswordChar = true;
-                label_kuvaus.Text = Translator.GetText("Aloituswizard", "db_salasana_kuvaus");
-                label_otsikko.Text = Translator.GetText("Aloituswizard", "db_salasana_otsikko");
+                label_kuvaus.Text = Translator.Translate("Aloituswizard", "db_salasana_kuvaus");
+                label_otsikko.Text = Translator.Translate("Aloituswizard", "db_salasana_otsikko");
                 textBox1.Text = temp_db_pass;
                 // Both boxes are filled with the stored password so an unchanged password passes
                 // the match check.
@@ -190,8 +190,8 @@ public class StartupWizard : System.Windows.Forms.Form
                 textBox1.Visible = true;
                 textBox2.Visible = false;
                 textBox1.UseSystemPasswordChar = false;
-                label_kuvaus.Text = Translator.GetText("Aloituswizard", "paakayttaja_kuvaus");
-                label_otsikko.Text = Translator.GetText("Aloituswizard", "paakayttaja_otsikko");
+                label_kuvaus.Text = Translator.Translate("Aloituswizard", "paakayttaja_kuvaus");
+                label_otsikko.Text = Translator.Translate("Aloituswizard", "paakayttaja_otsikko");
                 textBox1.Text = temp_paakayttaja;
                 break;
             case 11:
@@ -199,35 +199,35 @@ public class StartupWizard : System.Windows.Forms.Form
                 textBox1.Visible = true;
                 textBox2.Visible = true;
                 textBox1.UseSystemPasswordChar = true;
-                label_kuvaus.Text = Translator.GetText("Aloituswizard", "paasalasana_kuvaus");
-                label_otsikko.Text = Translator.GetText("Aloituswizard", "paasalasana_otsikko");
+                label_kuvaus.Text = Translator.Translate("Aloituswizard", "paasalasana_kuvaus");
+                label_otsikko.Text = Translator.Translate("Aloituswizard", "paasalasana_otsikko");
                 textBox1.Text = temp_paasalasana;
                 textBox2.Text = temp_paasalasana;
                 break;
             case 12:
-                button_seuraava.Text = Translator.GetText("Aloituswizard", "button_seuraava");
+                button_seuraava.Text = Translator.Translate("Aloituswizard", "button_seuraava");
                 comboBox1.Visible = true;
                 textBox1.Visible = false;
                 textBox2.Visible = false;
                 textBox1.UseSystemPasswordChar = false;
-                label_kuvaus.Text = Translator.GetText("Aloituswizard", "suojaustaso_kuvaus");
-                label_otsikko.Text = Translator.GetText("Aloituswizard", "suojaustaso_otsikko");
+                label_kuvaus.Text = Translator.Translate("Aloituswizard", "suojaustaso_kuvaus");
+                label_otsikko.Text = Translator.Translate("Aloituswizard", "suojaustaso_otsikko");
                 comboBox1.Items.Clear();
                 for (int i1 = 0; i1 < 3; ++i1)
                 {
-                    comboBox1.Items.Add(Translator.GetText("Aloituswizard", "suojaustaso") + i1);
+                    comboBox1.Items.Add(Translator.Translate("Aloituswizard", "suojaustaso") + i1);
                 }
                 // The stored level is used directly as the index, so it must be 0, 1 or 2. Any
                 // other value makes SelectedIndex throw.
                 comboBox1.SelectedIndex = temp_suojaustaso;
                 break;
             case 13:
-                button_seuraava.Text = Translator.GetText("Aloituswizard", "button_valmis");
+                button_seuraava.Text = Translator.Translate("Aloituswizard", "button_valmis");
                 comboBox1.Visible = false;
                 textBox1.Visible = false;
                 textBox2.Visible = false;
                 textBox1.UseSystemPasswordChar = false;
-                label_kuvaus.Text = Translator.GetText("Aloituswizard", "valmis_kuvaus");
+                label_kuvaus.Text = Translator.Translate("Aloituswizard", "valmis_kuvaus");
                 // The finish page shows only the description. All inputs are hidden and the title
                 // is cleared.
                 label_otsikko.Text = "";
@@ -255,8 +255,8 @@ public class StartupWizard : System.Windows.Forms.Form
                     break;
                 }
                 Utils.MessageBoxExLib.MessageBoxEx vaara = ServiceFactory.CreateMessageBox();
-                vaara.Caption = Translator.GetText("Aloituswizard", "vaara_lisenssi_otsikko");
-                vaara.Text = Translator.GetText("Aloituswizard", "vaara_lisenssi");
+                vaara.Caption = Translator.Translate("Aloituswizard", "vaara_lisenssi_otsikko");
+                vaara.Text = Translator.Translate("Aloituswizard", "vaara_lisenssi");
                 vaara.Show();
                 return false;
             case 2:
@@ -279,8 +279,8 @@ public class StartupWizard : System.Windows.Forms.Form
                 if (textBox1.Text.Trim() != textBox2.Text.Trim())
                 {
                     Utils.MessageBoxExLib.MessageBoxEx salasanat = ServiceFactory.CreateMessageBox();
-                    salasanat.Caption = Translator.GetText("Aloituswizard", "salasanat_ei_tasmaa_otsikko");
-                    salasanat.Text = Translator.GetText("Aloituswizard", "salasanat_ei_tasmaa");
+                    salasanat.Caption = Translator.Translate("Aloituswizard", "salasanat_ei_tasmaa_otsikko");
+                    salasanat.Text = Translator.Translate("Aloituswizard", "salasanat_ei_tasmaa");
                     salasanat.Show();
                     return false;
                 }
@@ -291,8 +291,8 @@ public class StartupWizard : System.Windows.Forms.Form
                 if (textBox1.Text.Trim() != textBox2.Text.Trim())
                 {
                     Utils.MessageBoxExLib.MessageBoxEx salasanat = ServiceFactory.CreateMessageBox();
-                    salasanat.Caption = Translator.GetText("Aloituswizard", "salasanat_ei_tasmaa_otsikko");
-                    salasanat.Text = Translator.GetText("Aloituswizard", "salasanat_ei_tasmaa");
+                    salasanat.Caption = Translator.Translate("Aloituswizard", "salasanat_ei_tasmaa_otsikko");
+                    salasanat.Text = Translator.Translate("Aloituswizard", "salasanat_ei_tasmaa");
                     salasanat.Show();
                     return false;
                 }
@@ -429,7 +429,7 @@ public class StartupWizard : System.Windows.Forms.Form
             {
                 // Only the pages for steps 12 and 13 set this button's text, so it must be reset
                 // here when jumping back to step 1.
-                button_seuraava.Text = Translator.GetText("Aloituswizard", "button_seuraava");
+                button_seuraava.Text = Translator.Translate("Aloituswizard", "button_seuraava");
                 kohta = 1;
             }
             else if (kohta == 10 && !onlineSallittu())
@@ -487,8 +487,8 @@ public class StartupWizard : System.Windows.Forms.Form
                         // The language is switched at once so every later page is translated. It
                         // is saved to Settings.Language only on finish.
                         Translator.CurrentLanguage = ki.Id;
-                        label_kuvaus.Text = Translator.GetText("Aloituswizard", "kieli_kuvaus");
-                        label_otsikko.Text = Translator.GetText("Aloituswizard", "kieli_otsikko");
+                        label_kuvaus.Text = Translator.Translate("Aloituswizard", "kieli_kuvaus");
+                        label_otsikko.Text = Translator.Translate("Aloituswizard", "kieli_otsikko");
                         paivitaTekstit();
                         break;
                     }

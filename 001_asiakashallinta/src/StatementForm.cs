@@ -85,9 +85,9 @@ public class StatementForm : BrivavikForm
 		// A load error is logged and shown, and the constructor carries on with empty lists.
 		try
 		{
-			EvaluationDao arvioDao = ServiceFactory.GetArvioDao();
-			IKayntiDAO kayntiDao = ServiceFactory.GetKayntiDao();
-			EmployeeRepository tyontekijaDao = ServiceFactory.GetTyontekijaDao();
+			EvaluationDao arvioDao = ServiceFactory.CreateEvaluationDao();
+			IKayntiDAO kayntiDao = ServiceFactory.annaKayntiDAO();
+			EmployeeRepository tyontekijaDao = ServiceFactory.GetEmployeeRepository();
 			
 			List<Arvio> arviotKannassa = arvioDao.annaKaikki();
 			List<Kaynti> kayntitKannassa = kayntiDao.annaKaikki();
@@ -141,13 +141,13 @@ public class StatementForm : BrivavikForm
 				viimeisinArvio = arvio;
 		}
         newline = newline + "Arvio" + ", " + viimeisinArvio.Paivamaara.ToString("dd.MM.yyyy") + ", " + ServiceFactory.annaTyontekijaStr(viimeisinArvio.Tyontekija_id) + "\n\n";
-        newline = newline + Translator.haeKieliTekstia("Arviolomake", "label_teksti1") + ":\n";
+        newline = newline + Translator.Translate("Arviolomake", "label_teksti1") + ":\n";
         newline = newline + viimeisinArvio.Teksti1 + "\n\n";
-        newline = newline + Translator.haeKieliTekstia("Arviolomake", "label_teksti2") + ":\n";
+        newline = newline + Translator.Translate("Arviolomake", "label_teksti2") + ":\n";
         newline = newline + viimeisinArvio.Teksti2 + "\n\n";
-        newline = newline + Translator.haeKieliTekstia("Arviolomake", "label_teksti3") + ":\n";
+        newline = newline + Translator.Translate("Arviolomake", "label_teksti3") + ":\n";
         newline = newline + viimeisinArvio.Teksti3 + "\n\n";
-        newline = newline + Translator.haeKieliTekstia("Arviolomake", "label_teksti4") + ":\n";
+        newline = newline + Translator.Translate("Arviolomake", "label_teksti4") + ":\n";
         newline = newline + viimeisinArvio.Teksti4 + "\n\n\n";
 		//käynnit
 		//käyntien siistimiseen tarvittava päivä
@@ -169,12 +169,12 @@ public class StatementForm : BrivavikForm
 			// Empty visit texts get no heading.
 			if (kaynti.Teksti1.Length > 0)
 			{
-				newline = newline + Translator.haeKieliTekstia("Kayntilomake", "label_teksti1") + ":\n";
+				newline = newline + Translator.Translate("Kayntilomake", "label_teksti1") + ":\n";
 				newline = newline + kaynti.Teksti1 + "\n\n";
 			}
 			if (kaynti.Teksti2.Length > 0)
 			{
-				newline = newline + Translator.haeKieliTekstia("Kayntilomake", "label_teksti2") + ":\n";
+				newline = newline + Translator.Translate("Kayntilomake", "label_teksti2") + ":\n";
 				newline = newline + kaynti.Teksti2 + "\n\n";
 			}	
 			newline = newline + "\n";
@@ -219,7 +219,7 @@ public class StatementForm : BrivavikForm
 		//tyontekijat
 		try
 		{
-			EmployeeRepository dao = ServiceFactory.GetTyontekijaDao();
+			EmployeeRepository dao = ServiceFactory.GetEmployeeRepository();
 			tekijat = dao.annaKaikki();
 			tekijat.Sort((t1, t2) => t1.Sukunimi.CompareTo(t2.Sukunimi));
 			// Keeps only undeleted employees and adds each to the combo in the same pass. This
@@ -262,17 +262,17 @@ public class StatementForm : BrivavikForm
 	
 	private void paivitaTekstit()
 	{
-		this.Text = Translator.haeKieliTekstia("Lausuntolomake", "form_otsikko");
-		label_lausunto.Text = Translator.haeKieliTekstia("Lausuntolomake", "label_lausunto");
-		label_paivamaara.Text = Translator.haeKieliTekstia("Lausuntolomake", "label_paivamaara");
-		label_tyontekija.Text = Translator.haeKieliTekstia("Lausuntolomake", "label_tyontekija");
-		button_sulje.Text = Translator.haeKieliTekstia("Lausuntolomake", "button_sulje");
-		button_tallenna.Text = Translator.haeKieliTekstia("Lausuntolomake", "button_tallenna");
-		button_poista.Text = Translator.haeKieliTekstia("Lausuntolomake", "button_poista");
-		button_tulosta.Text = Translator.haeKieliTekstia("Lausuntolomake", "button_tulosta");
-		menu_kopioi.Text = Translator.haeKieliTekstia("Lausuntolomake", "menu_kopioi");
-		menu_leikkaa.Text = Translator.haeKieliTekstia("Lausuntolomake", "menu_leikkaa");
-		menu_liita.Text = Translator.haeKieliTekstia("Lausuntolomake", "menu_liita");
+		this.Text = Translator.Translate("Lausuntolomake", "form_otsikko");
+		label_lausunto.Text = Translator.Translate("Lausuntolomake", "label_lausunto");
+		label_paivamaara.Text = Translator.Translate("Lausuntolomake", "label_paivamaara");
+		label_tyontekija.Text = Translator.Translate("Lausuntolomake", "label_tyontekija");
+		button_sulje.Text = Translator.Translate("Lausuntolomake", "button_sulje");
+		button_tallenna.Text = Translator.Translate("Lausuntolomake", "button_tallenna");
+		button_poista.Text = Translator.Translate("Lausuntolomake", "button_poista");
+		button_tulosta.Text = Translator.Translate("Lausuntolomake", "button_tulosta");
+		menu_kopioi.Text = Translator.Translate("Lausuntolomake", "menu_kopioi");
+		menu_leikkaa.Text = Translator.Translate("Lausuntolomake", "menu_leikkaa");
+		menu_liita.Text = Translator.Translate("Lausuntolomake", "menu_liita");
 	}
 	
 	void paivitaFonttiLabel()
@@ -329,9 +329,9 @@ public class StatementForm : BrivavikForm
 	{
 		if (lausunto == null)
 			return;
-		MessageBoxEx mboxex = ServiceFactory.CreateQuestionMessageBox();
-		mboxex.Caption = Translator.haeKieliTekstia("Laskulomake", "poisto_otsikko");
-		mboxex.Text = Translator.haeKieliTekstia("Laskulomake", "poisto");
+		MessageBoxEx mboxex = ServiceFactory.CreateConfirmMessageBox();
+		mboxex.Caption = Translator.Translate("Laskulomake", "poisto_otsikko");
+		mboxex.Text = Translator.Translate("Laskulomake", "poisto");
 		// Any answer other than "ei" goes on to delete.
 		if (mboxex.Show() == "ei")
 			return;
@@ -362,9 +362,9 @@ public class StatementForm : BrivavikForm
 		// ones are saved.
 		if (lausunto != null && LicenseForm.Option5Enabled)
 		{
-			MessageBoxEx mboxex = ServiceFactory.CreateInfoMessageBox();
-			mboxex.Caption = Translator.haeKieliTekstia("Asiakaslomake", "esta_muokkaus_otsikko");
-			mboxex.Text = Translator.haeKieliTekstia("Asiakaslomake", "esta_muokkaus");
+			MessageBoxEx mboxex = ServiceFactory.CreateMessageBox();
+			mboxex.Caption = Translator.Translate("Asiakaslomake", "esta_muokkaus_otsikko");
+			mboxex.Text = Translator.Translate("Asiakaslomake", "esta_muokkaus");
 			mboxex.Show();
 			
 			return;
@@ -425,7 +425,7 @@ public class StatementForm : BrivavikForm
 		
 		PrintDocument pd = new PrintDocument();
 		pd.PrintPage += new PrintPageEventHandler(tulostaLausunto);
-		pd.DocumentName = Translator.haeKieliTekstia("Lausuntolomake", "dokumentti_lausunto");
+		pd.DocumentName = Translator.Translate("Lausuntolomake", "dokumentti_lausunto");
 		
 		PrintDialog pdialog = new PrintDialog();
 		pdialog.Document = pd;
@@ -470,21 +470,21 @@ public class StatementForm : BrivavikForm
 			}
 			
 			//paikka
-			g.DrawString( Translator.haeKieliTekstia("Lausuntolomake", "tulostus_paikka"), headerFont, Brushes.Black, 100, e.PageBounds.Height - 125);
+			g.DrawString( Translator.Translate("Lausuntolomake", "tulostus_paikka"), headerFont, Brushes.Black, 100, e.PageBounds.Height - 125);
 			// Signature fields sit at fixed offsets from the page bottom. Labels are at -125 and
 			// -85, lines at -100 and -60. The columns are 100 to mid-10 and mid+10 to width-100.
 			// For example, with width 850 the left line runs 100–415 and the right one 435–750.
 			g.DrawLine(pen1, 100, e.PageBounds.Height - 100, e.PageBounds.Width / 2 - 10, e.PageBounds.Height - 100);
 			//hoitaja
-			g.DrawString(Translator.haeKieliTekstia("Lausuntolomake", "tulostus_hoitaja"), headerFont, Brushes.Black, e.PageBounds.Width / 2 + 10, e.PageBounds.Height - 125);
+			g.DrawString(Translator.Translate("Lausuntolomake", "tulostus_hoitaja"), headerFont, Brushes.Black, e.PageBounds.Width / 2 + 10, e.PageBounds.Height - 125);
 			g.DrawLine(pen1, e.PageBounds.Width / 2 + 10, e.PageBounds.Height - 100, e.PageBounds.Width - 100, e.PageBounds.Height - 100);
 			
 			//paivamaara
-			g.DrawString( Translator.haeKieliTekstia("Lausuntolomake", "tulostus_paiva"), headerFont, Brushes.Black, 100, e.PageBounds.Height - 85);
+			g.DrawString( Translator.Translate("Lausuntolomake", "tulostus_paiva"), headerFont, Brushes.Black, 100, e.PageBounds.Height - 85);
 			g.DrawLine(pen1, 100, e.PageBounds.Height - 60, e.PageBounds.Width / 2 - 10, e.PageBounds.Height - 60);
 			
 			//allekirjoitus
-			g.DrawString(Translator.haeKieliTekstia("Lausuntolomake", "tulostus_allekirjoitus"), headerFont, Brushes.Black, e.PageBounds.Width / 2 + 10, e.PageBounds.Height - 85);
+			g.DrawString(Translator.Translate("Lausuntolomake", "tulostus_allekirjoitus"), headerFont, Brushes.Black, e.PageBounds.Width / 2 + 10, e.PageBounds.Height - 85);
 			g.DrawLine(pen1, e.PageBounds.Width / 2 + 10, e.PageBounds.Height - 60, e.PageBounds.Width - 100, e.PageBounds.Height - 60);
 		}	
 

@@ -52,7 +52,7 @@ public class StatementService : ILausuntoDAO
 
         try
         {
-            session = ServiceFactory.session;
+            session = ServiceFactory.Session;
             // Yhdistä tietokantaan uudelleen 2 kertaa
             for (int i = 0; i < 2; i++)
             {
@@ -64,7 +64,7 @@ public class StatementService : ILausuntoDAO
                 catch (Exception connEx)
                 {
                     log.Error(connEx.Message);
-                    MainForm.jarjestelma.yhdistetaanUudelleen();
+                    MainForm.Instance.yhdistetaanUudelleen();
                 }
             }
 
@@ -78,7 +78,7 @@ public class StatementService : ILausuntoDAO
         catch (Exception ex)
         {
             // The session is closed before Rollback and the error is rethrown.
-            ServiceFactory.sulje();
+            ServiceFactory.ResetSession();
             if (transaction != null)
             {
                 transaction.Rollback();
@@ -87,7 +87,7 @@ public class StatementService : ILausuntoDAO
         }
         finally
         {
-            ServiceFactory.sammutaSQLite();
+            ServiceFactory.CloseSession();
         }
 
         foreach (Lausunto lausunto in results)

@@ -50,7 +50,7 @@ public class StatisticsPresenter
             String[] v_nimi = { "" };
             CustomerRepository2 asV = ServiceFactory.GetCustomerRepository();
             asiakkaat = asV.GetAll();
-            IKayntiDAO kV = ServiceFactory.GetKayntiDAO();
+            IKayntiDAO kV = ServiceFactory.annaKayntiDAO();
             // Visits and bookings are limited by date in the query. Stock transactions and
             // invoices are fetched in full and trimmed by date in the loops below.
             kaynnit = kV.haeSanalla(v_nimi, alku, loppu, null);

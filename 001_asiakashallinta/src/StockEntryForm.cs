@@ -49,7 +49,7 @@ public class StockEntryForm : BrivavikForm {
 		
 		alkuhommat();
 		
-		if (Settings.SecurityLevel > 0 && !ServiceFactory.IsTrial) {
+		if (Settings.SecurityLevel > 0 && !LicenseForm.IsDemo) {
 			buttonTallenna.Enabled = false;
 		}
 	}

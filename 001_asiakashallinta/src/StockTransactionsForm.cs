@@ -38,29 +38,29 @@ public class StockTransactionsForm : BrivavikForm {
     }
 
     private void paivitaTekstit() {
-        Text = Translator.kaanna("VTapahtumalomake", "form_otsikko");
-        buttonSulje.Text = Translator.kaanna("VTapahtumalomake", "button_sulje");
-        labelHae.Text = Translator.kaanna("VTapahtumalomake", "label_aikavali");
-        buttonHae.Text = Translator.kaanna("VTapahtumalomake", "button_hae");
-        button_vastak.Text = Translator.kaanna("VTapahtumalomake", "button_vastak");
+        Text = Translator.Translate("VTapahtumalomake", "form_otsikko");
+        buttonSulje.Text = Translator.Translate("VTapahtumalomake", "button_sulje");
+        labelHae.Text = Translator.Translate("VTapahtumalomake", "label_aikavali");
+        buttonHae.Text = Translator.Translate("VTapahtumalomake", "button_hae");
+        button_vastak.Text = Translator.Translate("VTapahtumalomake", "button_vastak");
         dataGridView1.Columns[0].Visible = false;
-        dataGridView1.Columns[1].Name = Translator.kaanna("VTapahtumalomake", "taulu_paivamaara");
-        dataGridView1.Columns[2].Name = Translator.kaanna("VTapahtumalomake", "taulu_toimipiste");
-        dataGridView1.Columns[3].Name = Translator.kaanna("VTapahtumalomake", "taulu_tuote");
-        dataGridView1.Columns[4].Name = Translator.kaanna("VTapahtumalomake", "taulu_muutos");
-        dataGridView1.Columns[5].Name = Translator.kaanna("VTapahtumalomake", "taulu_nykytilanne");
-        dataGridView1.Columns[6].Name = Translator.kaanna("VTapahtumalomake", "taulu_kokonaishinta");
-        dataGridView1.Columns[7].Name = Translator.kaanna("VTapahtumalomake", "taulu_kappalehinta");
-        dataGridView1.Columns[8].Name = Translator.kaanna("VTapahtumalomake", "taulu_asiakas");
-        dataGridView1.Columns[9].Name = Translator.kaanna("VTapahtumalomake", "taulu_selite");
+        dataGridView1.Columns[1].Name = Translator.Translate("VTapahtumalomake", "taulu_paivamaara");
+        dataGridView1.Columns[2].Name = Translator.Translate("VTapahtumalomake", "taulu_toimipiste");
+        dataGridView1.Columns[3].Name = Translator.Translate("VTapahtumalomake", "taulu_tuote");
+        dataGridView1.Columns[4].Name = Translator.Translate("VTapahtumalomake", "taulu_muutos");
+        dataGridView1.Columns[5].Name = Translator.Translate("VTapahtumalomake", "taulu_nykytilanne");
+        dataGridView1.Columns[6].Name = Translator.Translate("VTapahtumalomake", "taulu_kokonaishinta");
+        dataGridView1.Columns[7].Name = Translator.Translate("VTapahtumalomake", "taulu_kappalehinta");
+        dataGridView1.Columns[8].Name = Translator.Translate("VTapahtumalomake", "taulu_asiakas");
+        dataGridView1.Columns[9].Name = Translator.Translate("VTapahtumalomake", "taulu_selite");
     }
 
     private void haeTietokannasta() {
         try {
-            IVarastotapahtumaDAO vtdao = ServiceFactory.VtapahtumaDao();
-            IVarastoDAO vdao = ServiceFactory.VarastoDao();
-            IToimipisteDAO tpdao = ServiceFactory.ToimipisteDao();
-            ITuoteDAO tdao = ServiceFactory.TuoteDao();
+            IVarastotapahtumaDAO vtdao = ServiceFactory.GetVarastotapahtumaDAO();
+            IVarastoDAO vdao = ServiceFactory.GetVarastoDAO();
+            IToimipisteDAO tpdao = ServiceFactory.GetToimipisteDAO();
+            ITuoteDAO tdao = ServiceFactory.GetTuoteDAO();
             vtapahtuma_lista = vtdao.annaKaikki();
             varasto_lista = vdao.annaKaikki();
             tp_lista = tpdao.annaKaikki();
@@ -195,7 +195,7 @@ public class StockTransactionsForm : BrivavikForm {
                 return false;
             }
             // toimipiste-olio
-            toimipiste = ServiceFactory.HaeToimipiste(vt.Toimipiste_id);
+            toimipiste = ServiceFactory.annaToimipiste(vt.Toimipiste_id);
             if (toimipiste == null) {
                 return false;
             }
@@ -229,7 +229,7 @@ public class StockTransactionsForm : BrivavikForm {
             }
             // haetaan työntekijä, jos Varastotapahtuma osoittaa yhteenkään
             if ((vt.Tyontekija_id != 0) && (vt.Tyontekija_id != -1)) {
-                tyontekija = ServiceFactory.haeTyontekija(vt.Tyontekija_id);
+                tyontekija = ServiceFactory.annaTyontekija(vt.Tyontekija_id);
                 // A returned employee whose own id is 0 or -1 is treated as no employee.
                 if ((tyontekija.Tyontekija_id == 0) || (tyontekija.Tyontekija_id == -1)) {
                     tyontekija = null;
@@ -237,7 +237,7 @@ public class StockTransactionsForm : BrivavikForm {
             }
 
             // tehdään vastakirjaus, selite rivin muutoksesta
-            if (SaleService.RegisterSale(tuote, toimipiste, asiakas, kaynti, tyontekija, (-vt.Muutos), Translator.kaanna("VTapahtumalomake", "selite_vastakirjaus"), vt.Hinta) == 0) {
+            if (SaleService.RegisterSale(tuote, toimipiste, asiakas, kaynti, tyontekija, (-vt.Muutos), Translator.Translate("VTapahtumalomake", "selite_vastakirjaus"), vt.Hinta) == 0) {
                 return true;
             }
         }
@@ -256,9 +256,9 @@ public class StockTransactionsForm : BrivavikForm {
         if (dataGridView1.SelectedRows.Count == 0) {
             return;
         }
-        MessageBoxEx msgb = ServiceFactory.CreateConfirmationBox();
-        msgb.Caption = Translator.kaanna("VTapahtumalomake", "vahvista_vastak_otsikko");
-        msgb.Text = Translator.kaanna("VTapahtumalomake", "vahvista_vastak");
+        MessageBoxEx msgb = ServiceFactory.CreateConfirmMessageBox();
+        msgb.Caption = Translator.Translate("VTapahtumalomake", "vahvista_vastak_otsikko");
+        msgb.Text = Translator.Translate("VTapahtumalomake", "vahvista_vastak");
         // Only the "ei" answer cancels; any other result from the box goes ahead with the
         // counter-entry.
         if (msgb.Show() == "ei") {
@@ -271,8 +271,8 @@ public class StockTransactionsForm : BrivavikForm {
             haeTapahtumat();
         } else {
             MessageBoxEx msgb2 = ServiceFactory.CreateMessageBox();
-            msgb2.Caption = Translator.kaanna("VTapahtumalomake", "vastak_epaonnistui_otsikko");
-            msgb2.Text = Translator.kaanna("VTapahtumalomake", "vastak_epaonnistui");
+            msgb2.Caption = Translator.Translate("VTapahtumalomake", "vastak_epaonnistui_otsikko");
+            msgb2.Text = Translator.Translate("VTapahtumalomake", "vastak_epaonnistui");
             msgb2.Show();
         }
     }

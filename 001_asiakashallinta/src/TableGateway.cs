@@ -206,7 +206,7 @@ public class TableGateway
         string sql;
 
         sql = "SELECT * FROM " + tablename + " WHERE aikatunniste > '" + timestamp.ToString("s") + "'";
-        sql += " OR aikatunniste = '"+ServiceFactory.LocalTimestamp.ToString("s")+"'";
+        sql += " OR aikatunniste = '"+ServiceFactory.CurrentTime.ToString("s")+"'";
         return this.Query(sql);
     }
 

@@ -70,7 +70,7 @@ public class TabsForm : BaseForm
 		kontrolleri.Init();
 		
 		// The checkbox keeps its loaded state; only the user can no longer change it.
-		if(!ServiceFactory.InternetKaytossa)
+		if(!ServiceFactory.IsOnline)
 			check_automaattipaivitys.Enabled = false;
 	} 
 	
@@ -79,12 +79,12 @@ public class TabsForm : BaseForm
 	/// </summary>
 	private void paivitaTekstit()
 	{
-		check_automaattipaivitys.Text = Translator.kielenvaihto("Valilehdetlomake","check_automaattipaivitys");
-		toolTip1.SetToolTip(check_automaattipaivitys,Translator.kielenvaihto("Valilehdetlomake","tooltip_automaattipaivitys"));
-		label_paivitys_vali.Text = Translator.kielenvaihto("Valilehdetlomake","label_paivitys_vali");
+		check_automaattipaivitys.Text = Translator.Translate("Valilehdetlomake","check_automaattipaivitys");
+		toolTip1.SetToolTip(check_automaattipaivitys,Translator.Translate("Valilehdetlomake","tooltip_automaattipaivitys"));
+		label_paivitys_vali.Text = Translator.Translate("Valilehdetlomake","label_paivitys_vali");
 		
-		toolTip1.SetToolTip(picture_nayta_lomakkeet,Translator.kielenvaihto("MainForm","tooltip_nayta_lomakkeet"));
-		toolTip1.SetToolTip(picture_nayta_vnakyma,Translator.kielenvaihto("MainForm","tooltip_nayta_vnakyma"));
+		toolTip1.SetToolTip(picture_nayta_lomakkeet,Translator.Translate("MainForm","tooltip_nayta_lomakkeet"));
+		toolTip1.SetToolTip(picture_nayta_vnakyma,Translator.Translate("MainForm","tooltip_nayta_vnakyma"));
 	}
 	
 	/// <summary>
@@ -102,14 +102,14 @@ public class TabsForm : BaseForm
 			
 			paikkoja++;
 
-			// The limit applies only below 9 and when onkoLevykeVarausToimipaikat() is false.
+			// The limit applies only below 9 and when IsWebBookingDatabase() is false.
 			// Deleted locations are not counted. For example, with max 2 the third location shows
 			// the error, and the break drops it and every later one.
-			if(max<9 && paikkoja>max && !Settings.onkoLevykeVarausToimipaikat())
+			if(max<9 && paikkoja>max && !Settings.IsWebBookingDatabase())
 			{
-				MessageBoxEx mb = ServiceFactory.NaytaVirhe();
-				mb.Caption = Translator.kielenvaihto("Valilehdetlomake","liikaa_toimipisteita_otsikko");
-				mb.Text =  Translator.kielenvaihto("Valilehdetlomake","liikaa_toimipisteita");
+				MessageBoxEx mb = ServiceFactory.CreateMessageBox();
+				mb.Caption = Translator.Translate("Valilehdetlomake","liikaa_toimipisteita_otsikko");
+				mb.Text =  Translator.Translate("Valilehdetlomake","liikaa_toimipisteita");
 				mb.Show();
 				break;
 			}
@@ -242,14 +242,14 @@ public class TabsForm : BaseForm
 			timer1.Interval = sekunnit * 1000;
 			
 			Settings.BookingViewRefreshDelay = sekunnit;
-			Settings.tallennaAsetukset();
+			Settings.Save();
 		}
 	}
 	
 	void Check_automaattipaivitysCheckedChanged(object sender, EventArgs e)
 	{
 		Settings.BookingViewRefresh = check_automaattipaivitys.Checked;
-		Settings.tallennaAsetukset();			
+		Settings.Save();			
 	}
 	
 	/// <summary>

@@ -21,7 +21,7 @@ public class VisitPresenter
         if (kaynti.Asiakas_id != 0)
         {
             this.lomake.naytaOdotusKursori();
-            CustomerRepository2 asiakasDAO = ServiceFactory.annaAsiakasDAO();
+            CustomerRepository2 asiakasDAO = ServiceFactory.GetCustomerRepository();
 
             try
             {
@@ -48,8 +48,8 @@ public class VisitPresenter
         // An invalid visit is reported with its own error text and nothing is saved.
         if (kaynti.validoi() == false)
         {
-            Utils.MessageBoxExLib.MessageBoxEx virheKortti = ServiceFactory.annaVirheKortti();
-            virheKortti.Caption = Translator.hakeUIString("Kayntilomake", "virhe_otsikko");
+            Utils.MessageBoxExLib.MessageBoxEx virheKortti = ServiceFactory.CreateMessageBox();
+            virheKortti.Caption = Translator.Translate("Kayntilomake", "virhe_otsikko");
             virheKortti.Text = kaynti.annaVirheIlmoitus();
             virheKortti.Show();
             return;
@@ -84,8 +84,8 @@ public class VisitPresenter
         // marked deleted.
         if ((onkoPoisto == false) && (kaynti.validoi() == false))
         {
-            Utils.MessageBoxExLib.MessageBoxEx virheKortti = ServiceFactory.annaVirheKortti();
-            virheKortti.Caption = Translator.hakeUIString("Kayntilomake", "virhe_otsikko");
+            Utils.MessageBoxExLib.MessageBoxEx virheKortti = ServiceFactory.CreateMessageBox();
+            virheKortti.Caption = Translator.Translate("Kayntilomake", "virhe_otsikko");
             virheKortti.Text = kaynti.annaVirheIlmoitus();
             virheKortti.Show();
             return;
@@ -111,9 +111,9 @@ public class VisitPresenter
 
     public void DeleteVisit(asiakashallinta.Kaynti kaynti)
     {
-        Utils.MessageBoxExLib.MessageBoxEx vahvistusKortti = ServiceFactory.annaVahvistusKortti();
-        vahvistusKortti.Caption = Translator.hakeUIString("Kayntilomake", "poisto_otsikko");
-        vahvistusKortti.Text = Translator.hakeUIString("Kayntilomake", "haluatko_poistaa");
+        Utils.MessageBoxExLib.MessageBoxEx vahvistusKortti = ServiceFactory.CreateConfirmMessageBox();
+        vahvistusKortti.Caption = Translator.Translate("Kayntilomake", "poisto_otsikko");
+        vahvistusKortti.Text = Translator.Translate("Kayntilomake", "haluatko_poistaa");
         string painettuNappi = vahvistusKortti.Show();
 
         // Only the "kylla" answer deletes; any other button leaves the visit untouched.
@@ -139,7 +139,7 @@ public class VisitPresenter
     public List<asiakashallinta.Tyontekija> GetEmployees()
     {
         this.lomake.naytaOdotusKursori();
-        List<asiakashallinta.Tyontekija> tyontekijat = ServiceFactory.haeTyontekijat();
+        List<asiakashallinta.Tyontekija> tyontekijat = ServiceFactory.GetEmployees();
         this.lomake.poistaOdotusKursori();
 
         return tyontekijat;
@@ -153,7 +153,7 @@ public class VisitPresenter
         if (vastaus == "uusi")
         {
             VisitForm kirjauslomake = new VisitForm();
-            kirjauslomake.MdiParent = (System.Windows.Forms.Form)ServiceFactory.annaPaaikkuna();
+            kirjauslomake.MdiParent = (System.Windows.Forms.Form)ServiceFactory.GetMainForm();
             this.lomake.Close();
             kirjauslomake.tyhjennyslomake();
             kirjauslomake.Select();
@@ -161,7 +161,7 @@ public class VisitPresenter
         if (vastaus == "tarkastele")
         {
             VisitForm kirjauslomake = new VisitForm();
-            kirjauslomake.MdiParent = (System.Windows.Forms.Form)ServiceFactory.annaPaaikkuna();
+            kirjauslomake.MdiParent = (System.Windows.Forms.Form)ServiceFactory.GetMainForm();
             // The new form is filled before this one closes, so the visit object is handed over
             // while it is still in use here.
             kirjauslomake.kayntimuokkauslomake(kaynti);

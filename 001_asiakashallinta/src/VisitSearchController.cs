@@ -32,7 +32,7 @@ public class VisitSearchController
             palat[i] = palat[i].Trim();
         }
 
-        IKayntiDAO k_access = ServiceFactory.kayntiAccess();
+        IKayntiDAO k_access = ServiceFactory.annaKayntiDAO();
         List<Kaynti> kaynnit = new List<Kaynti>();
 
         // Permission level 0 skips the query, so an empty table is shown. Level 1 limits the
@@ -80,7 +80,7 @@ public class VisitSearchController
             taulu.Columns["hierojan_nimi"].SetOrdinal(0);
             taulu.Columns["asiakkaan_nimi"].SetOrdinal(1);
 
-            List<Tyontekija> hierojat = ServiceFactory.TyontekijaAccess();
+            List<Tyontekija> hierojat = ServiceFactory.GetEmployees();
             CustomerDao aa = new CustomerDao();
 
             foreach (DataRow rivi in taulu.Rows)

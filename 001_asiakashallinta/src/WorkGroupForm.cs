@@ -636,7 +636,7 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
                 var lista = this.l_list_listat.Items[i] as asiakashallinta.Tyovuorolista;
                 if (lista.Ryhma_id == ryhma.Ryhma_id)
                 {
-                    MessageBoxEx ilmoitus = ServiceFactory.CreateInfoMessageBox();
+                    MessageBoxEx ilmoitus = ServiceFactory.CreateMessageBox();
                     ilmoitus.Caption = Translator.Translate("Tyoryhmalomake", "poista_ryhma_otsikko");
                     ilmoitus.Text = Translator.Translate("Tyoryhmalomake", "poisto_ryhma_kaytossa");
                     ilmoitus.Show();
@@ -644,7 +644,7 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
                 }
             }
 
-            var kysymys = ServiceFactory.CreateQuestionMessageBox();
+            var kysymys = ServiceFactory.CreateConfirmMessageBox();
             kysymys.Caption = Translator.Translate("Tyoryhmalomake", "poista_ryhma_otsikko");
             kysymys.Text = Translator.Translate("Tyoryhmalomake", "poista_ryhma") + ryhma.Ryhma_nimi + "?";
             // Show returns the pressed button's value. "ei" means the user declined.
@@ -1211,7 +1211,7 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
             // without a database call.
             if (lista.Tyovuoro_id != 0)
             {
-                var kysymys = ServiceFactory.CreateQuestionMessageBox();
+                var kysymys = ServiceFactory.CreateConfirmMessageBox();
                 kysymys.Caption = Translator.Translate("Tyoryhmalomake", "poista_lista_otsikko");
                 kysymys.Text = Translator.Translate("Tyoryhmalomake", "poista_lista") + lista.Nimi + "?";
                 if (kysymys.Show() == "ei")
@@ -1608,7 +1608,7 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
                     var lista = this.l_list_listat.Items[i] as asiakashallinta.Tyovuorolista;
                     if (lista.Vaihtoehto_id == vaihtoehto.Vaihtoehto_id)
                     {
-                        MessageBoxEx ilmoitus = ServiceFactory.CreateInfoMessageBox();
+                        MessageBoxEx ilmoitus = ServiceFactory.CreateMessageBox();
                         ilmoitus.Caption = Translator.Translate("Tyoryhmalomake", "poista_vaihtoehto_otsikko");
                         ilmoitus.Text = Translator.Translate("Tyoryhmalomake", "poisto_vaihtoehto_kaytossa");
                         ilmoitus.Show();
@@ -1616,7 +1616,7 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
                     }
                 }
 
-                var kysymys = ServiceFactory.CreateQuestionMessageBox();
+                var kysymys = ServiceFactory.CreateConfirmMessageBox();
                 kysymys.Caption = Translator.Translate("Tyoryhmalomake", "poista_vaihtoehto_otsikko");
                 kysymys.Text = Translator.Translate("Tyoryhmalomake", "poista_vaihtoehto") + vaihtoehto.Nimi + "?";
                 if (kysymys.Show() == "ei")

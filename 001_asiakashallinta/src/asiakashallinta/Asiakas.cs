@@ -271,18 +271,18 @@ namespace asiakashallinta {
             } catch (Exception) {
                 // Messages are appended to virheet and never cleared here, so repeated calls
                 // accumulate lines.
-                virheet = virheet + Translator.annaTeksti("Asiakas", "virheellinen_syntymavuosi") + "\n";
+                virheet = virheet + Translator.Translate("Asiakas", "virheellinen_syntymavuosi") + "\n";
                 onkoValidi = false;
             }
             // When Teksti6 has a value, first and last name may both be empty. Only otherwise are
             // both names required.
             if (Teksti6 == null || Teksti6.Length == 0) {
                 if (etunimi == null || etunimi.Length == 0) {
-                    virheet = virheet + Translator.annaTeksti("Asiakas", "etunimi_puuttuu") + "\n";
+                    virheet = virheet + Translator.Translate("Asiakas", "etunimi_puuttuu") + "\n";
                     onkoValidi = false;
                 }
                 if (sukunimi == null || sukunimi.Length == 0) {
-                    virheet = virheet + Translator.annaTeksti("Asiakas", "sukunimi_puuttuu") + "\n";
+                    virheet = virheet + Translator.Translate("Asiakas", "sukunimi_puuttuu") + "\n";
                     onkoValidi = false;
                 }
             }
@@ -379,9 +379,9 @@ namespace asiakashallinta {
         public List<Lasku> onkoMaksamattomiaLaskuja() {
             List<Lasku> maksamattomat = new List<Lasku>();
             try {
-                IInvoiceRepository ldao = ServiceFactory.annaLaskuDAO();
+                InvoiceRepository ldao = ServiceFactory.GetInvoiceRepository();
                 IMaksusuoritusDAO mdao = ServiceFactory.annaMaksusuoritusDAO();
-                IInvoiceEventRepository lpdao = ServiceFactory.annaLaskutapahtumaDAO();
+                IBillingTransactionService lpdao = ServiceFactory.GetBillingTransactionService();
                 List<Lasku> kaikkiLaskut = ldao.annaKaikki();
                 List<Maksusuoritus> kaikkiSuoritukset = mdao.annaKaikki();
                 List<Laskutapahtuma> kaikkiTapahtumat = lpdao.annaKaikki();
@@ -652,7 +652,7 @@ namespace asiakashallinta {
         public void TulostaVaraukset() {
             try {
                 tulostettavat.Clear();
-                IBookingRepository mysqldao = ServiceFactory.haeVarausDAO();
+                ReservationRepository mysqldao = ServiceFactory.GetReservationRepository();
 
                 String[] hakusanat = new String[1];
                 hakusanat[0] = "";
@@ -669,9 +669,9 @@ namespace asiakashallinta {
                     }
                 }
                
-                IBranchRepository tdao = ServiceFactory.annaToimipisteDAO();
-                IServiceRepository pdao = ServiceFactory.annaPalveluDAO();
-                IEmployeeRepository tydao = ServiceFactory.haeTyontekijaDAO();
+                IToimipisteDAO tdao = ServiceFactory.GetToimipisteDAO();
+                PalveluServiceBase pdao = ServiceFactory.annaPalveluDAO();
+                EmployeeRepository tydao = ServiceFactory.GetEmployeeRepository();
                 toimipisteet = tdao.annaKaikki();
                 palvelut = pdao.annaKaikki();
                 tekijat = tydao.annaKaikki();
@@ -686,9 +686,9 @@ namespace asiakashallinta {
 
             // When there is nothing to print, a message is shown and no print dialog opens.
             if (tulostettavat.Count == 0) {
-                MessageBoxEx msg = ServiceFactory.annaMessageBoxEx();
-                msg.Caption = Translator.annaTeksti("Asiakas", "ei_varauksia_otsikko");
-                msg.Text = Translator.annaTeksti("Asiakas", "ei_varauksia");
+                MessageBoxEx msg = ServiceFactory.CreateMessageBox();
+                msg.Caption = Translator.Translate("Asiakas", "ei_varauksia_otsikko");
+                msg.Text = Translator.Translate("Asiakas", "ei_varauksia");
                 msg.Show();
                 return;
             }
@@ -720,8 +720,8 @@ namespace asiakashallinta {
             Font tietofontti = new Font("Arial", 12);
             Pen penS = new Pen(Color.Black, 1);
 
-            img.DrawString(Translator.annaTeksti("Hakulomake", "tulostus_otsikko"), otsikkofontti, Brushes.Black, 20, 20);
-            img.DrawString(Translator.annaTeksti("Hakulomake", "tulostus_sivu") + nykyinenSivu + " / " + sivujaYhteensa, otsikkofontti, Brushes.Black, e.PageBounds.Width - 80, 20);
+            img.DrawString(Translator.Translate("Hakulomake", "tulostus_otsikko"), otsikkofontti, Brushes.Black, 20, 20);
+            img.DrawString(Translator.Translate("Hakulomake", "tulostus_sivu") + nykyinenSivu + " / " + sivujaYhteensa, otsikkofontti, Brushes.Black, e.PageBounds.Width - 80, 20);
             img.DrawLine(penS, 10, 40, e.PageBounds.Width - 10, 40);
 
             // The page number is advanced right after the header is drawn, so the next page's
@@ -769,21 +769,21 @@ namespace asiakashallinta {
                     aika = v.Aika_alkaa.ToString("ddd dd.MM.yyyy HH:mm") + " - " + v.Aika_paattyy.ToString("ddd dd.MM.yyyy HH:mm");
                 }
 
-                img.DrawString(Translator.annaTeksti("Hakulomake", "tulostus_paiva"), tiedonfontti, Brushes.Black, 40, rivinKorkeus);
+                img.DrawString(Translator.Translate("Hakulomake", "tulostus_paiva"), tiedonfontti, Brushes.Black, 40, rivinKorkeus);
                 img.DrawString(aika, tietofontti, Brushes.Black, 200, rivinKorkeus);
 
                 // Each row steps 20 units down the page. A reservation takes five rows plus one
                 // blank row, so 120 units, and 8 of them start at 80 and end at 1040.
                 rivinKorkeus += valimatka;
 
-                img.DrawString(Translator.annaTeksti("Hakulomake", "tulostus_asiakas"), tiedonfontti, Brushes.Black, 40, rivinKorkeus);
+                img.DrawString(Translator.Translate("Hakulomake", "tulostus_asiakas"), tiedonfontti, Brushes.Black, 40, rivinKorkeus);
                 // ToString reads display settings and naytaKaynnit, so the printed customer name
                 // follows the same rules as on screen.
                 img.DrawString(this.ToString(), tietofontti, Brushes.Black, 200, rivinKorkeus);
 
                 rivinKorkeus += valimatka;
 
-                img.DrawString(Translator.annaTeksti("Hakulomake", "tulostus_tyontekija"), tiedonfontti, Brushes.Black, 40, rivinKorkeus);
+                img.DrawString(Translator.Translate("Hakulomake", "tulostus_tyontekija"), tiedonfontti, Brushes.Black, 40, rivinKorkeus);
 
                 if (ty != null) {
                     img.DrawString(ty.ToString(), tietofontti, Brushes.Black, 200, rivinKorkeus);
@@ -791,7 +791,7 @@ namespace asiakashallinta {
 
                 rivinKorkeus += valimatka;
 
-                img.DrawString(Translator.annaTeksti("Hakulomake", "tulostus_toimipiste"), tiedonfontti, Brushes.Black, 40, rivinKorkeus);
+                img.DrawString(Translator.Translate("Hakulomake", "tulostus_toimipiste"), tiedonfontti, Brushes.Black, 40, rivinKorkeus);
 
                 if (toimi != null) {
                     img.DrawString(toimi.ToString() + ", " + toimi.Osoite, tietofontti, Brushes.Black, 200, rivinKorkeus);
@@ -799,7 +799,7 @@ namespace asiakashallinta {
 
                 rivinKorkeus += valimatka;
 
-                img.DrawString(Translator.annaTeksti("Hakulomake", "tulostus_palvelu"), tiedonfontti, Brushes.Black, 40, rivinKorkeus);
+                img.DrawString(Translator.Translate("Hakulomake", "tulostus_palvelu"), tiedonfontti, Brushes.Black, 40, rivinKorkeus);
 
                 if (pal != null) {
                     img.DrawString(pal.ToString(), tietofontti, Brushes.Black, 200, rivinKorkeus);

@@ -7,8 +7,7 @@ using System.Net.Mail;
 using System.Net.Mime;
 using System.Windows.Forms;
 
-namespace asiakashallinta
-{
+using asiakashallinta;
     public partial class CustomerForm : BrivavikForm
     {
         private VisitForm liittyy;
@@ -218,14 +217,14 @@ namespace asiakashallinta
         /// </summary>
         private void paivitaTekstit()
         {
-            this.Text = Translator.GetText("Asiakaslomake", "form_otsikko");
+            this.Text = Translator.Translate("Asiakaslomake", "form_otsikko");
 
-            toolStripStatusLabel1.Text = Translator.GetText("Yleiset", "status_normaalitila");
+            toolStripStatusLabel1.Text = Translator.Translate("Yleiset", "status_normaalitila");
 
-            asiakastiedot.Text = Translator.GetText("Asiakaslomake", "tab_tiedot");
-            if (Translator.HasText("Asiakaslomake", "tab_arvio"))
+            asiakastiedot.Text = Translator.Translate("Asiakaslomake", "tab_tiedot");
+            if (Translator.ContainsLanguage("Asiakaslomake", "tab_arvio"))
             {
-                hierojatiedot.Text = Translator.GetText("Asiakaslomake", "tab_arvio");
+                hierojatiedot.Text = Translator.Translate("Asiakaslomake", "tab_arvio");
             }
             else
             {
@@ -233,9 +232,9 @@ namespace asiakashallinta
                 // form, and nothing here adds it back.
                 tabControl1.Controls.Remove(hierojatiedot);
             }
-            if (Translator.HasText("Asiakaslomake", "tab_seuranta"))
+            if (Translator.ContainsLanguage("Asiakaslomake", "tab_seuranta"))
             {
-                tabPage3.Text = Translator.GetText("Asiakaslomake", "tab_seuranta");
+                tabPage3.Text = Translator.Translate("Asiakaslomake", "tab_seuranta");
             }
             else
             {
@@ -243,9 +242,9 @@ namespace asiakashallinta
             }
             // The statements tab needs both the business-type licence rule and a translated
             // caption. If either is missing, the tab is removed.
-            if (LicenseForm.UsesBusinessTypeRules && Translator.HasText("Asiakaslomake", "tab_lausunnot"))
+            if (LicenseForm.UsesBusinessTypeRules && Translator.ContainsLanguage("Asiakaslomake", "tab_lausunnot"))
             {
-                tab_lausunnot.Text = Translator.GetText("Asiakaslomake", "tab_lausunnot");
+                tab_lausunnot.Text = Translator.Translate("Asiakaslomake", "tab_lausunnot");
             }
             else
             {
@@ -256,65 +255,65 @@ namespace asiakashallinta
             // exists. Its captions are fetched without a HasText check.
             if (LicenseForm.Option2Enabled)
             {
-                tab_lahetteet.Text = Translator.GetText("Asiakaslomake", "tab_lahetteet");
-                group_lahetteet.Text = Translator.GetText("Asiakaslomake", "group_lahetteet");
-                button_nayta_lahete.Text = Translator.GetText("Asiakaslomake", "button_nayta_lahete");
-                button_uusi_lahete.Text = Translator.GetText("Asiakaslomake", "button_lisaa_lahete");
+                tab_lahetteet.Text = Translator.Translate("Asiakaslomake", "tab_lahetteet");
+                group_lahetteet.Text = Translator.Translate("Asiakaslomake", "group_lahetteet");
+                button_nayta_lahete.Text = Translator.Translate("Asiakaslomake", "button_nayta_lahete");
+                button_uusi_lahete.Text = Translator.Translate("Asiakaslomake", "button_lisaa_lahete");
             }
             else
             {
                 tabControl1.Controls.Remove(tab_lahetteet);
             }
-            groupBox1.Text = Translator.GetText("Asiakaslomake", "group_tiedot");
-            groupBox2.Text = Translator.GetText("Asiakaslomake", "group_arvio");
-            groupBox3.Text = Translator.GetText("Asiakaslomake", "group_seuranta");
-            group_lausunnot.Text = Translator.GetText("Asiakaslomake", "group_lausunnot");
-            label_otsikko.Text = Translator.GetText("Asiakaslomake", "label_otsikko_uusi");
+            groupBox1.Text = Translator.Translate("Asiakaslomake", "group_tiedot");
+            groupBox2.Text = Translator.Translate("Asiakaslomake", "group_arvio");
+            groupBox3.Text = Translator.Translate("Asiakaslomake", "group_seuranta");
+            group_lausunnot.Text = Translator.Translate("Asiakaslomake", "group_lausunnot");
+            label_otsikko.Text = Translator.Translate("Asiakaslomake", "label_otsikko_uusi");
 
-            label_etunimi.Text = Translator.GetText("Asiakaslomake", "label_etunimi");
-            label_sukunimi.Text = Translator.GetText("Asiakaslomake", "label_sukunimi");
-            label_puhelinnumero.Text = Translator.GetText("Asiakaslomake", "label_puhelin");
-            label_sahkoposti.Text = Translator.GetText("Asiakaslomake", "label_email");
-            label_osoite.Text = Translator.GetText("Asiakaslomake", "label_osoite");
-            label_syntymavuosi.Text = Translator.GetText("Asiakaslomake", "label_syntymavuosi");
-            label_maksamattomia.Text = Translator.GetText("Asiakaslomake", "label_maksamattomia");
-            radio_yksityis.Text = Translator.GetText("Asiakaslomake", "radio_yksityis");
-            radio_yritys.Text = Translator.GetText("Asiakaslomake", "radio_yritys");
-            label_ynimi.Text = Translator.GetText("Asiakaslomake", "label_ynimi");
-            label_ytunnus.Text = Translator.GetText("Asiakaslomake", "label_ytunnus");
+            label_etunimi.Text = Translator.Translate("Asiakaslomake", "label_etunimi");
+            label_sukunimi.Text = Translator.Translate("Asiakaslomake", "label_sukunimi");
+            label_puhelinnumero.Text = Translator.Translate("Asiakaslomake", "label_puhelin");
+            label_sahkoposti.Text = Translator.Translate("Asiakaslomake", "label_email");
+            label_osoite.Text = Translator.Translate("Asiakaslomake", "label_osoite");
+            label_syntymavuosi.Text = Translator.Translate("Asiakaslomake", "label_syntymavuosi");
+            label_maksamattomia.Text = Translator.Translate("Asiakaslomake", "label_maksamattomia");
+            radio_yksityis.Text = Translator.Translate("Asiakaslomake", "radio_yksityis");
+            radio_yritys.Text = Translator.Translate("Asiakaslomake", "radio_yritys");
+            label_ynimi.Text = Translator.Translate("Asiakaslomake", "label_ynimi");
+            label_ytunnus.Text = Translator.Translate("Asiakaslomake", "label_ytunnus");
 
             // Each free-text field is hidden together with its label when the label has no
             // translation, so a box is never left without a caption.
-            if (Translator.HasText("Asiakaslomake", "label_teksti1"))
+            if (Translator.ContainsLanguage("Asiakaslomake", "label_teksti1"))
             {
-                label_teksti1.Text = Translator.GetText("Asiakaslomake", "label_teksti1");
+                label_teksti1.Text = Translator.Translate("Asiakaslomake", "label_teksti1");
             }
             else
             {
                 label_teksti1.Visible = false;
                 boxi_teksti1.Visible = false;
             }
-            if (Translator.HasText("Asiakaslomake", "label_teksti2"))
+            if (Translator.ContainsLanguage("Asiakaslomake", "label_teksti2"))
             {
-                label_teksti2.Text = Translator.GetText("Asiakaslomake", "label_teksti2");
+                label_teksti2.Text = Translator.Translate("Asiakaslomake", "label_teksti2");
             }
             else
             {
                 label_teksti2.Visible = false;
                 boxi_teksti2.Visible = false;
             }
-            if (Translator.HasText("Asiakaslomake", "label_teksti3"))
+            if (Translator.ContainsLanguage("Asiakaslomake", "label_teksti3"))
             {
-                label_teksti3.Text = Translator.GetText("Asiakaslomake", "label_teksti3");
+                label_teksti3.Text = Translator.Translate("Asiakaslomake", "label_teksti3");
             }
             else
             {
                 label_teksti3.Visible = false;
                 boxi_teksti3.Visible = false;
             }
-            if (Translator.HasText("Asiakaslomake", "label_teksti4"))
+            if (Translator.ContainsLanguage("Asiakaslomake", "label_teksti4"))
             {
-                label_teksti4.Text = Translator.GetText("Asiakaslomake", "label_teksti4");
+                label_teksti4.Text = Translator.Translate("Asiakaslomake", "label_teksti4");
             }
             else
             {
@@ -322,87 +321,87 @@ namespace asiakashallinta
                 boxi_teksti4.Visible = false;
             }
 
-            label12.Text = Translator.GetText("Asiakaslomake", "label_id");
-            label_asiakaslista.Text = Translator.GetText("Asiakaslomake", "label_asiakaslista");
-            label_viimeinen_arvio.Text = Translator.GetText("Asiakaslomake", "label_viimeinen_arvio");
-            label_tyontekija.Text = Translator.GetText("Asiakaslomake", "label_tyontekija");
-            label_asiakasryhma.Text = Translator.GetText("Asiakaslomake", "label_asiakasryhma");
+            label12.Text = Translator.Translate("Asiakaslomake", "label_id");
+            label_asiakaslista.Text = Translator.Translate("Asiakaslomake", "label_asiakaslista");
+            label_viimeinen_arvio.Text = Translator.Translate("Asiakaslomake", "label_viimeinen_arvio");
+            label_tyontekija.Text = Translator.Translate("Asiakaslomake", "label_tyontekija");
+            label_asiakasryhma.Text = Translator.Translate("Asiakaslomake", "label_asiakasryhma");
             // The same translation key captions both customer-group labels.
-            label_aryhma.Text = Translator.GetText("Asiakaslomake", "label_asiakasryhma");
+            label_aryhma.Text = Translator.Translate("Asiakaslomake", "label_asiakasryhma");
 
 
 
             // The assessment captions reuse the keys from the "Arviolomake" section, so they
             // always match the assessment form.
-            label_arvioteksti1.Text = Translator.GetText("Arviolomake", "label_teksti1");
-            label_arvioteksti2.Text = Translator.GetText("Arviolomake", "label_teksti2");
-            label_arvioteksti3.Text = Translator.GetText("Arviolomake", "label_teksti3");
-            label_arvioteksti4.Text = Translator.GetText("Arviolomake", "label_teksti4");
-            button_nayta_arvio.Text = Translator.GetText("Asiakaslomake", "button_nayta_arvio");
-            button_lisaa_arvio.Text = Translator.GetText("Asiakaslomake", "button_lisaa_arvio");
+            label_arvioteksti1.Text = Translator.Translate("Arviolomake", "label_teksti1");
+            label_arvioteksti2.Text = Translator.Translate("Arviolomake", "label_teksti2");
+            label_arvioteksti3.Text = Translator.Translate("Arviolomake", "label_teksti3");
+            label_arvioteksti4.Text = Translator.Translate("Arviolomake", "label_teksti4");
+            button_nayta_arvio.Text = Translator.Translate("Asiakaslomake", "button_nayta_arvio");
+            button_lisaa_arvio.Text = Translator.Translate("Asiakaslomake", "button_lisaa_arvio");
 
 
 
-            label_kaynti_tiedot.Text = Translator.GetText("Asiakaslomake", "label_kaynti_tiedot");
-            label_kaynti_tyontekija.Text = Translator.GetText("Asiakaslomake", "label_kaynti_tyontekija");
-            label_kaynti_palvelu.Text = Translator.GetText("Asiakaslomake", "label_kaynti_palvelu");
-            label_kaynti_teksti1.Text = Translator.GetText("Asiakaslomake", "label_kaynti_teksti1");
-            label_kaynti_teksti2.Text = Translator.GetText("Asiakaslomake", "label_kaynti_teksti2");
-            nappula_kaynnin_lisays.Text = Translator.GetText("Asiakaslomake", "button_lisaa_kaynti");
-            button_avaa_kaynti.Text = Translator.GetText("Asiakaslomake", "button_nayta_kaynti");
-            checkBox1.Text = Translator.GetText("Asiakaslomake", "check_salli_muokkaus");
-            if (Translator.HasText("Asiakaslomake", "check_luku1"))
+            label_kaynti_tiedot.Text = Translator.Translate("Asiakaslomake", "label_kaynti_tiedot");
+            label_kaynti_tyontekija.Text = Translator.Translate("Asiakaslomake", "label_kaynti_tyontekija");
+            label_kaynti_palvelu.Text = Translator.Translate("Asiakaslomake", "label_kaynti_palvelu");
+            label_kaynti_teksti1.Text = Translator.Translate("Asiakaslomake", "label_kaynti_teksti1");
+            label_kaynti_teksti2.Text = Translator.Translate("Asiakaslomake", "label_kaynti_teksti2");
+            nappula_kaynnin_lisays.Text = Translator.Translate("Asiakaslomake", "button_lisaa_kaynti");
+            button_avaa_kaynti.Text = Translator.Translate("Asiakaslomake", "button_nayta_kaynti");
+            checkBox1.Text = Translator.Translate("Asiakaslomake", "check_salli_muokkaus");
+            if (Translator.ContainsLanguage("Asiakaslomake", "check_luku1"))
             {
-                checkBox_luku1.Text = Translator.GetText("Asiakaslomake", "check_luku1");
+                checkBox_luku1.Text = Translator.Translate("Asiakaslomake", "check_luku1");
             }
             else
             {
                 checkBox_luku1.Visible = false;
             }
 
-            nappula_peruuta.Text = Translator.GetText("Asiakaslomake", "button_sulje");
-            nappula_poista.Text = Translator.GetText("Asiakaslomake", "button_poista");
-            nappula_tallenna.Text = Translator.GetText("Asiakaslomake", "button_tallenna");
-            nappula_tulosta.Text = Translator.GetText("Asiakaslomake", "button_tulosta");
-            button_xlsm.Text = Translator.GetText("Asiakaslomake", "button_xlsm");
+            nappula_peruuta.Text = Translator.Translate("Asiakaslomake", "button_sulje");
+            nappula_poista.Text = Translator.Translate("Asiakaslomake", "button_poista");
+            nappula_tallenna.Text = Translator.Translate("Asiakaslomake", "button_tallenna");
+            nappula_tulosta.Text = Translator.Translate("Asiakaslomake", "button_tulosta");
+            button_xlsm.Text = Translator.Translate("Asiakaslomake", "button_xlsm");
 
 
 
-            label_lausonto.Text = Translator.GetText("Asiakaslomake", "label_lausunto");
-            label_lausunto_tyontekija.Text = Translator.GetText("Asiakaslomake", "label_lausunto_tyontekija");
-            label_lausunto_valittu.Text = Translator.GetText("Asiakaslomake", "label_lausunto_valittu");
-            button_lausunto_avaa.Text = Translator.GetText("Asiakaslomake", "button_nayta_lausunto");
-            button_lausunto_uusi.Text = Translator.GetText("Asiakaslomake", "button_lisaa_lausunto");
+            label_lausonto.Text = Translator.Translate("Asiakaslomake", "label_lausunto");
+            label_lausunto_tyontekija.Text = Translator.Translate("Asiakaslomake", "label_lausunto_tyontekija");
+            label_lausunto_valittu.Text = Translator.Translate("Asiakaslomake", "label_lausunto_valittu");
+            button_lausunto_avaa.Text = Translator.Translate("Asiakaslomake", "button_nayta_lausunto");
+            button_lausunto_uusi.Text = Translator.Translate("Asiakaslomake", "button_lisaa_lausunto");
 
 
 
-            label_lahete_valittu.Text = Translator.GetText("Asiakaslomake", "label_lahete_valittu");
-            label_laakari.Text = Translator.GetText("Asiakaslomake", "label_laakari");
-            label_diagnoosit.Text = Translator.GetText("Asiakaslomake", "label_diagnoosit");
-            label_toimenpiteet.Text = Translator.GetText("Asiakaslomake", "label_toimenpiteet");
+            label_lahete_valittu.Text = Translator.Translate("Asiakaslomake", "label_lahete_valittu");
+            label_laakari.Text = Translator.Translate("Asiakaslomake", "label_laakari");
+            label_diagnoosit.Text = Translator.Translate("Asiakaslomake", "label_diagnoosit");
+            label_toimenpiteet.Text = Translator.Translate("Asiakaslomake", "label_toimenpiteet");
 
 
 
-            tab_tulostus.Text = Translator.GetText("Asiakaslomake", "tab_tulostus");
-            group_tulostus.Text = Translator.GetText("Asiakaslomake", "group_tulostus");
-            check_tulosta_lisatiedot.Text = Translator.GetText("Asiakaslomake", "check_tulosta_lisatiedot");
-            check_tulosta_kaynnit.Text = Translator.GetText("Asiakaslomake", "check_tulosta_kaynnit");
-            button_tulosta_varaukset.Text = Translator.GetText("Asiakaslomake", "button_tulosta_varaukset");
-            check_tulosta_palvelu.Text = Translator.GetText("Asiakaslomake", "check_tulosta_palvelu");
+            tab_tulostus.Text = Translator.Translate("Asiakaslomake", "tab_tulostus");
+            group_tulostus.Text = Translator.Translate("Asiakaslomake", "group_tulostus");
+            check_tulosta_lisatiedot.Text = Translator.Translate("Asiakaslomake", "check_tulosta_lisatiedot");
+            check_tulosta_kaynnit.Text = Translator.Translate("Asiakaslomake", "check_tulosta_kaynnit");
+            button_tulosta_varaukset.Text = Translator.Translate("Asiakaslomake", "button_tulosta_varaukset");
+            check_tulosta_palvelu.Text = Translator.Translate("Asiakaslomake", "check_tulosta_palvelu");
 
 
             // The visit detail checkboxes reuse the "Kayntilomake" field captions.
-            check_kaynti_lisatiedot1.Text = Translator.GetText("Kayntilomake", "label_teksti1");
-            check_kaynti_lisatiedot2.Text = Translator.GetText("Kayntilomake", "label_teksti2");
+            check_kaynti_lisatiedot1.Text = Translator.Translate("Kayntilomake", "label_teksti1");
+            check_kaynti_lisatiedot2.Text = Translator.Translate("Kayntilomake", "label_teksti2");
 
-            check_aikavali.Text = Translator.GetText("Asiakaslomake", "check_aikavali");
+            check_aikavali.Text = Translator.Translate("Asiakaslomake", "check_aikavali");
 
 
             // If there is no caption for printing assessments, the assessment list on the print
             // tab is hidden together with its checkbox.
-            if (Translator.HasText("Asiakaslomake", "check_tulosta_arvio"))
+            if (Translator.ContainsLanguage("Asiakaslomake", "check_tulosta_arvio"))
             {
-                check_tulosta_arvio.Text = Translator.GetText("Asiakaslomake", "check_tulosta_arvio");
+                check_tulosta_arvio.Text = Translator.Translate("Asiakaslomake", "check_tulosta_arvio");
             }
             else
             {
@@ -410,18 +409,18 @@ namespace asiakashallinta
                 list_arviot2.Visible = false;
             }
 
-            if (Translator.HasText("Asiakaslomake", "label_tulosta_lausunto"))
+            if (Translator.ContainsLanguage("Asiakaslomake", "label_tulosta_lausunto"))
             {
-                label_lausunto_tulostus.Text = Translator.GetText("Asiakaslomake", "label_tulosta_lausunto");
+                label_lausunto_tulostus.Text = Translator.Translate("Asiakaslomake", "label_tulosta_lausunto");
             }
             else
             {
                 label_lausunto_tulostus.Visible = false;
             }
 
-            if (Translator.HasText("Asiakaslomake", "label_huomautus"))
+            if (Translator.ContainsLanguage("Asiakaslomake", "label_huomautus"))
             {
-                label_huomautus.Text = Translator.GetText("Asiakaslomake", "label_huomautus");
+                label_huomautus.Text = Translator.Translate("Asiakaslomake", "label_huomautus");
             }
             else
             {
@@ -762,4 +761,3 @@ namespace asiakashallinta
             return DateTime.Compare(kaynti2.Aika, kaynti1.Aika);
         };
     }
-}

@@ -50,7 +50,7 @@ namespace asiakashallinta
                 // Each query method below uses the same pattern. It tries to begin a transaction
                 // at most twice and reconnects after a failure. If both tries fail, transaction
                 // stays null and the first use of it below throws.
-                session = ServiceFactory.CurrentSession;
+                session = ServiceFactory.Session;
 
                 for ( int i = 0; i < 2; i++ )
                 {
@@ -62,7 +62,7 @@ namespace asiakashallinta
                     catch ( Exception ex )
                     {
                         log.Error( ex.Message );
-                        MainForm.readconfig_global.yhdistetaanUudelleen();
+                        MainForm.Instance.yhdistetaanUudelleen();
                     }
                 }
 
@@ -83,7 +83,7 @@ namespace asiakashallinta
             {
                 // Every failure throws away the whole session factory, not just the session. The
                 // next CurrentSession call has to build a new one.
-                ServiceFactory.disposeSessionFactory();
+                ServiceFactory.ResetSession();
                 if ( transaction != null )
                 {
                     transaction.Rollback();
@@ -92,7 +92,7 @@ namespace asiakashallinta
             }
             finally
             {
-                ServiceFactory.disposeSession();
+                ServiceFactory.CloseSession();
             }
 
             return yhteensa;
@@ -136,7 +136,7 @@ namespace asiakashallinta
 
             try
             {
-                session = ServiceFactory.CurrentSession;
+                session = ServiceFactory.Session;
             
                 for ( int i = 0; i < 2; i++ )
                 {
@@ -148,7 +148,7 @@ namespace asiakashallinta
                     catch ( Exception ex )
                     {
                         log.Error( ex.Message );
-                        MainForm.readconfig_global.yhdistetaanUudelleen();
+                        MainForm.Instance.yhdistetaanUudelleen();
                     }
                 }
             
@@ -166,7 +166,7 @@ namespace asiakashallinta
             }
             catch ( Exception e )
             {
-                ServiceFactory.disposeSessionFactory();
+                ServiceFactory.ResetSession();
                 if ( transaction != null )
                 {
                     transaction.Rollback();
@@ -175,7 +175,7 @@ namespace asiakashallinta
             }
             finally
             {
-                ServiceFactory.disposeSession();
+                ServiceFactory.CloseSession();
             }
 
             // The results are copied only after the session is disposed. Any lazy-loaded members
@@ -232,7 +232,7 @@ namespace asiakashallinta
 
             try
             {
-                session = ServiceFactory.CurrentSession;
+                session = ServiceFactory.Session;
 
                 for ( int i = 0; i < 2; i++ )
                 {
@@ -244,7 +244,7 @@ namespace asiakashallinta
                     catch ( Exception ex )
                     {
                         log.Error( ex.Message );
-                        MainForm.readconfig_global.yhdistetaanUudelleen();
+                        MainForm.Instance.yhdistetaanUudelleen();
                     }
                 }
 
@@ -267,12 +267,12 @@ namespace asiakashallinta
             }
             catch ( Exception e )
             {
-                ServiceFactory.disposeSessionFactory();
+                ServiceFactory.ResetSession();
                 throw e;
             }
             finally
             {
-                ServiceFactory.disposeSession();
+                ServiceFactory.CloseSession();
             }
 
             return rivit;
@@ -292,7 +292,7 @@ namespace asiakashallinta
 			
             try
             {
-                session = ServiceFactory.CurrentSession;
+                session = ServiceFactory.Session;
 
                 for ( int i = 0; i < 2; i++ )
                 {
@@ -304,7 +304,7 @@ namespace asiakashallinta
                     catch ( Exception ex )
                     {
                         log.Error( ex.Message );
-                        MainForm.readconfig_global.yhdistetaanUudelleen();
+                        MainForm.Instance.yhdistetaanUudelleen();
                     }
                 }
 
@@ -317,7 +317,7 @@ namespace asiakashallinta
             }
             catch ( Exception e )
             {
-                ServiceFactory.disposeSessionFactory();
+                ServiceFactory.ResetSession();
                 if ( transaction != null )
                 {
                     transaction.Rollback();
@@ -326,7 +326,7 @@ namespace asiakashallinta
             }
             finally
             {
-                ServiceFactory.disposeSession();
+                ServiceFactory.CloseSession();
             }
 
             foreach(Asiakas a in ilist)
@@ -346,7 +346,7 @@ namespace asiakashallinta
 
             try
             {
-                session = ServiceFactory.CurrentSession;
+                session = ServiceFactory.Session;
 
                 for ( int i = 0; i < 2; i++ )
                 {
@@ -358,7 +358,7 @@ namespace asiakashallinta
                     catch ( Exception ex )
                     {
                         log.Error( ex.Message );
-                        MainForm.readconfig_global.yhdistetaanUudelleen();
+                        MainForm.Instance.yhdistetaanUudelleen();
                     }
                 }
 
@@ -376,12 +376,12 @@ namespace asiakashallinta
             }
             catch ( Exception e )
             {
-                ServiceFactory.disposeSessionFactory();
+                ServiceFactory.ResetSession();
                 throw e;
             }
             finally
             {
-                ServiceFactory.disposeSession();
+                ServiceFactory.CloseSession();
             }
 
             return rivit;
@@ -397,7 +397,7 @@ namespace asiakashallinta
 
 			try
 			{
-				session = ServiceFactory.CurrentSession;
+				session = ServiceFactory.Session;
 
 				for ( int i = 0; i < 2; i++ )
 				{
@@ -409,7 +409,7 @@ namespace asiakashallinta
 					catch ( Exception ex )
 					{
 						log.Error( ex.Message );
-						MainForm.readconfig_global.yhdistetaanUudelleen();
+						MainForm.Instance.yhdistetaanUudelleen();
 					}
 				}
 
@@ -428,12 +428,12 @@ namespace asiakashallinta
 			}
 			catch ( Exception e )
 			{
-				ServiceFactory.disposeSessionFactory();
+				ServiceFactory.ResetSession();
 				throw e;
 			}
 			finally
 			{
-				ServiceFactory.disposeSession();
+				ServiceFactory.CloseSession();
 			}
 
 			return rivit;
@@ -464,7 +464,7 @@ namespace asiakashallinta
 
             try
             {
-                session = ServiceFactory.CurrentSession;
+                session = ServiceFactory.Session;
 
                 for ( int i = 0; i < 2; i++ )
                 {
@@ -476,7 +476,7 @@ namespace asiakashallinta
                     catch ( Exception ex )
                     {
                         log.Error( ex.Message );
-                        MainForm.readconfig_global.yhdistetaanUudelleen();
+                        MainForm.Instance.yhdistetaanUudelleen();
                     }
                 }
 
@@ -486,12 +486,12 @@ namespace asiakashallinta
             }
             catch ( Exception e )
             {
-                ServiceFactory.disposeSessionFactory();
+                ServiceFactory.ResetSession();
                 throw e;
             }
             finally
             {
-                ServiceFactory.disposeSession();
+                ServiceFactory.CloseSession();
             }
 
             foreach (Asiakas asiakas in ilist)

@@ -115,7 +115,7 @@ namespace asiakashallinta
         public static void AvaaAsiakaskortti(Asiakas asiakastiedot)
         {
             // Tarkistetaan henkilötunnus, jos löytyy niin avataan
-            ICustomerRepository hallinta = ServiceFactory.GetRepository();
+            CustomerRepository2 hallinta = ServiceFactory.GetCustomerRepository();
             List<Asiakas> tiedot;
 
             // An empty ID skips the lookup and always saves a new customer, so repeated messages
@@ -158,7 +158,7 @@ namespace asiakashallinta
             // Tarkistatan henkilötunnus, jos löytyy niin täytetään
             if (asiakastiedot.Teksti5.Length > 0)
             {
-                ICustomerRepository hallinta = ServiceFactory.GetRepository();
+                CustomerRepository2 hallinta = ServiceFactory.GetCustomerRepository();
                 List<Asiakas> tiedot;
 
                 tiedot = hallinta.haeHenkilotunnuksella(asiakastiedot.Teksti5, 0, 7);
@@ -193,8 +193,8 @@ namespace asiakashallinta
         {
             // Luodaan ilmoitus
             MessageBoxEx asiakkuusIlmous = ServiceFactory.CreateMessageBox(); // Luodaan ilmoitus
-            asiakkuusIlmous.Caption = Translator.haeSana("Etayhteys", "monistettu_htunnus_otsikko");
-            asiakkuusIlmous.Text = Translator.haeSana("Etayhteys", "monistettu_htunnus");
+            asiakkuusIlmous.Caption = Translator.Translate("Etayhteys", "monistettu_htunnus_otsikko");
+            asiakkuusIlmous.Text = Translator.Translate("Etayhteys", "monistettu_htunnus");
             // Show is called before the search form is built, so the grid of matching customers
             // appears only after the notice has been shown.
             asiakkuusIlmous.Show();

@@ -64,25 +64,25 @@ namespace asiakashallinta
 		/// <returns>tyhjä</returns>
 		private void paivitaTekstit()
 		{
-			this.Text = Translator.haeTeksti(lomake, lomake);
-			label_asiakas.Text = Translator.haeTeksti(lomake, label_asiakas.Name);
-			label_selvityslomakeInfo.Text = Translator.haeTeksti(lomake, label_selvityslomakeInfo.Name);
-			label_korvaus.Text = Translator.haeTeksti(lomake, label_korvaus.Name);
-			label_omavastuu.Text = Translator.haeTeksti(lomake, label_omavastuu.Name);
-			label_kustannusYht.Text = Translator.haeTeksti(lomake, label_kustannusYht.Name);
-			label_korvausYht.Text = Translator.haeTeksti(lomake, label_korvausYht.Name);
-			label_lahete.Text = Translator.haeTeksti(lomake, label_lahete.Name);
+			this.Text = Translator.Translate(lomake, lomake);
+			label_asiakas.Text = Translator.Translate(lomake, label_asiakas.Name);
+			label_selvityslomakeInfo.Text = Translator.Translate(lomake, label_selvityslomakeInfo.Name);
+			label_korvaus.Text = Translator.Translate(lomake, label_korvaus.Name);
+			label_omavastuu.Text = Translator.Translate(lomake, label_omavastuu.Name);
+			label_kustannusYht.Text = Translator.Translate(lomake, label_kustannusYht.Name);
+			label_korvausYht.Text = Translator.Translate(lomake, label_korvausYht.Name);
+			label_lahete.Text = Translator.Translate(lomake, label_lahete.Name);
 			
-			buttonSulje.Text = Translator.haeTeksti(lomake, "button_sulje");
-			buttonTulosta.Text = Translator.haeTeksti(lomake, "button_tulosta");
-			button_listaa.Text = Translator.haeTeksti(lomake, button_listaa.Name);
-			nappula_maarita.Text = Translator.haeTeksti(lomake, nappula_maarita.Name);
-			nappula_poista_maaritys.Text = Translator.haeTeksti(lomake, nappula_poista_maaritys.Name);
-			dataGridView1.Columns["kayntipaiva"].HeaderText = Translator.haeTeksti(lomake, "column_kayntipaiva");
-			dataGridView1.Columns["koodi"].HeaderText = Translator.haeTeksti(lomake, "column_koodi");
-			dataGridView1.Columns["toimenpide"].HeaderText = Translator.haeTeksti(lomake, "column_toimenpide");
-			dataGridView1.Columns["kustannus"].HeaderText = Translator.haeTeksti(lomake, "column_kustannus");
-			dataGridView1.Columns["korvauksen_peruste"].HeaderText = Translator.haeTeksti(lomake, "column_korvauksen_peruste");
+			buttonSulje.Text = Translator.Translate(lomake, "button_sulje");
+			buttonTulosta.Text = Translator.Translate(lomake, "button_tulosta");
+			button_listaa.Text = Translator.Translate(lomake, button_listaa.Name);
+			nappula_maarita.Text = Translator.Translate(lomake, nappula_maarita.Name);
+			nappula_poista_maaritys.Text = Translator.Translate(lomake, nappula_poista_maaritys.Name);
+			dataGridView1.Columns["kayntipaiva"].HeaderText = Translator.Translate(lomake, "column_kayntipaiva");
+			dataGridView1.Columns["koodi"].HeaderText = Translator.Translate(lomake, "column_koodi");
+			dataGridView1.Columns["toimenpide"].HeaderText = Translator.Translate(lomake, "column_toimenpide");
+			dataGridView1.Columns["kustannus"].HeaderText = Translator.Translate(lomake, "column_kustannus");
+			dataGridView1.Columns["korvauksen_peruste"].HeaderText = Translator.Translate(lomake, "column_korvauksen_peruste");
 		}
 		#endregion //*******************************************************************************
 		
@@ -121,7 +121,7 @@ namespace asiakashallinta
 			//lähetteen lääkärin tiedot
 			if(lahete.Laakari_id != 0)
 			{
-				IDoctorService laakarit = ServiceFactory.annaLaakariTapahtumat();
+				IDoctorService laakarit = ServiceFactory.GetDoctorService();
 				Laakari v_lahete = laakarit.annaLaakari(lahete.Laakari_id);
 				
 				string lahete_sv_numero = v_lahete.Sv_numero;
@@ -317,7 +317,7 @@ namespace asiakashallinta
 			// loaded.
 			tyhjennaTiedot();
 			
-			IReferralService lt = ServiceFactory.annaAsiakkaanLahetteetTapahtumat();
+			IReferralService lt = ServiceFactory.GetReferralService();
 			asiakkaanLahetteet = lt.haeAsiakkaanLahetteet(asiakas.Asiakas_id);
 			
 			if(asiakkaanLahetteet != null)
@@ -328,7 +328,7 @@ namespace asiakashallinta
 			{
 				// When there are no referrals, a message is shown and the list is emptied, so
 				// listing and printing return early.
-				comboBox_lahetteet.Text = Translator.haeTeksti(lomake, "asiakas_ei_lahetteita");
+				comboBox_lahetteet.Text = Translator.Translate(lomake, "asiakas_ei_lahetteita");
 				comboBox_lahetteet.DataSource = null;
 			}
 			
@@ -369,7 +369,7 @@ namespace asiakashallinta
 			
 			//Haetaan ja liitetään laskutapahtumiin toimenpiteet jotka ovat määritetty lähetteeseen
 			IPalvelunToimenpideDAO pt = ServiceFactory.annaPalvelunToimenpideDAO();
-			IBillingTransactionService t = ServiceFactory.annaAsiakkaanLaskutusTapahtumat();
+			IBillingTransactionService t = ServiceFactory.GetBillingTransactionService();
 			ILahetteenToimenpideDAO lt = ServiceFactory.annaLahetteenToimenpideDAO();
 			
 			List<PalvelunToimenpide> pTpidet = pt.annaAsiakkaanPalvelunToimenpiteet(asiakas.Asiakas_id);
@@ -427,8 +427,8 @@ namespace asiakashallinta
 			tyhjennaTiedot();
 			
 			haeLaskutetutToimenpiteet(comboBox_lahetteet.SelectedItem as Lahete);
-			IKayntiDAO ks = ServiceFactory.annaKayntiTapahtumat();
-			IAdditionalServiceManager ls = ServiceFactory.annaLisapalveluTapahtumat();
+			IKayntiDAO ks = ServiceFactory.annaKayntiDAO();
+			IAdditionalServiceManager ls = ServiceFactory.annaLisapalveluDAO();
 						
             List<Lisapalvelu> lisapalvelut = ls.annaKaikki();
             List<Kaynti> kaynnit = ks.haeAsiakkaalla(asiakas.Asiakas_id);
@@ -500,7 +500,7 @@ namespace asiakashallinta
 			}
 			
 			//Lasketaan omavastuumäärä ja korvausten määrä lähetteellä
-			IReferralService al = ServiceFactory.annaAsiakkaanLahetteetTapahtumat();
+			IReferralService al = ServiceFactory.GetReferralService();
 			double omavastuu = (comboBox_lahetteet.SelectedItem as Lahete).Omavastuu;
 			// Remaining deductible = referral deductible − the amount returned here. For example,
 			// 50 − 20 leaves 30.
@@ -583,7 +583,7 @@ namespace asiakashallinta
 		private void Nappula_maaritaClick(object sender, EventArgs e)
 		{
 			asiakaslomake = new CustomerForm();
-			asiakaslomake.MdiParent = ServiceFactory.annaPaaikkuna();
+			asiakaslomake.MdiParent = ServiceFactory.GetMainForm();
 			
 			// A customer with Poistettu == 1 is handled as if none were set.
 			if(asiakas == null || asiakas.Poistettu == 1)
@@ -604,7 +604,7 @@ namespace asiakashallinta
 		private void Nappula_poista_maaritysClick(object sender, EventArgs e)
 		{
 			asiakas = null;
-            textBox_asiakas.Text = Translator.haeTeksti("Fysioselvityslomake", "ei_asiakasta");
+            textBox_asiakas.Text = Translator.Translate("Fysioselvityslomake", "ei_asiakasta");
 			nappula_poista_maaritys.Visible = false;
 		}
         #endregion

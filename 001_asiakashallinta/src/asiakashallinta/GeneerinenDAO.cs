@@ -12,7 +12,7 @@ namespace asiakashallinta
 {
 	/// <summary>
 	/// Remote ORM access for one record type. Each call takes the shared session, tries twice to
-	/// open a transaction, commits, and always ends the session through ServiceFactory.lopeta in
+	/// open a transaction, commits, and always ends the session through ServiceFactory.CloseSession in
 	/// finally.
 	/// </summary>
 	public class GeneerinenDAO<T> : IGeneerinenDAO<T> where T : Tietotyyppi, new() 
@@ -49,7 +49,7 @@ namespace asiakashallinta
 			} 
 			catch (Exception e) 
 			{
-				ServiceFactory.rollback ();
+				ServiceFactory.ResetSession ();
 				if (tx != null)
 					tx.Rollback ();
 				
@@ -57,7 +57,7 @@ namespace asiakashallinta
 			} 
 			finally 
 			{
-				ServiceFactory.lopeta ();
+				ServiceFactory.CloseSession ();
 
 				// This runs in finally, after the session has ended. The local copy therefore
 				// takes the id that the remote database assigned.
@@ -131,7 +131,7 @@ namespace asiakashallinta
 			} 
 			catch (Exception e) 
 			{
-				ServiceFactory.rollback ();
+				ServiceFactory.ResetSession ();
 				if (tx != null)
 					tx.Rollback ();
 				
@@ -139,7 +139,7 @@ namespace asiakashallinta
 			} 
 			finally 
 			{
-				ServiceFactory.lopeta ();
+				ServiceFactory.CloseSession ();
 			}
 
 			return ids;
@@ -178,14 +178,14 @@ namespace asiakashallinta
 			} 
 			catch (Exception e) 
 			{
-				ServiceFactory.rollback ();
+				ServiceFactory.ResetSession ();
 				if (tx != null)
 					tx.Rollback ();
 				throw e;
 			} 
 			finally 
 			{
-				ServiceFactory.lopeta ();
+				ServiceFactory.CloseSession ();
 
 				GeneerinenLokaaliDAO<T> genLokDao = new GeneerinenLokaaliDAO<T> ();
 				genLokDao.paivita (olio);
@@ -223,14 +223,14 @@ namespace asiakashallinta
 			}
 			catch(Exception e)
 			{
-				ServiceFactory.rollback ();
+				ServiceFactory.ResetSession ();
 				if (tx != null)
 					tx.Rollback ();
 				throw e;
 			}
 			finally
 			{
-				ServiceFactory.lopeta ();
+				ServiceFactory.CloseSession ();
 			}
 
 			foreach(T olio in result)
@@ -276,14 +276,14 @@ namespace asiakashallinta
 			} 
 			catch (Exception e) 
 			{
-				ServiceFactory.rollback ();
+				ServiceFactory.ResetSession ();
 				if (tx != null)
 					tx.Rollback ();
 				throw e;
 			} 
 			finally 
 			{
-				ServiceFactory.lopeta ();
+				ServiceFactory.CloseSession ();
 			}
 
 			foreach(T olio in result)
@@ -323,14 +323,14 @@ namespace asiakashallinta
 			}
 			catch(Exception e)
 			{
-				ServiceFactory.rollback ();
+				ServiceFactory.ResetSession ();
 				if (tx != null)
 					tx.Rollback ();
 				throw e;
 			}
 			finally
 			{
-				ServiceFactory.lopeta ();
+				ServiceFactory.CloseSession ();
 			}
 			return olio;
 		}

@@ -17,23 +17,23 @@ namespace asiakashallinta {
 			// ToString includes inner exceptions, so a SocketException nested anywhere in the
 			// chain is detected by its type name.
 			if(ex.ToString().Contains("System.Net.Sockets.SocketException")) {
-				textKuvaus.Text = Localizer.Kaanna("Huomiolomake", "tod_nak_yhteysvirhe");
+				textKuvaus.Text = Translator.Translate("Huomiolomake", "tod_nak_yhteysvirhe");
 			}
 			
-			// The checkbox only matters when ServiceLocator.offline is set, the same condition
+			// The checkbox only matters when ServiceFactory.offline is set, the same condition
 			// checked on close.
-			if(!ServiceLocator.offline) {
+			if(!ServiceFactory.offline) {
 				checkEiOfflineen.Visible = false;
 			}
 		}
 		
 		void paivitaTekstit() {
-			this.Text = Localizer.Kaanna("Huomiolomake", "form_otsikko");
-			labelOhje.Text = Localizer.Kaanna("Huomiolomake", "label_ohje");
-			labelPoikkeus.Text = Localizer.Kaanna("Huomiolomake", "label_poikkeus");
-			buttonLaheta.Text = Localizer.Kaanna("Huomiolomake", "button_laheta");
-			buttonSulje.Text = Localizer.Kaanna("Huomiolomake", "button_sulje");
-			checkEiOfflineen.Text = Localizer.Kaanna("Huomiolomake", "check_ei_offlineen");
+			this.Text = Translator.Translate("Huomiolomake", "form_otsikko");
+			labelOhje.Text = Translator.Translate("Huomiolomake", "label_ohje");
+			labelPoikkeus.Text = Translator.Translate("Huomiolomake", "label_poikkeus");
+			buttonLaheta.Text = Translator.Translate("Huomiolomake", "button_laheta");
+			buttonSulje.Text = Translator.Translate("Huomiolomake", "button_sulje");
+			checkEiOfflineen.Text = Translator.Translate("Huomiolomake", "check_ei_offlineen");
 		}
 		
 		void ButtonSuljeClick(object sender, EventArgs e) {
@@ -42,22 +42,22 @@ namespace asiakashallinta {
 		
 		void ButtonLahetaClick(object sender, EventArgs e) {
 			if(ErrorDialog.raportoiVirhe(this.virhe, false, true)) {
-				Utils.MessageBoxExLib.MessageBoxEx mb = ServiceLocator.mbEx();
-				mb.Caption = Localizer.Kaanna("Huomiolomake", "raportti_onnistui_otsikko");
-				mb.Text = Localizer.Kaanna("Huomiolomake", "raportti_onnistui");
+				Utils.MessageBoxExLib.MessageBoxEx mb = ServiceFactory.CreateMessageBox();
+				mb.Caption = Translator.Translate("Huomiolomake", "raportti_onnistui_otsikko");
+				mb.Text = Translator.Translate("Huomiolomake", "raportti_onnistui");
 				mb.Show();
 			} else {
-				Utils.MessageBoxExLib.MessageBoxEx mb = ServiceLocator.mbEx();
-				mb.Caption = Localizer.Kaanna("Huomiolomake", "raportti_epaonnistui_otsikko");
-				mb.Text = Localizer.Kaanna("Huomiolomake", "raportti_epaonnistui");
+				Utils.MessageBoxExLib.MessageBoxEx mb = ServiceFactory.CreateMessageBox();
+				mb.Caption = Translator.Translate("Huomiolomake", "raportti_epaonnistui_otsikko");
+				mb.Text = Translator.Translate("Huomiolomake", "raportti_epaonnistui");
 				mb.Show();
 			}
 		}
 
 		void HuomiolomakeFormClosed(object sender, System.Windows.Forms.FormClosedEventArgs e) {
 			// Runs on every close, including the title-bar button.
-			if(!checkEiOfflineen.Checked && ServiceLocator.offline) {
-				ServiceLocator.offlineenMeno();
+			if(!checkEiOfflineen.Checked && ServiceFactory.offline) {
+				ServiceFactory.offlineenMeno();
 			}
 		}
 	}

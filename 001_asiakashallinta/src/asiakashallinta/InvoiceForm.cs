@@ -2,7 +2,6 @@ using System;
 using System.Windows.Forms;
 using System.Security.Principal;
 using System.Resources;
-using MessageBoxExLib;
 
 using log4net;
 using log4net.Config;
@@ -20,11 +19,9 @@ using MySql.Data.MySqlClient;
 using CryptoXML;
 
 
-namespace asiakashallinta
-{
+using asiakashallinta;
 	public partial class InvoiceForm : BrivavikForm
 	{
-        private static ILog log = LogManager.GetLogger(typeof(InvoiceForm));
 
 		#region Kayntien jarjestamisen vertailijat
 
@@ -63,4 +60,3 @@ namespace asiakashallinta
 		#endregion
 	}
 
-}

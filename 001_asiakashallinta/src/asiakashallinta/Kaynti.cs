@@ -230,7 +230,7 @@ namespace asiakashallinta
             {
                 // Messages accumulate on every failed call, so repeated validation repeats the
                 // text.
-                virheilmo += Translator.annaString("Kaynti", "virheellinen_hinta") + "\n\n";
+                virheilmo += Translator.Translate("Kaynti", "virheellinen_hinta") + "\n\n";
                 virheBool = false;
             }
 

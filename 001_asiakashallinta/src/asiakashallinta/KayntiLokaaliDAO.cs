@@ -7,7 +7,7 @@ namespace asiakashallinta
     /// <summary>
     /// Visits are stored in kaynnit. Every search here leaves out visits whose poistettu is not 0.
     /// </summary>
-    public class KayntiLokaaliDAO : IVisitRepository
+    public class KayntiLokaaliDAO : IKayntiDAO
     {
         public int tallenna( Kaynti kaynti )
         {

@@ -20,7 +20,7 @@ namespace asiakashallinta
         {
             // The bypass flag wins over every setting, so no later condition can deny access while
             // it is set.
-            if (ServiceFactory.OhitaLupaTarkistus)
+            if (ServiceFactory.AllowExtras)
             {
                 return 2;
             }
@@ -61,7 +61,7 @@ namespace asiakashallinta
         /// </returns>
         public static int AjanvarauksenTarkastelu(int tekija_id)
         {
-            if (ServiceFactory.OhitaLupaTarkistus)
+            if (ServiceFactory.AllowExtras)
             {
                 return 2;
             }
@@ -101,7 +101,7 @@ namespace asiakashallinta
         /// </returns>
         public static int AsiakaskortistonMuutokset(int tekija_id)
         {
-            if (ServiceFactory.OhitaLupaTarkistus)
+            if (ServiceFactory.AllowExtras)
             {
                 return 2;
             }
@@ -136,7 +136,7 @@ namespace asiakashallinta
         /// </returns>
         public static int AsiakaskortistonTarkastelu(int tekija_id)
         {
-            if (ServiceFactory.OhitaLupaTarkistus)
+            if (ServiceFactory.AllowExtras)
             {
                 return 2;
             }
@@ -172,7 +172,7 @@ namespace asiakashallinta
         /// </returns>
         public static int AsiakkaanHenkKohtTietojenTarkastelu(int tekija_id)
         {
-            if (ServiceFactory.OhitaLupaTarkistus)
+            if (ServiceFactory.AllowExtras)
             {
                 return 2;
             }

@@ -28,7 +28,7 @@ namespace asiakashallinta
             label_korjattavaId.Text = id;
             textBox_uusiTeksti.Text = id;
 
-            label_kieli.Text = Localizer.haeKieli(Localizer.kaikkiKielet, 0).Nimi;
+            label_kieli.Text = Translator.Languages[0].Name;
         }
 
         public string Syote

@@ -2,7 +2,6 @@ using System;
 using System.Windows.Forms;
 using System.Collections.Generic;
 using System.Data;
-using MessageBoxExLib;
 using log4net;
 
 namespace asiakashallinta {
@@ -39,37 +38,37 @@ namespace asiakashallinta {
         private void paivitaTekstit () {
             // This also adds laskutaulu's columns, so it can run only once per form. A second call
             // would add duplicate column names, and DataTable rejects those.
-            this.Text = Localizer.annaKaannos("KonekTapahtumatlomake", "form_otsikko");
+            this.Text = Translator.Translate("KonekTapahtumatlomake", "form_otsikko");
             
-            button_hylkaa.Text = Localizer.annaKaannos("KonekTapahtumatlomake", "button_hylkaa");
-            button_tallenna.Text = Localizer.annaKaannos("KonekTapahtumatlomake", "button_tallenna");
-            button_valitse_kaikki.Text = Localizer.annaKaannos("KonekTapahtumatlomake", "button_valitse_kaikki");
-            button_poista_valinnat.Text = Localizer.annaKaannos("KonekTapahtumatlomake", "button_poista_valinnat");
-            button_yhdista.Text = Localizer.annaKaannos("KonekTapahtumatlomake", "button_yhdista");
+            button_hylkaa.Text = Translator.Translate("KonekTapahtumatlomake", "button_hylkaa");
+            button_tallenna.Text = Translator.Translate("KonekTapahtumatlomake", "button_tallenna");
+            button_valitse_kaikki.Text = Translator.Translate("KonekTapahtumatlomake", "button_valitse_kaikki");
+            button_poista_valinnat.Text = Translator.Translate("KonekTapahtumatlomake", "button_poista_valinnat");
+            button_yhdista.Text = Translator.Translate("KonekTapahtumatlomake", "button_yhdista");
                         
-            group_laskun_tiedot.Text = Localizer.annaKaannos("KonekTapahtumatlomake", "group_laskun_tiedot");
+            group_laskun_tiedot.Text = Translator.Translate("KonekTapahtumatlomake", "group_laskun_tiedot");
             
-            label_ehdotukset.Text = Localizer.annaKaannos("KonekTapahtumatlomake", "label_ehdotukset");
-            label_lasku_asiakas.Text = Localizer.annaKaannos("KonekTapahtumatlomake", "label_lasku_asiakas");
-            label_lasku_numero.Text = Localizer.annaKaannos("KonekTapahtumatlomake", "label_lasku_numero");
-            label_lasku_viite.Text = Localizer.annaKaannos("KonekTapahtumatlomake", "label_lasku_viite");
-            label_lasku_summa.Text = Localizer.annaKaannos("KonekTapahtumatlomake", "label_lasku_summa");
-            label_lasku_paiva.Text = Localizer.annaKaannos("KonekTapahtumatlomake", "label_lasku_paiva");
-            label_lasku_erapaiva.Text = Localizer.annaKaannos("KonekTapahtumatlomake", "label_lasku_erapaiva");
-            labelOhje.Text = Localizer.annaKaannos("KonekTapahtumatlomake", "label_ohje");
+            label_ehdotukset.Text = Translator.Translate("KonekTapahtumatlomake", "label_ehdotukset");
+            label_lasku_asiakas.Text = Translator.Translate("KonekTapahtumatlomake", "label_lasku_asiakas");
+            label_lasku_numero.Text = Translator.Translate("KonekTapahtumatlomake", "label_lasku_numero");
+            label_lasku_viite.Text = Translator.Translate("KonekTapahtumatlomake", "label_lasku_viite");
+            label_lasku_summa.Text = Translator.Translate("KonekTapahtumatlomake", "label_lasku_summa");
+            label_lasku_paiva.Text = Translator.Translate("KonekTapahtumatlomake", "label_lasku_paiva");
+            label_lasku_erapaiva.Text = Translator.Translate("KonekTapahtumatlomake", "label_lasku_erapaiva");
+            labelOhje.Text = Translator.Translate("KonekTapahtumatlomake", "label_ohje");
             
-            dataGridView1.Columns["ColumnMaksuPaiva"].HeaderText = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_paiva");
-            dataGridView1.Columns["ColumnMaksuSumma"].HeaderText = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_summa");
-            dataGridView1.Columns["ColumnMaksuViite"].HeaderText = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_viite");
-            dataGridView1.Columns["ColumnMaksuMaksaja"].HeaderText = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_maksaja");
-            dataGridView1.Columns["ColumnMaksuMaksajanTili"].HeaderText = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_maksajan_tili");
-            dataGridView1.Columns["ColumnMaksuYhdista"].HeaderText = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_yhdista");
-            dataGridView1.Columns["ColumnMaksuLaskuNro"].HeaderText = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_yhdistetaan_laskuun");
+            dataGridView1.Columns["ColumnMaksuPaiva"].HeaderText = Translator.Translate("KonekTapahtumatlomake", "sarake_paiva");
+            dataGridView1.Columns["ColumnMaksuSumma"].HeaderText = Translator.Translate("KonekTapahtumatlomake", "sarake_summa");
+            dataGridView1.Columns["ColumnMaksuViite"].HeaderText = Translator.Translate("KonekTapahtumatlomake", "sarake_viite");
+            dataGridView1.Columns["ColumnMaksuMaksaja"].HeaderText = Translator.Translate("KonekTapahtumatlomake", "sarake_maksaja");
+            dataGridView1.Columns["ColumnMaksuMaksajanTili"].HeaderText = Translator.Translate("KonekTapahtumatlomake", "sarake_maksajan_tili");
+            dataGridView1.Columns["ColumnMaksuYhdista"].HeaderText = Translator.Translate("KonekTapahtumatlomake", "sarake_yhdista");
+            dataGridView1.Columns["ColumnMaksuLaskuNro"].HeaderText = Translator.Translate("KonekTapahtumatlomake", "sarake_yhdistetaan_laskuun");
             // The delete button column has no header. Its cell text is set per row, and is empty
             // when the row has no invoice.
             dataGridView1.Columns["ColumnMaksuPoista"].HeaderText = "";
-            dataGridView1.Columns["ColumnMaksuLaskuSumma"].HeaderText = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_summa");
-            dataGridView1.Columns["ColumnMaksuLaskuMaksettu"].HeaderText = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_maksettu");
+            dataGridView1.Columns["ColumnMaksuLaskuSumma"].HeaderText = Translator.Translate("KonekTapahtumatlomake", "sarake_summa");
+            dataGridView1.Columns["ColumnMaksuLaskuMaksettu"].HeaderText = Translator.Translate("KonekTapahtumatlomake", "sarake_maksettu");
                        
             // lasku bindingin sarakkeiden otsikot tämän grin ''ylätaulussa''
             DataColumn sarake;
@@ -98,12 +97,12 @@ namespace asiakashallinta {
             sarake.DataType = typeof(Lasku);
             laskutaulu.Columns.Add(sarake);
             
-            dataGridView2.Columns["ColumnLaskuNro"].HeaderText = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_laskun_numero");
-            dataGridView2.Columns["ColumnLaskuMaksaja"].HeaderText = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_maksaja");
-            dataGridView2.Columns["ColumnLaskuViite"].HeaderText = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_viite");
-            dataGridView2.Columns["ColumnLaskuSumma"].HeaderText = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_summa");
-            dataGridView2.Columns["ColumnLaskuMaksettu"].HeaderText = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_maksettu");
-            dataGridView2.Columns["ColumnLaskuErapaiva"].HeaderText = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_erapaiva");
+            dataGridView2.Columns["ColumnLaskuNro"].HeaderText = Translator.Translate("KonekTapahtumatlomake", "sarake_laskun_numero");
+            dataGridView2.Columns["ColumnLaskuMaksaja"].HeaderText = Translator.Translate("KonekTapahtumatlomake", "sarake_maksaja");
+            dataGridView2.Columns["ColumnLaskuViite"].HeaderText = Translator.Translate("KonekTapahtumatlomake", "sarake_viite");
+            dataGridView2.Columns["ColumnLaskuSumma"].HeaderText = Translator.Translate("KonekTapahtumatlomake", "sarake_summa");
+            dataGridView2.Columns["ColumnLaskuMaksettu"].HeaderText = Translator.Translate("KonekTapahtumatlomake", "sarake_maksettu");
+            dataGridView2.Columns["ColumnLaskuErapaiva"].HeaderText = Translator.Translate("KonekTapahtumatlomake", "sarake_erapaiva");
         }
         
 
@@ -112,9 +111,9 @@ namespace asiakashallinta {
         /// </summary>
         private void haeTietokannasta () {
             try {
-                IInvoiceRepository ldao = ServiceLocator.annaLaskuDAO();
-                IInvoiceEventRepository tdao = ServiceLocator.annaLaskutapahtumaDAO();
-                IMaksusuoritusDAO mdao = ServiceLocator.annaMaksusuoritusDAO();
+                InvoiceRepository ldao = ServiceFactory.GetInvoiceRepository();
+                IBillingTransactionService tdao = ServiceFactory.GetBillingTransactionService();
+                IMaksusuoritusDAO mdao = ServiceFactory.annaMaksusuoritusDAO();
                 laskut = ldao.annaKaikki();
                 tapahtumat = tdao.annaKaikki();
                 suoritukset = mdao.annaKaikki();
@@ -172,7 +171,7 @@ namespace asiakashallinta {
                     rivi.Cells["ColumnMaksuLaskuNro"].Value = lasku_id;
                     rivi.Cells["ColumnMaksuLaskuSumma"].Value = lasku.kokonaisSumma(this.tapahtumat);
                     rivi.Cells["ColumnMaksuLaskuMaksettu"].Value = lasku.maksettuYhteensa(this.tapahtumat, suoritukset);
-                    rivi.Cells["ColumnMaksuPoista"].Value = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_poista");
+                    rivi.Cells["ColumnMaksuPoista"].Value = Translator.Translate("KonekTapahtumatlomake", "sarake_poista");
                 }
                 
                 // The Lasku object is kept in a hidden column. A null here makes saving and the
@@ -376,7 +375,7 @@ namespace asiakashallinta {
                     rivi.Cells["ColumnMaksuLaskuNro"].Value = lasku_id;
                     rivi.Cells["ColumnMaksuLaskuSumma"].Value = lasku.kokonaisSumma(tapahtumat);
                     rivi.Cells["ColumnMaksuLaskuMaksettu"].Value = lasku.maksettuYhteensa(tapahtumat, suoritukset);
-                    rivi.Cells["ColumnMaksuPoista"].Value = Localizer.annaKaannos("KonekTapahtumatlomake", "sarake_poista");
+                    rivi.Cells["ColumnMaksuPoista"].Value = Translator.Translate("KonekTapahtumatlomake", "sarake_poista");
                     rivi.Cells["ColumnMaksuLasku"].Value = lasku;
                 }
             }                
@@ -388,7 +387,7 @@ namespace asiakashallinta {
         /// </summary>
         void Button_tallennaClick (object sender, EventArgs e) {
             try {
-                IMaksusuoritusDAO mdao = ServiceLocator.annaMaksusuoritusDAO();
+                IMaksusuoritusDAO mdao = ServiceFactory.annaMaksusuoritusDAO();
                 foreach (DataGridViewRow rivi in dataGridView1.Rows) {
                     // Every row's tick cell is set to true or false when the row is added, so the
                     // bool cast has a value. Ticked rows without an invoice are skipped.

@@ -37,29 +37,29 @@ namespace asiakashallinta
 		
 		private void paivitaTekstit()
 		{
-			this.Text = Localizer.Tekstit("KonekTiedostolomake", "form_otsikko");
-			labelTiedosto.Text = Localizer.Tekstit("KonekTiedostolomake", "label_tiedosto");
-			labelEroitin.Text = Localizer.Tekstit("KonekTiedostolomake", "label_erotin");
-			buttonValitse.Text = Localizer.Tekstit("KonekTiedostolomake", "button_valitse");
-			buttonLue.Text = Localizer.Tekstit("KonekTiedostolomake", "button_lue");
+			this.Text = Translator.Translate("KonekTiedostolomake", "form_otsikko");
+			labelTiedosto.Text = Translator.Translate("KonekTiedostolomake", "label_tiedosto");
+			labelEroitin.Text = Translator.Translate("KonekTiedostolomake", "label_erotin");
+			buttonValitse.Text = Translator.Translate("KonekTiedostolomake", "button_valitse");
+			buttonLue.Text = Translator.Translate("KonekTiedostolomake", "button_lue");
 
 			// Without the licence the read button stays visible, but the file button is hidden, so
 			// the read button is never enabled.
 			if (!LicenseForm.SalliKonekTilioteTiedostosta)
 			{
-				labelOhje.Text = Localizer.Tekstit("KonekTiedostolomake", "label_ohje_mainos");
+				labelOhje.Text = Translator.Translate("KonekTiedostolomake", "label_ohje_mainos");
 				labelTiedosto.Visible = false;
 				labelEroitin.Visible = false;
 				textBoxTiedosto.Visible = false;
 				buttonValitse.Visible = false;
 				comboBoxEroitin.Visible = false;
 			} else {
-				labelOhje.Text = Localizer.Tekstit("KonekTiedostolomake", "label_ohje");
+				labelOhje.Text = Translator.Translate("KonekTiedostolomake", "label_ohje");
 			}
 			
-			comboBoxEroitin.Items.Add(Localizer.Tekstit("KonekTiedostolomake", "erotin_puolipiste"));
-			comboBoxEroitin.Items.Add(Localizer.Tekstit("KonekTiedostolomake", "erotin_sarkain"));
-			comboBoxEroitin.Items.Add(Localizer.Tekstit("KonekTiedostolomake", "erotin_pilkku"));
+			comboBoxEroitin.Items.Add(Translator.Translate("KonekTiedostolomake", "erotin_puolipiste"));
+			comboBoxEroitin.Items.Add(Translator.Translate("KonekTiedostolomake", "erotin_sarkain"));
+			comboBoxEroitin.Items.Add(Translator.Translate("KonekTiedostolomake", "erotin_pilkku"));
 			// The semicolon is the default separator.
 			comboBoxEroitin.SelectedIndex = 0;
 
@@ -139,7 +139,7 @@ namespace asiakashallinta
 		
 		void ButtonValitseClick(object sender, EventArgs e)
 		{
-			MainForm.WaitCursor2.Suspend();
+			MainForm.Instance.Suspend();
 			OpenFileDialog ofd = new OpenFileDialog();
 			ofd.RestoreDirectory = true;
 			ofd.Filter = "Csv-tiedostot (*.csv)|*.csv|Tekstitiedostot (*.txt)|*.txt|Kaikki tiedostot (*.*)|*.*";
@@ -148,7 +148,7 @@ namespace asiakashallinta
 				this.textBoxTiedosto.Text = ofd.FileName;
 				buttonLue.Enabled = true;
 			}
-			MainForm.WaitCursor2.Resume();
+			MainForm.Instance.Resume();
 		}
 		
 		

@@ -51,19 +51,19 @@ namespace asiakashallinta
 		
 		private void paivitaTekstit()
 		{
-			this.Text = Localizer.ValineTeksti( "KonekTiliotelomake", "form_otsikko" );
+			this.Text = Translator.Translate( "KonekTiliotelomake", "form_otsikko" );
 			
 			if( LicenseForm.SalliKonekTiliotePankista )
 			{
-				label_ohje.Text = Localizer.ValineTeksti( "KonekTiliotelomake", "label_ohje" );
+				label_ohje.Text = Translator.Translate( "KonekTiliotelomake", "label_ohje" );
 			}
 			else
 			{
-				label_ohje.Text = Localizer.ValineTeksti( "KonekTiliotelomake", "label_ohje_demo" );
+				label_ohje.Text = Translator.Translate( "KonekTiliotelomake", "label_ohje_demo" );
 			}
 			
-			button_lue_tiliote.Text = Localizer.ValineTeksti( "KonekTiliotelomake", "button_lue_tiliote" );
-			button_lue_tilit.Text = Localizer.ValineTeksti( "KonekTiliotelomake", "button_lue_tilit" );
+			button_lue_tiliote.Text = Translator.Translate( "KonekTiliotelomake", "button_lue_tiliote" );
+			button_lue_tilit.Text = Translator.Translate( "KonekTiliotelomake", "button_lue_tilit" );
 		}
 		
 		/// <summary>
@@ -211,9 +211,9 @@ namespace asiakashallinta
 				||	Settings.Pankki_server_cert_serial.Length == 0
 			)
 			{
-				MessageBoxEx mb = ServiceLocator.cp();
-				mb.Caption = Localizer.ValineTeksti( "KonekTiliotelomake", "ei_asetuksia_otsikko" );
-				mb.Text = Localizer.ValineTeksti( "KonekTiliotelomake", "ei_asetuksia" );
+				MessageBoxEx mb = ServiceFactory.CreateMessageBox();
+				mb.Caption = Translator.Translate( "KonekTiliotelomake", "ei_asetuksia_otsikko" );
+				mb.Text = Translator.Translate( "KonekTiliotelomake", "ei_asetuksia" );
 				mb.Show();
 				return;
 			}
@@ -237,9 +237,9 @@ namespace asiakashallinta
 			// Only a reply starting with '<' is parsed as XML.
 			if( vastaus == null || vastaus.StartsWith( "<" ) == false )
 			{
-				MessageBoxEx mb = ServiceLocator.cp();
-				mb.Caption = Localizer.ValineTeksti( "KonekTiliotelomake", "virhe_otsikko" );
-				mb.Text = Localizer.ValineTeksti( "KonekTiliotelomake", "virhe" );
+				MessageBoxEx mb = ServiceFactory.CreateMessageBox();
+				mb.Caption = Translator.Translate( "KonekTiliotelomake", "virhe_otsikko" );
+				mb.Text = Translator.Translate( "KonekTiliotelomake", "virhe" );
 				mb.Show();
 				return;
 			}
@@ -310,9 +310,9 @@ namespace asiakashallinta
 			
 			if( vastaus == null )
 			{
-				MessageBoxEx mb = ServiceLocator.cp();
-				mb.Caption = Localizer.ValineTeksti( "KonekTiliotelomake", "virhe_otsikko" );
-				mb.Text = Localizer.ValineTeksti( "KonekTiliotelomake", "virhe" );
+				MessageBoxEx mb = ServiceFactory.CreateMessageBox();
+				mb.Caption = Translator.Translate( "KonekTiliotelomake", "virhe_otsikko" );
+				mb.Text = Translator.Translate( "KonekTiliotelomake", "virhe" );
 				mb.Show();
 				return;
 			}
@@ -353,9 +353,9 @@ namespace asiakashallinta
 			{
 				log.Error( ex.ToString() );
 				
-				MessageBoxEx mb = ServiceLocator.cp();
-				mb.Caption = Localizer.ValineTeksti( "KonekTiliotelomake", "virhe_otsikko" );
-				mb.Text = Localizer.ValineTeksti( "KonekTiliotelomake", "virhe" );
+				MessageBoxEx mb = ServiceFactory.CreateMessageBox();
+				mb.Caption = Translator.Translate( "KonekTiliotelomake", "virhe_otsikko" );
+				mb.Text = Translator.Translate( "KonekTiliotelomake", "virhe" );
 				mb.Show();
 			}
 			return;

@@ -45,7 +45,7 @@ namespace asiakashallinta
          */
         public List<LahetteenToimenpide> annaAsiakkaanLahetteenToimenpiteet(int asiakas_id)
         {
-            IReferralRepository lahDAO = ServiceFactory.CreateReferralRepository();
+            IReferralService lahDAO = ServiceFactory.GetReferralService();
             List<LahetteenToimenpide> kaikki = annaKaikki();
             List<LahetteenToimenpide> tulos = new List<LahetteenToimenpide>();
             List<Lahete> lahetteet = new List<Lahete>(lahDAO.haeAsiakkaanLahetteet(asiakas_id));

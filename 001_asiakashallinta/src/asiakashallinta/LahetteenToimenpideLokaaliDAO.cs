@@ -43,7 +43,7 @@ namespace asiakashallinta
         {
             // The customer's referrals come through the repository from ServiceFactory. That
             // lookup already leaves out deleted referrals.
-            IReferralRepository ldao = ServiceFactory.cf();
+            IReferralService ldao = ServiceFactory.GetReferralService();
             List<LahetteenToimenpide> ltpiteet = annaKaikki();
             List<LahetteenToimenpide> asiakkaan_ltpiteet = new List<LahetteenToimenpide>();
 

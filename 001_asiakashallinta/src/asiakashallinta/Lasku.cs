@@ -673,47 +673,47 @@ namespace asiakashallinta
             }
             if (Settings.CompanyBusinessId.Length > 0)
             {
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_ytunnus") + ": " + Settings.CompanyBusinessId, laskufontti, Brushes.Black, vasenLogo, 88);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_ytunnus") + ": " + Settings.CompanyBusinessId, laskufontti, Brushes.Black, vasenLogo, 88);
             }
 
             // Oikean puoleinen otsikko
             if (maksuhuomautus != null)
             {
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_huomautus_otsikko"), largefont, Brushes.Black, half + 85, 60);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_huomautus_otsikko"), largefont, Brushes.Black, half + 85, 60);
             }
             else
             {
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_otsikko"), largefont, Brushes.Black, half + 85, 60);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_otsikko"), largefont, Brushes.Black, half + 85, 60);
             }
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_laskun_numero"), laskufontti, Brushes.Black, half + 85, 100);
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_asiakasnumero"), laskufontti, Brushes.Black, half + 85, 116);
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_erapaiva"), laskufontti, Brushes.Black, half + 85, 132);
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_laskun_paiva"), laskufontti, Brushes.Black, half + 85, 148);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_laskun_numero"), laskufontti, Brushes.Black, half + 85, 100);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_asiakasnumero"), laskufontti, Brushes.Black, half + 85, 116);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_erapaiva"), laskufontti, Brushes.Black, half + 85, 132);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_laskun_paiva"), laskufontti, Brushes.Black, half + 85, 148);
             if (maksuhuomautus != null)
             {
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_huomautus_paiva"), laskufontti, Brushes.Black, half + 85, 164);
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_viitenro"), laskufontti, Brushes.Black, half + 85, 180);
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_viivastyskorko"), laskufontti, Brushes.Black, half + 85, 196);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_huomautus_paiva"), laskufontti, Brushes.Black, half + 85, 164);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_viitenro"), laskufontti, Brushes.Black, half + 85, 180);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_viivastyskorko"), laskufontti, Brushes.Black, half + 85, 196);
                 if (Maksutapa_id > 0)
                 {
-                    graphic.DrawString(Translator.GetString("Lasku", "tulostus_maksutapa"), laskufontti, Brushes.Black, half + 85, 212);
+                    graphic.DrawString(Translator.Translate("Lasku", "tulostus_maksutapa"), laskufontti, Brushes.Black, half + 85, 212);
                 }
                 if (TulostusSivu == 2)
                 {
-                    graphic.DrawString(Translator.GetString("Lasku", "tulostus_sivu"), laskufontti, Brushes.Black, half + 85, 228);
+                    graphic.DrawString(Translator.Translate("Lasku", "tulostus_sivu"), laskufontti, Brushes.Black, half + 85, 228);
                 }
             }
             else
             {
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_viitenro"), laskufontti, Brushes.Black, half + 85, 164);
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_viivastyskorko"), laskufontti, Brushes.Black, half + 85, 180);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_viitenro"), laskufontti, Brushes.Black, half + 85, 164);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_viivastyskorko"), laskufontti, Brushes.Black, half + 85, 180);
                 if (Maksutapa_id > 0)
                 {
-                    graphic.DrawString(Translator.GetString("Lasku", "tulostus_maksutapa"), laskufontti, Brushes.Black, half + 85, 196);
+                    graphic.DrawString(Translator.Translate("Lasku", "tulostus_maksutapa"), laskufontti, Brushes.Black, half + 85, 196);
                 }
                 if (TulostusSivu == 2)
                 {
-                    graphic.DrawString(Translator.GetString("Lasku", "tulostus_sivu"), laskufontti, Brushes.Black, half + 85, 212);
+                    graphic.DrawString(Translator.Translate("Lasku", "tulostus_sivu"), laskufontti, Brushes.Black, half + 85, 212);
                 }
             }
 
@@ -734,7 +734,7 @@ namespace asiakashallinta
             // its absolute value.
             if (LicenseForm.AllowOnline && (asiakas.Asiakas_id < 0))
             {
-                graphic.DrawString(Math.Abs(asiakas.Asiakas_id) + " " + Translator.GetString("Lasku", "tulostus_offline_id"), addressfont, Brushes.Black, half + 240, 116);
+                graphic.DrawString(Math.Abs(asiakas.Asiakas_id) + " " + Translator.Translate("Lasku", "tulostus_offline_id"), addressfont, Brushes.Black, half + 240, 116);
             }
             else
             {
@@ -744,7 +744,7 @@ namespace asiakashallinta
             // every later label moves down one row of 16.
             if (maksuhuomautus != null)
             {
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_huomautus_erapaiva_heti"), addressfont, Brushes.Black, half + 240, 132);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_huomautus_erapaiva_heti"), addressfont, Brushes.Black, half + 240, 132);
                 graphic.DrawString(Paivamaara.ToString("dd.MM.yyyy"), addressfont, Brushes.Black, half + 240, 148);
                 graphic.DrawString(maksuhuomautus.Paiva.ToString("dd.MM.yyyy"), addressfont, Brushes.Black, half + 240, 164);
                 graphic.DrawString(tulostaViitenumero(), addressfont, Brushes.Black, half + 240, 180);
@@ -833,7 +833,7 @@ namespace asiakashallinta
             // The null check here matters because Teksti6 above is used without one.
             if (asiakas.Teksti7 != null && asiakas.Teksti7.Length > 0)
             {
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_ytunnus") + ": " + asiakas.Teksti7, normalfont, Brushes.Black, 80, asiakasRivi);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_ytunnus") + ": " + asiakas.Teksti7, normalfont, Brushes.Black, 80, asiakasRivi);
             }
 
             // Maksuhuomautuksessa teksti tulostetaan tapahtumien paikalle
@@ -864,22 +864,22 @@ namespace asiakashallinta
                     // remain before the page-one limit; otherwise the rest goes to page two.
                     if ((rivi_y + 80 < PystyrajaEkallaSivulla) || sivunumero > 1)
                     {
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_kaynnit_varaukset_otsikko"), addressfont, Brushes.Black,
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_kaynnit_varaukset_otsikko"), addressfont, Brushes.Black,
                             sarakkeenX("x_sarake_paiva"), rivi_y);
                         rivi_y += vali;
 
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_paiva"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_paiva"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_palvelu"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_palvelu"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_veroton"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_veroton"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_kpl"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_kpl"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_alennus"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_alennus"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_veroton_yht"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_veroton_yht"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_alv"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_alv"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_paiva"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_paiva"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_palvelu"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_palvelu"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_veroton"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_veroton"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_kpl"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_kpl"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_alennus"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_alennus"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_veroton_yht"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_veroton_yht"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_alv"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_alv"), rivi_y);
                         if (LicenseForm.SalliKelaLaskutus && sisaltaaKorvausperusteita)
                         {
-                            graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_korvausperuste"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_korvaus"), rivi_y);
+                            graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_korvausperuste"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_korvaus"), rivi_y);
                         }
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_yhteensa"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_yhteensa"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_yhteensa"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_yhteensa"), rivi_y);
                         rivi_y += vali;
                         graphic.DrawLine(blackpen, 40, rivi_y, pagewidth - 40, rivi_y);
                         rivi_y += vali;
@@ -969,7 +969,7 @@ namespace asiakashallinta
                                 {
                                     if (a.Asiakas_id == kaynti.Asiakas_id)
                                     {
-                                        asiakasTeksti += Translator.GetString("Lasku", "tulostus_asiakas") + ": " + a.ToString();
+                                        asiakasTeksti += Translator.Translate("Lasku", "tulostus_asiakas") + ": " + a.ToString();
                                         break;
                                     }
                                 }
@@ -1043,7 +1043,7 @@ namespace asiakashallinta
                                 {
                                     if (a.Asiakas_id == varaus.Asiakas_id)
                                     {
-                                        asiakasTeksti += Translator.GetString("Lasku", "tulostus_asiakas") + ": " + a.ToString();
+                                        asiakasTeksti += Translator.Translate("Lasku", "tulostus_asiakas") + ": " + a.ToString();
                                         break;
                                     }
                                 }
@@ -1082,18 +1082,18 @@ namespace asiakashallinta
                 {
                     if ((rivi_y + 80 < PystyrajaEkallaSivulla) || sivunumero > 1)
                     {
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_tuotteet_otsikko"), addressfont, Brushes.Black,
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_tuotteet_otsikko"), addressfont, Brushes.Black,
                             sarakkeenX("x_sarake_paiva"), rivi_y);
                         rivi_y += vali;
 
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_paiva"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_paiva"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_tuote"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_palvelu"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_veroton"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_veroton"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_kpl"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_kpl"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_alennus"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_alennus"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_veroton_yht"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_veroton_yht"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_alv"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_alv"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_yhteensa"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_yhteensa"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_paiva"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_paiva"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_tuote"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_palvelu"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_veroton"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_veroton"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_kpl"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_kpl"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_alennus"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_alennus"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_veroton_yht"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_veroton_yht"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_alv"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_alv"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_yhteensa"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_yhteensa"), rivi_y);
                         rivi_y += vali;
                         graphic.DrawLine(blackpen, 40, rivi_y, pagewidth - 40, rivi_y);
                         rivi_y += vali;
@@ -1148,7 +1148,7 @@ namespace asiakashallinta
                                 {
                                     if (a.Asiakas_id == varastotapahtuma.Asiakas_id)
                                     {
-                                        asiakasTeksti += Translator.GetString("Lasku", "tulostus_asiakas") + ": " + a.ToString();
+                                        asiakasTeksti += Translator.Translate("Lasku", "tulostus_asiakas") + ": " + a.ToString();
                                         break;
                                     }
                                 }
@@ -1188,15 +1188,15 @@ namespace asiakashallinta
                     // less than the other sections.
                     if ((rivi_y + 60 < PystyrajaEkallaSivulla) || sivunumero > 1)
                     {
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_otsikko_muut_tapahtumat"), addressfont, Brushes.Black,
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_otsikko_muut_tapahtumat"), addressfont, Brushes.Black,
                              sarakkeenX("x_sarake_paiva"), rivi_y);
 
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_veroton"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_veroton"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_kpl"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_kpl"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_alennus"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_alennus"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_veroton_yht"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_veroton_yht"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_alv"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_alv"), rivi_y);
-                        graphic.DrawString(Translator.GetString("Lasku", "tulostus_sarake_yhteensa"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_yhteensa"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_veroton"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_veroton"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_kpl"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_kpl"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_alennus"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_alennus"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_veroton_yht"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_veroton_yht"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_alv"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_alv"), rivi_y);
+                        graphic.DrawString(Translator.Translate("Lasku", "tulostus_sarake_yhteensa"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_yhteensa"), rivi_y);
                         rivi_y += vali;
                         graphic.DrawLine(blackpen, 40, rivi_y, pagewidth - 40, rivi_y);
                         rivi_y += vali;
@@ -1282,7 +1282,7 @@ namespace asiakashallinta
 
             // Uses y 212, the page label position without a reminder date. On a reminder, the
             // label printed earlier in the header sits at y 228.
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_sivu"), smallfont, Brushes.Black, half + 85, 212);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_sivu"), smallfont, Brushes.Black, half + 85, 212);
             graphic.DrawString("1 / 2", addressfont, Brushes.Black, half + 240, 212);
 
         }
@@ -1311,12 +1311,12 @@ namespace asiakashallinta
             // only when a page two follows.
             if(e.HasMorePages)
             {
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_jatkuu_seuraavalla"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_paiva"), rivi_y);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_jatkuu_seuraavalla"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_paiva"), rivi_y);
                 rivi_y += 20;
             }
             if (LicenseForm.SalliKelaLaskutus && korvaustapahtuma != null)
             {
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_kelakorvaus"), laskufontti, Brushes.Black,
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_kelakorvaus"), laskufontti, Brushes.Black,
                     sarakkeenX("x_sarake_paiva"), rivi_y);
                 graphic.DrawString(korvaustapahtuma.Hinta.ToString("f2"), laskufontti, Brushes.Black,
                     sarakkeenX("x_sarake_yhteensa"), rivi_y);
@@ -1325,7 +1325,7 @@ namespace asiakashallinta
                 tulostetutTapahtumat.Add(korvaustapahtuma);
             }
             rivi_y += 20;
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_loppusumma"), laskufonttiBold, Brushes.Black, sarakkeenX("x_sarake_paiva"), rivi_y);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_loppusumma"), laskufonttiBold, Brushes.Black, sarakkeenX("x_sarake_paiva"), rivi_y);
             // The array order is gross total [0], net total [1] and VAT [2].
             double[] valisummat = laskunLoppusumma(tulostetutTapahtumat, false);
             graphic.DrawString(valisummat[1].ToString("f2"), laskufontti, Brushes.Black,
@@ -1337,11 +1337,11 @@ namespace asiakashallinta
             rivi_y += 20;
             if (suoritukset.Count > 0)
             {
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_maksettu"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_paiva"), rivi_y);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_maksettu"), laskufontti, Brushes.Black, sarakkeenX("x_sarake_paiva"), rivi_y);
                 graphic.DrawString(suoritustenSumma(suoritukset).ToString("f2"), laskufontti, Brushes.Black,
                     sarakkeenX("x_sarake_yhteensa"), rivi_y);
                 rivi_y += 20;
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_maksamatta"), laskufonttiBold, Brushes.Black, sarakkeenX("x_sarake_paiva"), rivi_y);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_maksamatta"), laskufonttiBold, Brushes.Black, sarakkeenX("x_sarake_paiva"), rivi_y);
                 // The outstanding amount uses the gross total minus payments linked to this
                 // invoice.
                 graphic.DrawString((valisummat[0] - suoritustenSumma(suoritukset)).ToString("f2"), laskufonttiBold, Brushes.Black,
@@ -1380,7 +1380,7 @@ namespace asiakashallinta
             {
                 if (yhdistetty.Length > 0)
                     yhdistetty = yhdistetty + ", ";
-                yhdistetty = yhdistetty + Translator.GetString("Lasku", "tulostus_ytunnus") + " " + Settings.CompanyBusinessId;
+                yhdistetty = yhdistetty + Translator.Translate("Lasku", "tulostus_ytunnus") + " " + Settings.CompanyBusinessId;
             }
             if (Settings.CompanyAddress.Length > 0)
             {
@@ -1445,30 +1445,30 @@ namespace asiakashallinta
                 vali += 20;
             }
 
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_alaosa_saajan"), smallfont, Brushes.Black, 58, pageheigth - 395);
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_alaosa_tilinumero"), smallfont, Brushes.Black, 45, pageheigth - 385);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_alaosa_saajan"), smallfont, Brushes.Black, 58, pageheigth - 395);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_alaosa_tilinumero"), smallfont, Brushes.Black, 45, pageheigth - 385);
 
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_alaosa_saaja"), smallfont, Brushes.Black, 64, pageheigth - 325);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_alaosa_saaja"), smallfont, Brushes.Black, 64, pageheigth - 325);
 
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_alaosa_maksaja"), smallfont, Brushes.Black, 52, pageheigth - 255);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_alaosa_maksaja"), smallfont, Brushes.Black, 52, pageheigth - 255);
 
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_alaosa_allekirjoitus"), smallfont, Brushes.Black, 36, pageheigth - 140);
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_alaosa_tililta_nro"), smallfont, Brushes.Black, 46, pageheigth - 105);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_alaosa_allekirjoitus"), smallfont, Brushes.Black, 36, pageheigth - 140);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_alaosa_tililta_nro"), smallfont, Brushes.Black, 46, pageheigth - 105);
 
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_alaosa_viitenro"), smallfont, Brushes.Black, half + 45, pageheigth - 135);
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_alaosa_erapaiva"), smallfont, Brushes.Black, half + 45, pageheigth - 105);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_alaosa_viitenro"), smallfont, Brushes.Black, half + 45, pageheigth - 135);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_alaosa_erapaiva"), smallfont, Brushes.Black, half + 45, pageheigth - 105);
 
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_alaosa_euro"), smallfont, Brushes.Black, half + 235, pageheigth - 105);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_alaosa_euro"), smallfont, Brushes.Black, half + 235, pageheigth - 105);
 
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_alaosa_laskun_nro"), smallfont, Brushes.Black, half + 45, pageheigth - 200);
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_alaosa_laskun_pvm"), smallfont, Brushes.Black, half + 45, pageheigth - 180);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_alaosa_laskun_nro"), smallfont, Brushes.Black, half + 45, pageheigth - 200);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_alaosa_laskun_pvm"), smallfont, Brushes.Black, half + 45, pageheigth - 180);
 
             if (maksuhuomautus != null)
             {
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_huomautus_paiva"), smallfont, Brushes.Black, half + 45, pageheigth - 160);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_huomautus_paiva"), smallfont, Brushes.Black, half + 45, pageheigth - 160);
             }
 
-            graphic.DrawString(Translator.GetString("Lasku", "tulostus_alaosa_otsikko"), largefont, Brushes.Black, half + 45, pageheigth - 395);
+            graphic.DrawString(Translator.Translate("Lasku", "tulostus_alaosa_otsikko"), largefont, Brushes.Black, half + 45, pageheigth - 395);
 
             int tilirivi = pageheigth - 395;
             // All configured accounts are listed. The one equal to this invoice's Tilinumero is
@@ -1569,7 +1569,7 @@ namespace asiakashallinta
 
             if (maksuhuomautus != null)
             {
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_huomautus_erapaiva_heti"), normalfont, Brushes.Black, half + 110, pageheigth - 105);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_huomautus_erapaiva_heti"), normalfont, Brushes.Black, half + 110, pageheigth - 105);
             }
             else
             {
@@ -1584,7 +1584,7 @@ namespace asiakashallinta
             }
             else
             {
-                graphic.DrawString(Translator.GetString("Lasku", "tulostus_maksettu"), normalfont, Brushes.Black, half + 280, pageheigth - 105);
+                graphic.DrawString(Translator.Translate("Lasku", "tulostus_maksettu"), normalfont, Brushes.Black, half + 280, pageheigth - 105);
             }
 
             int lasku_id_kirjoitettava;
@@ -1962,7 +1962,7 @@ namespace asiakashallinta
             {
                 FolderBrowserDialog hakemistoDialog = new FolderBrowserDialog();
                 hakemistoDialog.SelectedPath = Settings.Mail_hakemisto;
-                hakemistoDialog.Description = Translator.GetString("Laskuhakulomake", "xpspdf_valitse_kansio");
+                hakemistoDialog.Description = Translator.Translate("Laskuhakulomake", "xpspdf_valitse_kansio");
                 if (hakemistoDialog.ShowDialog() == DialogResult.OK)
                 {
                     hakemisto = hakemistoDialog.SelectedPath;
@@ -1970,7 +1970,7 @@ namespace asiakashallinta
                     if (hakemisto != Settings.Mail_hakemisto)
                     {
                         Settings.Mail_hakemisto = hakemisto;
-                        Settings.tallenna();
+                        Settings.Save();
                     }
                 }
                 else
@@ -2007,9 +2007,9 @@ namespace asiakashallinta
                     if (a4paper == null)
                     {
                         log.Error("XPS/PDF tulostus: ei A4 paperia");
-                        MessageBoxEx msgBE01 = ServiceFactory.GetMessageBoxEx();
-                        msgBE01.Caption = Translator.GetString("Laskuhakulomake", "xpspdf_ei_a4_otsikko");
-                        msgBE01.Text = Translator.GetString("Laskuhakulomake", "xpspdf_ei_a4");
+                        MessageBoxEx msgBE01 = ServiceFactory.CreateMessageBox();
+                        msgBE01.Caption = Translator.Translate("Laskuhakulomake", "xpspdf_ei_a4_otsikko");
+                        msgBE01.Text = Translator.Translate("Laskuhakulomake", "xpspdf_ei_a4");
                         msgBE01.Show();
                         return null;
                     }
@@ -2019,9 +2019,9 @@ namespace asiakashallinta
                 catch (Exception)
                 {
                     log.Error("XPS/PDF tulostus: ei XPS tulostinta");
-                    MessageBoxEx msgBE02 = ServiceFactory.GetMessageBoxEx();
-                    msgBE02.Caption = Translator.GetString("Laskuhakulomake", "xpspdf_ei_ole_otsikko");
-                    msgBE02.Text = Translator.GetString("Laskuhakulomake", "xpspdf_ei_ole");
+                    MessageBoxEx msgBE02 = ServiceFactory.CreateMessageBox();
+                    msgBE02.Caption = Translator.Translate("Laskuhakulomake", "xpspdf_ei_ole_otsikko");
+                    msgBE02.Text = Translator.Translate("Laskuhakulomake", "xpspdf_ei_ole");
                     msgBE02.Show();
                     return null;
                 }
@@ -2046,9 +2046,9 @@ namespace asiakashallinta
                 catch (Exception e2)
                 {
                     log.Error(e2.ToString());
-                    MessageBoxEx msgBE03 = ServiceFactory.GetMessageBoxEx();
-                    msgBE03.Caption = Translator.GetString("Laskuhakulomake", "xpspdf_muunnosvirhe_otsikko");
-                    msgBE03.Text = Translator.GetString("Laskuhakulomake", "xpspdf_muunnosvirhe");
+                    MessageBoxEx msgBE03 = ServiceFactory.CreateMessageBox();
+                    msgBE03.Caption = Translator.Translate("Laskuhakulomake", "xpspdf_muunnosvirhe_otsikko");
+                    msgBE03.Text = Translator.Translate("Laskuhakulomake", "xpspdf_muunnosvirhe");
                     msgBE03.Show();
                     return null;
                 }
@@ -2062,9 +2062,9 @@ namespace asiakashallinta
             // When mailing, no completion message is shown; the caller receives the paths instead.
             if (!postita)
             {
-                MessageBoxEx msgBE04 = ServiceFactory.GetMessageBoxEx();
-                msgBE04.Caption = Translator.GetString("Laskuhakulomake", "xpspdf_valmis_otsikko");
-                msgBE04.Text = Translator.GetString("Laskuhakulomake", "xpspdf_valmis") + hakemisto;
+                MessageBoxEx msgBE04 = ServiceFactory.CreateMessageBox();
+                msgBE04.Caption = Translator.Translate("Laskuhakulomake", "xpspdf_valmis_otsikko");
+                msgBE04.Text = Translator.Translate("Laskuhakulomake", "xpspdf_valmis") + hakemisto;
                 msgBE04.Show();
             }
             return sahkopostit;

@@ -353,7 +353,7 @@ namespace asiakashallinta
                 if (varaus == null)
                     return "Varaus";
                 else
-                    return "Varaus, " + varaus.Aika_alkaa.ToString("dd.MM.yyyy") + ", " + ServiceFactory.GetPalvelu(varaus.Palvelu_id).Nimi;
+                    return "Varaus, " + varaus.Aika_alkaa.ToString("dd.MM.yyyy") + ", " + ServiceFactory.annaPalvelu(varaus.Palvelu_id).Nimi;
             }
             if (tyyppi == 6)       // 6 = Suorakorvaus
             {

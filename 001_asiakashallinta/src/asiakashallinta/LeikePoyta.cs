@@ -35,14 +35,14 @@ namespace asiakashallinta
                 // Falls back to the local lookup when the reservation carries no customer object.
                 asiakas = Asiakas.haeLokaalista(varaus.Asiakas_id);
             }
-            Tyontekija tekija = ServiceLocator.haeTyontekijaLokaalista(varaus.Tyontekija_id);
-            Palvelu palvelu = ServiceLocator.haePalveluLokaalista(varaus.Palvelu_id);
-            this.Text = Localizer.getString("LeikePoyta", "form_otsikko");
+            Tyontekija tekija = ServiceFactory.annaTyontekija(varaus.Tyontekija_id);
+            Palvelu palvelu = ServiceFactory.annaPalvelu(varaus.Palvelu_id);
+            this.Text = Translator.Translate("LeikePoyta", "form_otsikko");
             // A customer, employee or service that can't be found leaves its label empty, without
             // the prefix.
             if(asiakas != null)
             {
-                this.label_asiakas.Text = Localizer.getString("LeikePoyta", "label_asiakas") + asiakas.ToString();
+                this.label_asiakas.Text = Translator.Translate("LeikePoyta", "label_asiakas") + asiakas.ToString();
             }
             else
             {
@@ -50,7 +50,7 @@ namespace asiakashallinta
             }
             if (tekija != null)
             {
-                this.label_tekija.Text = Localizer.getString("LeikePoyta", "label_tekija") + tekija.ToString();
+                this.label_tekija.Text = Translator.Translate("LeikePoyta", "label_tekija") + tekija.ToString();
             }
             else
             {
@@ -58,7 +58,7 @@ namespace asiakashallinta
             }
             if (palvelu != null)
             {
-                this.label_palvelu.Text = Localizer.getString("LeikePoyta", "label_palvelu") + palvelu.ToString();
+                this.label_palvelu.Text = Translator.Translate("LeikePoyta", "label_palvelu") + palvelu.ToString();
             }
             else
             {
@@ -67,8 +67,8 @@ namespace asiakashallinta
 
             // Only the start shows the date; the end shows just the time, e.g. "05.03 14:00 -
             // 15:30".
-            this.label_aika.Text = Localizer.getString("LeikePoyta", "label_aika") + varaus.Aika_alkaa.ToString("dd.MM HH:mm") + " - " + varaus.Aika_paattyy.ToString("HH:mm");
-            this.label_ohje.Text = Localizer.getString("LeikePoyta", "label_ohje");
+            this.label_aika.Text = Translator.Translate("LeikePoyta", "label_aika") + varaus.Aika_alkaa.ToString("dd.MM HH:mm") + " - " + varaus.Aika_paattyy.ToString("HH:mm");
+            this.label_ohje.Text = Translator.Translate("LeikePoyta", "label_ohje");
 
         }
         void Button_peruutaClick(object sender, EventArgs e)

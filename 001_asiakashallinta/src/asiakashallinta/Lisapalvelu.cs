@@ -103,7 +103,7 @@ namespace asiakashallinta
             // The service must be resolvable from ServiceFactory. The price is shown with two
             // decimals, for example 12.5 becomes "12.50 €", with the separator taken from the
             // current culture.
-            Palvelu palvelu = ServiceFactory.GetPalvelu(Palvelu_id);
+            Palvelu palvelu = ServiceFactory.annaPalvelu(Palvelu_id);
             return palvelu.Nimi + " " + hinta.ToString("f2") + " €";
         }
         public override DataTable annaTaulu()

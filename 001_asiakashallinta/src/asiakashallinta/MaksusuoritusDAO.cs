@@ -48,7 +48,7 @@ namespace asiakashallinta
 
             try
             {
-                session = ServiceFactory.session;
+                session = ServiceFactory.Session;
                 // Yhdistä tietokantaan uudelleen 2 kertaa
                 for (int i = 0; i < 2; i++)
                 {
@@ -60,7 +60,7 @@ namespace asiakashallinta
                     catch (Exception connEx)
                     {
                         log.Error(connEx.Message);
-                        MainForm.jarjestelma.yhdistetaanUudelleen();
+                        MainForm.Instance.yhdistetaanUudelleen();
                     }
                 }
                  
@@ -72,7 +72,7 @@ namespace asiakashallinta
             }
             catch (Exception ex)
             {
-                ServiceFactory.sulje();
+                ServiceFactory.ResetSession();
                 if (transaction != null)
                 {
                     transaction.Rollback();
@@ -81,7 +81,7 @@ namespace asiakashallinta
             }
             finally
             {
-                ServiceFactory.sammutaSQLite();
+                ServiceFactory.CloseSession();
             }
 
             foreach (Maksusuoritus maksusuoritus in results)
@@ -111,7 +111,7 @@ namespace asiakashallinta
 
             try
             {
-                session = ServiceFactory.session;
+                session = ServiceFactory.Session;
                 // Yhdistä tietokantaan uudelleen 2 kertaa
                 for (int i = 0; i < 2; i++)
                 {
@@ -123,7 +123,7 @@ namespace asiakashallinta
                     catch (Exception connEx)
                     {
                         log.Error(connEx.Message);
-                        MainForm.jarjestelma.yhdistetaanUudelleen();
+                        MainForm.Instance.yhdistetaanUudelleen();
                     }
                 }
 
@@ -147,7 +147,7 @@ namespace asiakashallinta
             catch (Exception ex)
             {
                 // The session is closed before Rollback and the error is rethrown.
-                ServiceFactory.sulje();
+                ServiceFactory.ResetSession();
                 if (transaction != null)
                 {
                     transaction.Rollback();
@@ -156,7 +156,7 @@ namespace asiakashallinta
             }
             finally
             {
-                ServiceFactory.sammutaSQLite();
+                ServiceFactory.CloseSession();
             }
 
             foreach (Maksusuoritus maksusuoritus in results)

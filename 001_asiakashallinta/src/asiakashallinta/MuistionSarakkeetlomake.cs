@@ -19,14 +19,14 @@ namespace asiakashallinta
 			paivitaTekstit();
 		}
 		void paivitaTekstit(){
-			this.Text              = Localizer.tr( "MuistionSarakkeetlomake", "form_otsikko" );
-			labelNimi.Text         = Localizer.tr( "MuistionSarakkeetlomake", "label_nimi" );
-			label_ohje.Text        = Localizer.tr( "MuistionSarakkeetlomake", "label_ohje" );
-			buttonPaivitaNimi.Text = Localizer.tr( "MuistionSarakkeetlomake", "button_paivita" );
-			buttonLisaa.Text       = Localizer.tr( "MuistionSarakkeetlomake", "button_lisaa" );
-			buttonPoista.Text      = Localizer.tr( "MuistionSarakkeetlomake", "button_poista" );
-			buttonTallenna.Text    = Localizer.tr( "MuistionSarakkeetlomake", "button_tallenna" );
-			buttonSulje.Text       = Localizer.tr( "MuistionSarakkeetlomake", "button_sulje" );
+			this.Text              = Translator.Translate( "MuistionSarakkeetlomake", "form_otsikko" );
+			labelNimi.Text         = Translator.Translate( "MuistionSarakkeetlomake", "label_nimi" );
+			label_ohje.Text        = Translator.Translate( "MuistionSarakkeetlomake", "label_ohje" );
+			buttonPaivitaNimi.Text = Translator.Translate( "MuistionSarakkeetlomake", "button_paivita" );
+			buttonLisaa.Text       = Translator.Translate( "MuistionSarakkeetlomake", "button_lisaa" );
+			buttonPoista.Text      = Translator.Translate( "MuistionSarakkeetlomake", "button_poista" );
+			buttonTallenna.Text    = Translator.Translate( "MuistionSarakkeetlomake", "button_tallenna" );
+			buttonSulje.Text       = Translator.Translate( "MuistionSarakkeetlomake", "button_sulje" );
 		}
 
 		/// <summary>
@@ -43,7 +43,7 @@ namespace asiakashallinta
 		void MuistionSarakkeetlomakeShown(object sender, EventArgs e)
 		{
 			try{
-				IGeneerinenDAO<MuistionSarake> ddao = ServiceLocator.annaGeneerinenDAO<MuistionSarake>();
+				IGeneerinenDAO<MuistionSarake> ddao = ServiceFactory.annaGeneerinenDAO<MuistionSarake>();
 				List<MuistionSarake> ds = ddao.annaKaikki();
 				ColumnSorter.jarjestaMuistionSarakkeet(ds);
 				foreach(MuistionSarake ms3 in ds){
@@ -139,19 +139,19 @@ namespace asiakashallinta
 						// Names must match exactly, case included. Any one duplicate pair stops
 						// the whole save before anything is written.
 						if(p1 != p2 && ((MuistionSarake)p1).Nimi == ((MuistionSarake)p2).Nimi){
-							MessageBoxEx box1 = ServiceLocator.cp();
-							box1.Caption = Localizer.tr( "MuistionSarakkeetlomake", "samannimisia_sarakkeita_otsikko" );
-							box1.Text    = Localizer.tr( "MuistionSarakkeetlomake", "samannimisia_sarakkeita" );
+							MessageBoxEx box1 = ServiceFactory.CreateMessageBox();
+							box1.Caption = Translator.Translate( "MuistionSarakkeetlomake", "samannimisia_sarakkeita_otsikko" );
+							box1.Text    = Translator.Translate( "MuistionSarakkeetlomake", "samannimisia_sarakkeita" );
 							box1.Show();
 							return;
 						}
 					}
 				}
-				IGeneerinenDAO<MuistionSarake> ddao = ServiceLocator.annaGeneerinenDAO<MuistionSarake>();
+				IGeneerinenDAO<MuistionSarake> ddao = ServiceFactory.annaGeneerinenDAO<MuistionSarake>();
 				if(poistettavat.Count > 0){
-					MessageBoxEx box1 = ServiceLocator.co();
-					box1.Caption = Localizer.tr( "MuistionSarakkeetlomake", "poisto_vahvistus_otsikko" );
-					box1.Text    = Localizer.tr( "MuistionSarakkeetlomake", "poisto_vahvistus" );
+					MessageBoxEx box1 = ServiceFactory.CreateConfirmMessageBox();
+					box1.Caption = Translator.Translate( "MuistionSarakkeetlomake", "poisto_vahvistus_otsikko" );
+					box1.Text    = Translator.Translate( "MuistionSarakkeetlomake", "poisto_vahvistus" );
 					// Answering "ei" closes the dialog before any write, so additions, renames and
 					// reordering made here are dropped along with the deletions.
 					if( box1.Show() == "ei" ){

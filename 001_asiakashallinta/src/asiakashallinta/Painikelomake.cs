@@ -95,8 +95,8 @@ namespace asiakashallinta
 			else
 			{
 				MessageBoxEx ilmo = ServiceFactory.CreateMessageBox();
-				ilmo.Caption = Translator.Get("Yleiset", "ei_oikeuksia_otsikko");
-				ilmo.Text = Translator.Get("Yleiset", "ei_oikeuksia");
+				ilmo.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
+				ilmo.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
 				ilmo.Show();
 			}
 		}
@@ -115,8 +115,8 @@ namespace asiakashallinta
 			else
 			{
 				MessageBoxEx ilmo = ServiceFactory.CreateMessageBox();
-				ilmo.Caption = Translator.Get("Yleiset", "ei_oikeuksia_otsikko");
-				ilmo.Text = Translator.Get("Yleiset", "ei_oikeuksia");
+				ilmo.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
+				ilmo.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
 				ilmo.Show();
 			}
 		}
@@ -134,8 +134,8 @@ namespace asiakashallinta
 			else
 			{
 				MessageBoxEx ilmo = ServiceFactory.CreateMessageBox();
-				ilmo.Caption = Translator.Get("Yleiset", "ei_oikeuksia_otsikko");
-				ilmo.Text = Translator.Get("Yleiset", "ei_oikeuksia");
+				ilmo.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
+				ilmo.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
 				ilmo.Show();
 			}
 		}
@@ -168,8 +168,8 @@ namespace asiakashallinta
 			else
 			{
 				MessageBoxEx ilmo = ServiceFactory.CreateMessageBox();
-				ilmo.Caption = Translator.Get("Yleiset", "ei_oikeuksia_otsikko");
-				ilmo.Text = Translator.Get("Yleiset", "ei_oikeuksia");
+				ilmo.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
+				ilmo.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
 				ilmo.Show();
 			}
 		}
@@ -185,8 +185,8 @@ namespace asiakashallinta
 			else
 			{
 				MessageBoxEx ilmo = ServiceFactory.CreateMessageBox();
-				ilmo.Caption = Translator.Get("Yleiset", "ei_oikeuksia_otsikko");
-				ilmo.Text = Translator.Get("Yleiset", "ei_oikeuksia");
+				ilmo.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
+				ilmo.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
 				ilmo.Show();
 			}
 		}
@@ -205,8 +205,8 @@ namespace asiakashallinta
 			else
 			{
 				MessageBoxEx ilmo = ServiceFactory.CreateMessageBox();
-				ilmo.Caption = Translator.Get("Yleiset", "ei_oikeuksia_otsikko");
-				ilmo.Text = Translator.Get("Yleiset", "ei_oikeuksia");
+				ilmo.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
+				ilmo.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
 				ilmo.Show();
 			}
 		}
@@ -222,8 +222,8 @@ namespace asiakashallinta
 			else
 			{
 				MessageBoxEx ilmo = ServiceFactory.CreateMessageBox();
-				ilmo.Caption = Translator.Get("Yleiset", "ei_oikeuksia_otsikko");
-				ilmo.Text = Translator.Get("Yleiset", "ei_oikeuksia");
+				ilmo.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
+				ilmo.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
 				ilmo.Show();
 			}
 		}
@@ -248,8 +248,8 @@ namespace asiakashallinta
 			else
 			{
 				MessageBoxEx ilmo = ServiceFactory.CreateMessageBox();
-				ilmo.Caption = Translator.Get("Yleiset", "ei_oikeuksia_otsikko");
-				ilmo.Text = Translator.Get("Yleiset", "ei_oikeuksia");
+				ilmo.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
+				ilmo.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
 				ilmo.Show();
 			}
 		}
@@ -277,8 +277,8 @@ namespace asiakashallinta
 			else
 			{
 				MessageBoxEx ilmo = ServiceFactory.CreateMessageBox();
-				ilmo.Caption = Translator.Get("Yleiset", "ei_oikeuksia_otsikko");
-				ilmo.Text = Translator.Get("Yleiset", "ei_oikeuksia");
+				ilmo.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
+				ilmo.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
 				ilmo.Show();
 			}
 		}
@@ -294,8 +294,8 @@ namespace asiakashallinta
 			else
 			{
 				MessageBoxEx ilmo = ServiceFactory.CreateMessageBox();
-				ilmo.Caption = Translator.Get("Yleiset", "ei_oikeuksia_otsikko");
-				ilmo.Text = Translator.Get("Yleiset", "ei_oikeuksia");
+				ilmo.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
+				ilmo.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
 				ilmo.Show();
 			}
 		}
@@ -321,8 +321,8 @@ namespace asiakashallinta
 			else
 			{
 				MessageBoxEx ilmo = ServiceFactory.CreateMessageBox();
-				ilmo.Caption = Translator.Get("Yleiset", "ei_oikeuksia_otsikko");
-				ilmo.Text = Translator.Get("Yleiset", "ei_oikeuksia");
+				ilmo.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
+				ilmo.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
 				ilmo.Show();
 			}
 		}
@@ -338,8 +338,8 @@ namespace asiakashallinta
 			else
 			{
 				MessageBoxEx ilmo = ServiceFactory.CreateMessageBox();
-				ilmo.Caption = Translator.Get("Yleiset", "ei_oikeuksia_otsikko");
-				ilmo.Text = Translator.Get("Yleiset", "ei_oikeuksia");
+				ilmo.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
+				ilmo.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
 				ilmo.Show();
 			}
 		}

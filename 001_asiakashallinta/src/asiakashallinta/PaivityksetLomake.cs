@@ -37,11 +37,11 @@ namespace asiakashallinta
 
 		private void paivitaTekstit()
 		{
-            label_viesti.Text = Localizer.Hae("PaivityksetLomake", "label_viesti");
-            label_paivita.Text = Localizer.Hae("PaivityksetLomake", "label_paivita");
-			check_paivitykset_jatkossa.Text = Localizer.Hae("PaivityksetLomake", "check_hae_jatkossa");
-            button_ei.Text = Localizer.Hae("Yleiset", "ei");
-            button_kylla.Text = Localizer.Hae("Yleiset", "kylla");
+            label_viesti.Text = Translator.Translate("PaivityksetLomake", "label_viesti");
+            label_paivita.Text = Translator.Translate("PaivityksetLomake", "label_paivita");
+			check_paivitykset_jatkossa.Text = Translator.Translate("PaivityksetLomake", "check_hae_jatkossa");
+            button_ei.Text = Translator.Translate("Yleiset", "ei");
+            button_kylla.Text = Translator.Translate("Yleiset", "kylla");
         }
 
         /// <summary>

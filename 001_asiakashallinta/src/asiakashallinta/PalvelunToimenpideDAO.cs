@@ -56,8 +56,8 @@ namespace asiakashallinta
         /// </summary>
         public List<PalvelunToimenpide> annaAsiakkaanPalvelunToimenpiteet(int asiakas_id)
         {
-            List<Kaynti> asiakkaanKaynnit = new List<Kaynti>(ServiceFactory.getKayntiDAO().haeAsiakkaalla(asiakas_id));
-            List<Lisapalvelu> kaikkiLisapalvelut = new List<Lisapalvelu>(ServiceFactory.getLisapalveluDAO().annaKaikki());
+            List<Kaynti> asiakkaanKaynnit = new List<Kaynti>(ServiceFactory.annaKayntiDAO().haeAsiakkaalla(asiakas_id));
+            List<Lisapalvelu> kaikkiLisapalvelut = new List<Lisapalvelu>(ServiceFactory.annaLisapalveluDAO().annaKaikki());
             List<PalvelunToimenpide> kaikkiPTpiteet = new List<PalvelunToimenpide>(this.annaKaikki());
             List<PalvelunToimenpide> palvelunToimenpiteet = new List<PalvelunToimenpide>();
             foreach (Kaynti asiakkaanKaynti in asiakkaanKaynnit)
@@ -131,7 +131,7 @@ namespace asiakashallinta
             }
             catch (Exception e)
             {
-                ServiceFactory.Disconnect();
+                ServiceFactory.ResetSession();
                 if (tx != null)
                     tx.Rollback();
                 throw e;

@@ -5,8 +5,6 @@ namespace asiakashallinta
     using System.Data;
     using log4net;
     using NHibernate;
-    using MessageBoxExLib;
-    using asiakashallinta.Properties;
 
     /// <summary>
     /// An employee's absence, from alkaa to paattyy, linked to an employee through tyontekija_id.

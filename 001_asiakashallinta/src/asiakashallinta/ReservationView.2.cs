@@ -3,10 +3,8 @@ using System.Collections.Generic;
 using System.Drawing;
 using System.Windows.Forms;
 using System.Xml.Serialization;
-using MessageBoxExLib;
 using Microsoft.VisualBasic;
-namespace asiakashallinta
-{
+using asiakashallinta;
 	/// <summary>
 	/// Kalenterinäkymän muodostava komponentti
 	/// </summary>
@@ -161,4 +159,3 @@ namespace asiakashallinta
 		}
 		#endregion
 	}
-}

@@ -4,8 +4,7 @@ using System.Collections.Generic;
 using log4net;
 using Utils.MessageBoxExLib;
 
-namespace asiakashallinta
-{
+using asiakashallinta;
     /// <summary>
     /// Tasojen varauksen täytön perusnäkymä.
     /// </summary>
@@ -71,7 +70,7 @@ namespace asiakashallinta
         private Tyovuorovaihtoehto luoTyovuoroVaihtoehto(DateTime paiva, TimeSpan alku, TimeSpan loppu, String ryhmaNimi)
         {
             Tyovuorovaihtoehto tvvaihtoehto = new Tyovuorovaihtoehto();
-            tvvaihtoehto.Nimi = ryhmaNimi + ", " + Translator.annaKaannos("Yleiset", "viikko") + " " + AnnaViikko(paiva);
+            tvvaihtoehto.Nimi = ryhmaNimi + ", " + Translator.Translate("Yleiset", "viikko") + " " + AnnaViikko(paiva);
             // Every weekday starts at 00:00–00:00 on the fixed date 2000-01-01. Only the times are
             // meaningful, and only the weekday of paiva is filled in below. Seconds from alku and
             // loppu are dropped.
@@ -263,7 +262,7 @@ namespace asiakashallinta
 
             try
             {
-                ITyoryhmaDAO kontrolleri = ServiceFactory.DAO();
+                ITyoryhmaDAO kontrolleri = ServiceFactory.GetTyoryhmaDAO();
                 List<Tyoryhma> tryhmat = kontrolleri.annaKaikki();
                 foreach (Tyoryhma tr in tryhmat)
                 {
@@ -286,11 +285,11 @@ namespace asiakashallinta
             //eikä jatketa poistotaulukon selvittämistä.
             if (tryhma == null)
             {
-                MessageBoxEx infoikkuna = ServiceFactory.mbEx();
+                MessageBoxEx infoikkuna = ServiceFactory.CreateMessageBox();
                 infoikkuna.Caption =
-                    Translator.annaKaannos("Varausnakyma", "ei_vanhoja_listoja_otsikko");
+                    Translator.Translate("Varausnakyma", "ei_vanhoja_listoja_otsikko");
                 infoikkuna.Text =
-                    Translator.annaKaannos("Varausnakyma", "ei_vanhoja_listoja");
+                    Translator.Translate("Varausnakyma", "ei_vanhoja_listoja");
                 infoikkuna.Show();
                 return;
             }
@@ -343,9 +342,9 @@ namespace asiakashallinta
                 }
             }
             #region poistolistat työryhmälle
-            ServiceFactory.DAO();
-            ITyovuorolistaDAO vuorolistat = ServiceFactory.TylistaDAO();
-            ITyovuorovaihtoehtoDAO vaihtoehdot = ServiceFactory.TyvaihtoehtoDAO();
+            ServiceFactory.GetTyoryhmaDAO();
+            ITyovuorolistaDAO vuorolistat = ServiceFactory.GetTyovuorolistaDAO();
+            ITyovuorovaihtoehtoDAO vaihtoehdot = ServiceFactory.GetTyovuorovaihtoehtoDAO();
             try
             {
                 List<Tyovuorolista> lista = vuorolistat.annaKaikki();
@@ -382,21 +381,21 @@ namespace asiakashallinta
                 }
                 if (poistettavat.Count == 0)
                 {
-                    MessageBoxEx infoikkuna = ServiceFactory.mbEx();
+                    MessageBoxEx infoikkuna = ServiceFactory.CreateMessageBox();
                     infoikkuna.Caption =
-                        Translator.annaKaannos("Varausnakyma", "ei_vanhoja_listoja_otsikko");
+                        Translator.Translate("Varausnakyma", "ei_vanhoja_listoja_otsikko");
                     infoikkuna.Text =
-                        Translator.annaKaannos("Varausnakyma", "ei_vanhoja_listoja");
+                        Translator.Translate("Varausnakyma", "ei_vanhoja_listoja");
                     infoikkuna.Show();
                 }
                 else
                 {
                     MessageBoxEx kysymysikkuna =
-                            ServiceFactory.mbExKysymys();
+                            ServiceFactory.CreateConfirmMessageBox();
                     kysymysikkuna.Caption =
-                        Translator.annaKaannos("Varausnakyma", "vahvista_listojen_poisto_otsikko");
+                        Translator.Translate("Varausnakyma", "vahvista_listojen_poisto_otsikko");
                     kysymysikkuna.Text =
-                        Translator.annaKaannos("Varausnakyma", "vahvista_listojen_poisto");
+                        Translator.Translate("Varausnakyma", "vahvista_listojen_poisto");
                     // Answering "ei" ends the method here. Nothing is deleted and the refresh at
                     // the end is skipped.
                     if (kysymysikkuna.Show() == "ei")
@@ -406,11 +405,11 @@ namespace asiakashallinta
 
                     bool poistaVaihtoehdot = true;
                     MessageBoxEx vaihtoehtokysymys =
-                            ServiceFactory.mbExKysymys();
+                            ServiceFactory.CreateConfirmMessageBox();
                     vaihtoehtokysymys.Caption =
-                        Translator.annaKaannos("Varausnakyma", "vahvista_vehtojen_poisto_otsikko");
+                        Translator.Translate("Varausnakyma", "vahvista_vehtojen_poisto_otsikko");
                     vaihtoehtokysymys.Text =
-                        Translator.annaKaannos("Varausnakyma", "vahvista_vehtojen_poisto");
+                        Translator.Translate("Varausnakyma", "vahvista_vehtojen_poisto");
 
                     // Answering "ei" here keeps the options. The lists are still deleted.
                     if (vaihtoehtokysymys.Show() == "ei")
@@ -441,10 +440,10 @@ namespace asiakashallinta
                                     }
                                     else
                                     {
-                                        MessageBoxEx lukittuinfoikkuna = ServiceFactory.mbEx();
-                                        lukittuinfoikkuna.Caption = Translator.annaKaannos("Varausnakyma", "listojen_poisto_lukittu_vehto_otsikko");
+                                        MessageBoxEx lukittuinfoikkuna = ServiceFactory.CreateMessageBox();
+                                        lukittuinfoikkuna.Caption = Translator.Translate("Varausnakyma", "listojen_poisto_lukittu_vehto_otsikko");
 
-                                        lukittuinfoikkuna.Text = Translator.annaKaannos("Varausnakyma", "listojen_poisto_lukittu_vehto");
+                                        lukittuinfoikkuna.Text = Translator.Translate("Varausnakyma", "listojen_poisto_lukittu_vehto");
                                         lukittuinfoikkuna.Show();
 
                                     }
@@ -457,9 +456,9 @@ namespace asiakashallinta
 
                     // Shown after the loop, even when some options were kept because they were
                     // locked.
-                    MessageBoxEx lopetusinfoikkuna = ServiceFactory.mbEx();
-                    lopetusinfoikkuna.Caption = Translator.annaKaannos("Varausnakyma", "listojen_poisto_onnistui_otsikko");
-                    lopetusinfoikkuna.Text = Translator.annaKaannos("Varausnakyma", "listojen_poisto_onnistui");
+                    MessageBoxEx lopetusinfoikkuna = ServiceFactory.CreateMessageBox();
+                    lopetusinfoikkuna.Caption = Translator.Translate("Varausnakyma", "listojen_poisto_onnistui_otsikko");
+                    lopetusinfoikkuna.Text = Translator.Translate("Varausnakyma", "listojen_poisto_onnistui");
                     lopetusinfoikkuna.Show();
                     
                 }
@@ -500,9 +499,9 @@ namespace asiakashallinta
             if (alkuviikko == loppuviikko)
             {
 
-                return "(" + Translator.annaKaannos("Yleiset", "viikko") + " " + alkuviikko +")";
+                return "(" + Translator.Translate("Yleiset", "viikko") + " " + alkuviikko +")";
             }
-            return "(" + Translator.annaKaannos("Yleiset", "viikko") + " " + alkuviikko + " - " + loppuviikko + ")";
+            return "(" + Translator.Translate("Yleiset", "viikko") + " " + alkuviikko + " - " + loppuviikko + ")";
         }
 
 
@@ -615,4 +614,3 @@ namespace asiakashallinta
 			base.Dispose(disposing);
 		}
 	}
-}

@@ -9,8 +9,7 @@ using System.Data.SqlClient;
 using System.Drawing;
 using System.Drawing.Printing;
 
-namespace asiakashallinta
-{
+using asiakashallinta;
     public partial class ReservationView : UserControl
     {
         public bool IsReady;
@@ -36,7 +35,7 @@ namespace asiakashallinta
             // other value leaves the list empty.
             if (Kayttooikeudet.AjanvarauksenTarkastelu(0) == 2)//varaus näkyy faktassa
             {
-                foreach (Tyontekija tekija in ServiceFactory.Tyontekijat())
+                foreach (Tyontekija tekija in ServiceFactory.GetEmployees())
                 {
                     if ((tekija.Poistettu != 1) //Tekijä ei ole poistettu
                         && (toimipiste == tekija.Toimipiste_id))
@@ -69,48 +68,48 @@ namespace asiakashallinta
         {
             // The order matches DayOfWeek, which starts from Sunday (index 0), so viikonpaivat can
             // be indexed directly with a date's DayOfWeek.
-            string[] temp = {	Translator.ReadLanguage("Yleiset", "sunnuntai"),
-							Translator.ReadLanguage("Yleiset", "maanantai"),
-							Translator.ReadLanguage("Yleiset", "tiistai"),
-							Translator.ReadLanguage("Yleiset", "keskiviikko"),
-							Translator.ReadLanguage("Yleiset", "torstai"),
-							Translator.ReadLanguage("Yleiset", "perjantai"),
-							Translator.ReadLanguage("Yleiset", "lauantai")};
+            string[] temp = {	Translator.Translate("Yleiset", "sunnuntai"),
+							Translator.Translate("Yleiset", "maanantai"),
+							Translator.Translate("Yleiset", "tiistai"),
+							Translator.Translate("Yleiset", "keskiviikko"),
+							Translator.Translate("Yleiset", "torstai"),
+							Translator.Translate("Yleiset", "perjantai"),
+							Translator.Translate("Yleiset", "lauantai")};
             // The array is static, so every ReservationView shares the day names last loaded in
             // the current language.
             viikonpaivat = temp;
             // laitetaan muut tekstit paikoilleen
-            label_asiakaspalvelija.Text = Translator.ReadLanguage("Varausnakyma", "label_asiakaspalvelija");
-            label_aika.Text             = Translator.ReadLanguage("Varausnakyma", "label_aika");
-            label_eiauki.Text           = Translator.ReadLanguage("Varausnakyma", "label_ei_auki");
-            check_automaattivieritys.Text = Translator.ReadLanguage("Varausnakyma", "check_vieritys");
-            nappula_paivita.Text        = Translator.ReadLanguage("Varausnakyma", "button_paivita");
-            button_tulosta.Text         = Translator.ReadLanguage("Varausnakyma", "button_tulosta");
+            label_asiakaspalvelija.Text = Translator.Translate("Varausnakyma", "label_asiakaspalvelija");
+            label_aika.Text             = Translator.Translate("Varausnakyma", "label_aika");
+            label_eiauki.Text           = Translator.Translate("Varausnakyma", "label_ei_auki");
+            check_automaattivieritys.Text = Translator.Translate("Varausnakyma", "check_vieritys");
+            nappula_paivita.Text        = Translator.Translate("Varausnakyma", "button_paivita");
+            button_tulosta.Text         = Translator.Translate("Varausnakyma", "button_tulosta");
             valikko_muokattava1.Text    = Settings.Editable1;
             valikko_muokattava2.Text    = Settings.Editable2;
 
             //tooltipit
-            toolTip1.SetToolTip(check_automaattivieritys, Translator.ReadLanguage("Varausnakyma", "tooltip_vieritys"));
+            toolTip1.SetToolTip(check_automaattivieritys, Translator.Translate("Varausnakyma", "tooltip_vieritys"));
             // päivämäärä / viikkonäkymä riippuu näkymistilasta
             if (!Settings.WeekView)
             {
-                label_paivamaara.Text = Translator.ReadLanguage("Varausnakyma", "label_paivamaara");
-                toolTip1.SetToolTip(dateTimePicker1, Translator.ReadLanguage("Varausnakyma", "tooltip_valitse_paiva"));
-                toolTip1.SetToolTip(nappula_taakse, Translator.ReadLanguage("Varausnakyma", "tooltip_edellinen"));
-                toolTip1.SetToolTip(nappula_eteen, Translator.ReadLanguage("Varausnakyma", "tooltip_seuraava"));
-                button_nakyma.Text          = Translator.ReadLanguage("Varausnakyma", "button_viikkonakyma");
+                label_paivamaara.Text = Translator.Translate("Varausnakyma", "label_paivamaara");
+                toolTip1.SetToolTip(dateTimePicker1, Translator.Translate("Varausnakyma", "tooltip_valitse_paiva"));
+                toolTip1.SetToolTip(nappula_taakse, Translator.Translate("Varausnakyma", "tooltip_edellinen"));
+                toolTip1.SetToolTip(nappula_eteen, Translator.Translate("Varausnakyma", "tooltip_seuraava"));
+                button_nakyma.Text          = Translator.Translate("Varausnakyma", "button_viikkonakyma");
             }
             else
             {
-                label_paivamaara.Text = Translator.ReadLanguage("Varausnakyma", "label_paivamaara_viikko");
-                toolTip1.SetToolTip(dateTimePicker1, Translator.ReadLanguage("Varausnakyma", "tooltip_valitse_viikko"));
-                toolTip1.SetToolTip(nappula_taakse, Translator.ReadLanguage("Varausnakyma", "tooltip_edellinen_viikko"));
-                toolTip1.SetToolTip(nappula_eteen, Translator.ReadLanguage("Varausnakyma", "tooltip_seuraava_viikko"));
-                button_nakyma.Text          = Translator.ReadLanguage("Varausnakyma", "button_paivanakyma");
+                label_paivamaara.Text = Translator.Translate("Varausnakyma", "label_paivamaara_viikko");
+                toolTip1.SetToolTip(dateTimePicker1, Translator.Translate("Varausnakyma", "tooltip_valitse_viikko"));
+                toolTip1.SetToolTip(nappula_taakse, Translator.Translate("Varausnakyma", "tooltip_edellinen_viikko"));
+                toolTip1.SetToolTip(nappula_eteen, Translator.Translate("Varausnakyma", "tooltip_seuraava_viikko"));
+                button_nakyma.Text          = Translator.Translate("Varausnakyma", "button_paivanakyma");
             }
 
-            toolTip1.SetToolTip(nappula_vaihda_nykyhetkeen, Translator.ReadLanguage("Varausnakyma", "tooltip_nykyhetki"));
-            toolTip1.SetToolTip(nappula_paivita, Translator.ReadLanguage("Varausnakyma", "tooltip_paivita"));
+            toolTip1.SetToolTip(nappula_vaihda_nykyhetkeen, Translator.Translate("Varausnakyma", "tooltip_nykyhetki"));
+            toolTip1.SetToolTip(nappula_paivita, Translator.Translate("Varausnakyma", "tooltip_paivita"));
 
             // varausvalikon tekstit
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_varaa_aika"))
@@ -119,7 +118,7 @@ namespace asiakashallinta
             }
             else
             {
-                Varausvalikko_varaa_valittuihin.Text = Translator.ReadLanguage("Varausnakyma", "valikko_varaa_aika");
+                Varausvalikko_varaa_valittuihin.Text = Translator.Translate("Varausnakyma", "valikko_varaa_aika");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_varaa_tauko"))
             {
@@ -127,7 +126,7 @@ namespace asiakashallinta
             }
             else
             {
-                Varausvalikko_varaa_tauko.Text = Translator.ReadLanguage("Varausnakyma", "valikko_varaa_tauko");
+                Varausvalikko_varaa_tauko.Text = Translator.Translate("Varausnakyma", "valikko_varaa_tauko");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_varaa_ruokatauko"))
             {
@@ -135,7 +134,7 @@ namespace asiakashallinta
             }
             else
             {
-                varausvalikko_varaa_ruokatauko.Text = Translator.ReadLanguage("Varausnakyma", "valikko_varaa_ruokatauko");
+                varausvalikko_varaa_ruokatauko.Text = Translator.Translate("Varausnakyma", "valikko_varaa_ruokatauko");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_avaa_varaus"))
             {
@@ -143,7 +142,7 @@ namespace asiakashallinta
             }
             else
             {
-                Varausvalikko_avaa.Text = Translator.ReadLanguage("Varausnakyma", "valikko_avaa_varaus");
+                Varausvalikko_avaa.Text = Translator.Translate("Varausnakyma", "valikko_avaa_varaus");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_poista_varaus"))
             {
@@ -151,7 +150,7 @@ namespace asiakashallinta
             }
             else
             {
-                Varausvalikko_poista.Text = Translator.ReadLanguage("Varausnakyma", "valikko_poista_varaus");
+                Varausvalikko_poista.Text = Translator.Translate("Varausnakyma", "valikko_poista_varaus");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_leikkaa"))
             {
@@ -159,7 +158,7 @@ namespace asiakashallinta
             }
             else
             {
-                Varausvalikko_leikkaa.Text = Translator.ReadLanguage("Varausnakyma", "valikko_leikkaa");
+                Varausvalikko_leikkaa.Text = Translator.Translate("Varausnakyma", "valikko_leikkaa");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_liimaa"))
             {
@@ -167,7 +166,7 @@ namespace asiakashallinta
             }
             else
             {
-                Varausvalikko_liimaa.Text = Translator.ReadLanguage("Varausnakyma", "valikko_liimaa");
+                Varausvalikko_liimaa.Text = Translator.Translate("Varausnakyma", "valikko_liimaa");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_ei_saapunut"))
             {
@@ -175,7 +174,7 @@ namespace asiakashallinta
             }
             else
             {
-                varausvalikko_eisaapunut.Text = Translator.ReadLanguage("Varausnakyma", "valikko_ei_saapunut");
+                varausvalikko_eisaapunut.Text = Translator.Translate("Varausnakyma", "valikko_ei_saapunut");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_vahvista_netti"))
             {
@@ -183,7 +182,7 @@ namespace asiakashallinta
             }
             else
             {
-                varausvalikko_vahvistaNettivaraus.Text = Translator.ReadLanguage("Varausnakyma", "valikko_vahvista_netti");
+                varausvalikko_vahvistaNettivaraus.Text = Translator.Translate("Varausnakyma", "valikko_vahvista_netti");
             }
 
             // työntekijävalikon tekstit
@@ -193,7 +192,7 @@ namespace asiakashallinta
             }
             else
             {
-                luoKayntiToolStripMenuItem.Text = Translator.ReadLanguage("Varausnakyma", "valikko_luo_kaynti");
+                luoKayntiToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_luo_kaynti");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_laskuta_varaus"))
             {
@@ -201,7 +200,7 @@ namespace asiakashallinta
             }
             else
             {
-                laskutaVarausToolStripMenuItem.Text = Translator.ReadLanguage("Varausnakyma", "valikko_laskuta_varaus");
+                laskutaVarausToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_laskuta_varaus");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_merkitse_maksetuksi"))
             {
@@ -209,7 +208,7 @@ namespace asiakashallinta
             }
             else
             {
-                merkitseMaksetuksiToolStripMenuItem.Text = Translator.ReadLanguage("Varausnakyma", "valikko_merkitse_maksetuksi");
+                merkitseMaksetuksiToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_merkitse_maksetuksi");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_tyovuorot"))
             {
@@ -217,7 +216,7 @@ namespace asiakashallinta
             }
             else
             {
-                tyovuorotToolStripMenuItem.Text = Translator.ReadLanguage("Varausnakyma", "valikko_tyovuorot");
+                tyovuorotToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_tyovuorot");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_lisamerkinnat"))
             {
@@ -225,7 +224,7 @@ namespace asiakashallinta
             }
             else
             {
-                lisatiedotToolStripMenuItem.Text = Translator.ReadLanguage("Varausnakyma", "valikko_lisamerkinnat");
+                lisatiedotToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_lisamerkinnat");
             }
             // The single-employee shift item is also hidden when Settings.Piilota_tekija_toissa is
             // set, even if its text exists.
@@ -235,7 +234,7 @@ namespace asiakashallinta
             }
             else
             {
-                asetaTyovuoroYksinkToolStripMenuItem.Text = Translator.ReadLanguage("Varausnakyma", "valikko_tyovuoro_tekijalle_yksink");
+                asetaTyovuoroYksinkToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_tyovuoro_tekijalle_yksink");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_tyovuoro_tekijalle"))
             {
@@ -243,7 +242,7 @@ namespace asiakashallinta
             }
             else
             {
-                asetaTyovuoroToolStripMenuItem.Text = Translator.ReadLanguage("Varausnakyma", "valikko_tyovuoro_tekijalle");
+                asetaTyovuoroToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_tyovuoro_tekijalle");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_poista_lista_ryhma"))
             {
@@ -251,7 +250,7 @@ namespace asiakashallinta
             }
             else
             {
-                poistaRyhmanListatToolStripMenuItem.Text = Translator.ReadLanguage("Varausnakyma", "valikko_poista_lista_ryhma");
+                poistaRyhmanListatToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_poista_lista_ryhma");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_tyovuoro_ryhmalle"))
             {
@@ -262,7 +261,7 @@ namespace asiakashallinta
             }
             else
             {
-                asetaRyhmaVuoroToolStripMenuItem.Text = Translator.ReadLanguage("Varausnakyma", "valikko_tyovuoro_ryhmalle");
+                asetaRyhmaVuoroToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_tyovuoro_ryhmalle");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_poista_lista_tekija"))
             {
@@ -270,7 +269,7 @@ namespace asiakashallinta
             }
             else
             {
-                poistaTekijanListatToolStripMenuItem.Text = Translator.ReadLanguage("Varausnakyma", "valikko_poista_lista_tekija");
+                poistaTekijanListatToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_poista_lista_tekija");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_tvehto_tekijalle"))
             {
@@ -278,7 +277,7 @@ namespace asiakashallinta
             }
             else
             {
-                asetaVaihtoehtoToolStripMenuItem.Text = Translator.ReadLanguage("Varausnakyma", "valikko_tvehto_tekijalle");
+                asetaVaihtoehtoToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_tvehto_tekijalle");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_tvehto_ryhmalle"))
             {
@@ -286,7 +285,7 @@ namespace asiakashallinta
             }
             else
             {
-                asetaVehtoRyhmalleToolStripMenuItem.Text = Translator.ReadLanguage("Varausnakyma", "valikko_tvehto_ryhmalle");
+                asetaVehtoRyhmalleToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_tvehto_ryhmalle");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_tvehto_kopio_tekijalle"))
             {
@@ -294,7 +293,7 @@ namespace asiakashallinta
             }
             else
             {
-                kopioiVehtoTekijalleToolStripMenuItem.Text = Translator.ReadLanguage("Varausnakyma", "valikko_tvehto_kopio_tekijalle");
+                kopioiVehtoTekijalleToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_tvehto_kopio_tekijalle");
             }
             if (!Translator.ContainsLanguage("Varausnakyma", "valikko_tvehto_kopio_ryhmalle"))
             {
@@ -302,7 +301,7 @@ namespace asiakashallinta
             }
             else
             {
-                kopioiVehtoRyhmalleToolStripMenuItem.Text = Translator.ReadLanguage("Varausnakyma", "valikko_tvehto_kopio_ryhmalle");
+                kopioiVehtoRyhmalleToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_tvehto_kopio_ryhmalle");
             }
             // The alternative combo is hidden only when none of the four shift-alternative items
             // has a text, because any one of them needs it.
@@ -325,7 +324,7 @@ namespace asiakashallinta
             }
             else
             {
-                toolStripMenuItem_tallenna_lisat.Text = Translator.ReadLanguage("Varausnakyma", "valikko_tallenna_lisatiedot");
+                toolStripMenuItem_tallenna_lisat.Text = Translator.Translate("Varausnakyma", "valikko_tallenna_lisatiedot");
             }
 
             // jos on otetty käyttöön muokattavia kenttiä.
@@ -334,13 +333,13 @@ namespace asiakashallinta
             vapaa3ToolStripMenuItem.Text = Settings.Vapaa3_on;
 
             // tool tipit valikkoon
-            Varausvalikko_varaa_valittuihin.ToolTipText    = Translator.ReadLanguage("Varausnakyma", "tooltip_varaa_aika");
-            Varausvalikko_avaa.ToolTipText                 = Translator.ReadLanguage("Varausnakyma", "tooltip_avaa_varaus");
-            Varausvalikko_poista.ToolTipText               = Translator.ReadLanguage("Varausnakyma", "tooltip_poista_varaus");
-            Varausvalikko_leikkaa.ToolTipText              = Translator.ReadLanguage("Varausnakyma", "tooltip_leikkaa");
-            Varausvalikko_liimaa.ToolTipText               = Translator.ReadLanguage("Varausnakyma", "tooltip_liimaa");
-            varausvalikko_eisaapunut.ToolTipText           = Translator.ReadLanguage("Varausnakyma", "tooltip_ei_saapunut");
-            varausvalikko_vahvistaNettivaraus.ToolTipText  = Translator.ReadLanguage("Varausnakyma", "tooltip_nettivaraus");
+            Varausvalikko_varaa_valittuihin.ToolTipText    = Translator.Translate("Varausnakyma", "tooltip_varaa_aika");
+            Varausvalikko_avaa.ToolTipText                 = Translator.Translate("Varausnakyma", "tooltip_avaa_varaus");
+            Varausvalikko_poista.ToolTipText               = Translator.Translate("Varausnakyma", "tooltip_poista_varaus");
+            Varausvalikko_leikkaa.ToolTipText              = Translator.Translate("Varausnakyma", "tooltip_leikkaa");
+            Varausvalikko_liimaa.ToolTipText               = Translator.Translate("Varausnakyma", "tooltip_liimaa");
+            varausvalikko_eisaapunut.ToolTipText           = Translator.Translate("Varausnakyma", "tooltip_ei_saapunut");
+            varausvalikko_vahvistaNettivaraus.ToolTipText  = Translator.Translate("Varausnakyma", "tooltip_nettivaraus");
         }
 
         public DataGridView ReservationGrid
@@ -722,4 +721,3 @@ return x.ViikonPaiva.CompareTo(y.ViikonPaiva);
 		private Label label_aika;
 		private Label label_asiakaspalvelija;
     }
-}

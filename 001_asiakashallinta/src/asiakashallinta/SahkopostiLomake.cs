@@ -36,20 +36,20 @@ namespace asiakashallinta
         {
             if (laskutus == true)
             {
-                this.Text = Localizer.GetText("SahkopostiLomake", "form_otsikko_laskutus");
-                this.label_ohje.Text = Localizer.GetText("SahkopostiLomake", "label_ohje_laskutus");
-                this.label_laskuja.Text = Localizer.GetText("SahkopostiLomake", "label_laskuja_laskutus") + lahetettavat.GetLength(0);
+                this.Text = Translator.Translate("SahkopostiLomake", "form_otsikko_laskutus");
+                this.label_ohje.Text = Translator.Translate("SahkopostiLomake", "label_ohje_laskutus");
+                this.label_laskuja.Text = Translator.Translate("SahkopostiLomake", "label_laskuja_laskutus") + lahetettavat.GetLength(0);
             }
             else
             {
-                this.Text = Localizer.GetText("SahkopostiLomake", "form_otsikko");
-                this.label_ohje.Text = Localizer.GetText("SahkopostiLomake", "label_ohje");
-                this.label_laskuja.Text = Localizer.GetText("SahkopostiLomake", "label_laskuja") + lahetettavat.GetLength(0);
+                this.Text = Translator.Translate("SahkopostiLomake", "form_otsikko");
+                this.label_ohje.Text = Translator.Translate("SahkopostiLomake", "label_ohje");
+                this.label_laskuja.Text = Translator.Translate("SahkopostiLomake", "label_laskuja") + lahetettavat.GetLength(0);
             }
-            this.label_viesti.Text = Localizer.GetText("SahkopostiLomake", "label_viesti");
-            this.label_otsikko.Text = Localizer.GetText("SahkopostiLomake", "label_otsikko");
-            this.buttonLaheta.Text = Localizer.GetText("SahkopostiLomake", "button_laheta");
-            this.buttonPeruuta.Text = Localizer.GetText("SahkopostiLomake", "button_peruuta");
+            this.label_viesti.Text = Translator.Translate("SahkopostiLomake", "label_viesti");
+            this.label_otsikko.Text = Translator.Translate("SahkopostiLomake", "label_otsikko");
+            this.buttonLaheta.Text = Translator.Translate("SahkopostiLomake", "button_laheta");
+            this.buttonPeruuta.Text = Translator.Translate("SahkopostiLomake", "button_peruuta");
         }
 
         void ButtonPeruutaClick(object sender, EventArgs e)
@@ -86,9 +86,9 @@ namespace asiakashallinta
                     // A failed recipient is logged and reported, and the loop goes on to the next
                     // row.
                     log.Error(ex.ToString());
-                    MessageBoxEx viestiLaatikko = ServiceLocator.CreateMessageBox();
-                    viestiLaatikko.Caption = Localizer.GetText("SahkopostiLomake", "lahetys_epaonnistui_otsikko");
-                    viestiLaatikko.Text = Localizer.GetText("SahkopostiLomake", "lahetys_epaonnistui_1") + vastaanottaja + Localizer.GetText("SahkopostiLomake", "lahetys_epaonnistui_2");
+                    MessageBoxEx viestiLaatikko = ServiceFactory.CreateMessageBox();
+                    viestiLaatikko.Caption = Translator.Translate("SahkopostiLomake", "lahetys_epaonnistui_otsikko");
+                    viestiLaatikko.Text = Translator.Translate("SahkopostiLomake", "lahetys_epaonnistui_1") + vastaanottaja + Translator.Translate("SahkopostiLomake", "lahetys_epaonnistui_2");
                     viestiLaatikko.Show();
                 }
             }            
@@ -98,16 +98,16 @@ namespace asiakashallinta
                 
                 if (laskutus == true)
                 {
-                    MessageBoxEx viestiLaatikko = ServiceLocator.CreateMessageBox();
-                    viestiLaatikko.Caption = Localizer.GetText("SahkopostiLomake", "laskua_lahetetty_otsikko_laskutus");
-                    viestiLaatikko.Text = lahetetty + Localizer.GetText("SahkopostiLomake", "laskua_lahetetty_laskutus");
+                    MessageBoxEx viestiLaatikko = ServiceFactory.CreateMessageBox();
+                    viestiLaatikko.Caption = Translator.Translate("SahkopostiLomake", "laskua_lahetetty_otsikko_laskutus");
+                    viestiLaatikko.Text = lahetetty + Translator.Translate("SahkopostiLomake", "laskua_lahetetty_laskutus");
                     viestiLaatikko.Show();
                 }
                 else
                 {
-                    MessageBoxEx viestiLaatikko = ServiceLocator.CreateMessageBox();
-                    viestiLaatikko.Caption = Localizer.GetText("SahkopostiLomake", "laskua_lahetetty_otsikko");
-                    viestiLaatikko.Text = lahetetty + Localizer.GetText("SahkopostiLomake", "laskua_lahetetty");
+                    MessageBoxEx viestiLaatikko = ServiceFactory.CreateMessageBox();
+                    viestiLaatikko.Caption = Translator.Translate("SahkopostiLomake", "laskua_lahetetty_otsikko");
+                    viestiLaatikko.Text = lahetetty + Translator.Translate("SahkopostiLomake", "laskua_lahetetty");
                     viestiLaatikko.Show();
                 }
             

@@ -86,7 +86,7 @@ namespace asiakashallinta
             // Needs M_tuote set, because Nimi is read without a null check. The price prints with
             // two decimals in the current culture, so 12.5 shows as "12.50 €". The piece word
             // comes from the translation table.
-            return m_tuote.Nimi + ",  " + Maara + " " + Translator.GetTranslation("Tuotteidenmyyntilomake", "teksti_kappaleita") + 
+            return m_tuote.Nimi + ",  " + Maara + " " + Translator.Translate("Tuotteidenmyyntilomake", "teksti_kappaleita") + 
                 ",  " + Hinta.ToString("f2") + " €";
         } //END ToString()
     } //Sale

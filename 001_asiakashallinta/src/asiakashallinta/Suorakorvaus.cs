@@ -1,7 +1,6 @@
 using System;
 using System.Collections.Generic;
 using log4net;
-using asiakashallinta.Properties;
 using System.Data;
 
 namespace asiakashallinta

@@ -56,29 +56,29 @@ namespace asiakashallinta
         
         private void paivitaTekstit()
         {
-            Text = Localizer.GetTranslation("Suorakorvauslomake", "form_otsikko");
-            label_antaja_nimi_puh.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_antaja_nimi_puh");
-            label_osoite.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_osoite");
-            label_iban_tilinro.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_iban_tilinumero");
-            label_tunniste.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_tunniste");
-            label_laatija_nimi_puh.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_laatija_nimi_puh");
-            label_bic_pankkitunniste.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_bic_pankkitunniste");
-            label_viitenro.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_viitenro");
-            label_paivamaara.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_paiva");
-            label_vaaka.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_vaaka");
-            button_tallenna.Text = Localizer.GetTranslation("Suorakorvauslomake", "button_tallenna");
-            button_sulje.Text = Localizer.GetTranslation("Suorakorvauslomake", "button_sulje");
-            button_tulosta.Text = Localizer.GetTranslation("Suorakorvauslomake", "button_tulosta");
-            button_lisaa_odottavat.Text = Localizer.GetTranslation("Suorakorvauslomake", "button_lisaa_odottavat");
+            Text = Translator.Translate("Suorakorvauslomake", "form_otsikko");
+            label_antaja_nimi_puh.Text = Translator.Translate("Suorakorvauslomake", "label_antaja_nimi_puh");
+            label_osoite.Text = Translator.Translate("Suorakorvauslomake", "label_osoite");
+            label_iban_tilinro.Text = Translator.Translate("Suorakorvauslomake", "label_iban_tilinumero");
+            label_tunniste.Text = Translator.Translate("Suorakorvauslomake", "label_tunniste");
+            label_laatija_nimi_puh.Text = Translator.Translate("Suorakorvauslomake", "label_laatija_nimi_puh");
+            label_bic_pankkitunniste.Text = Translator.Translate("Suorakorvauslomake", "label_bic_pankkitunniste");
+            label_viitenro.Text = Translator.Translate("Suorakorvauslomake", "label_viitenro");
+            label_paivamaara.Text = Translator.Translate("Suorakorvauslomake", "label_paiva");
+            label_vaaka.Text = Translator.Translate("Suorakorvauslomake", "label_vaaka");
+            button_tallenna.Text = Translator.Translate("Suorakorvauslomake", "button_tallenna");
+            button_sulje.Text = Translator.Translate("Suorakorvauslomake", "button_sulje");
+            button_tulosta.Text = Translator.Translate("Suorakorvauslomake", "button_tulosta");
+            button_lisaa_odottavat.Text = Translator.Translate("Suorakorvauslomake", "button_lisaa_odottavat");
             dataGridView1.Columns[0].HeaderText = "";
-            dataGridView1.Columns[1].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_nro");
-            dataGridView1.Columns[2].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_asiakas_nimi");
-            dataGridView1.Columns[3].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_htunnus");
-            dataGridView1.Columns[4].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_paiva");
-            dataGridView1.Columns[5].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_erapaiva");
-            dataGridView1.Columns[6].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_kustannukset");
-            dataGridView1.Columns[7].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_korvaus");
-            dataGridView1.Columns[8].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_omavastuu");
+            dataGridView1.Columns[1].HeaderText = Translator.Translate("Suorakorvauslomake", "column_nro");
+            dataGridView1.Columns[2].HeaderText = Translator.Translate("Suorakorvauslomake", "column_asiakas_nimi");
+            dataGridView1.Columns[3].HeaderText = Translator.Translate("Suorakorvauslomake", "column_htunnus");
+            dataGridView1.Columns[4].HeaderText = Translator.Translate("Suorakorvauslomake", "column_paiva");
+            dataGridView1.Columns[5].HeaderText = Translator.Translate("Suorakorvauslomake", "column_erapaiva");
+            dataGridView1.Columns[6].HeaderText = Translator.Translate("Suorakorvauslomake", "column_kustannukset");
+            dataGridView1.Columns[7].HeaderText = Translator.Translate("Suorakorvauslomake", "column_korvaus");
+            dataGridView1.Columns[8].HeaderText = Translator.Translate("Suorakorvauslomake", "column_omavastuu");
         }
 			
 		private void taytaKentat()
@@ -175,7 +175,7 @@ namespace asiakashallinta
             {
                 asiakkaat = new Asiakas[rivit.Count];
 
-                ICustomerRepository memdb = ServiceLocator.GetCustomerRepository();
+                CustomerRepository2 memdb = ServiceFactory.GetCustomerRepository();
 
                 // haetaan kaikkien suorakorvausrivien asiakkaiden tiedot ja talletetaan
                 // asiakkaat-taulukkoon
@@ -210,7 +210,7 @@ namespace asiakashallinta
                 if (!loydetty)
                 {
                     Object[] rivi_data = new Object[12];
-                    rivi_data[0] = Localizer.GetTranslation("Suorakorvauslomake", "column_poista");
+                    rivi_data[0] = Translator.Translate("Suorakorvauslomake", "column_poista");
                     // The shown number continues after the rows already in the grid instead of
                     // taking rivi.Numero.
                     rivi_data[1] = (dataGridView1.Rows.Count + 1);
@@ -260,9 +260,9 @@ namespace asiakashallinta
 			// Saving an empty grid is refused before anything is copied into the claim.
 			if(dataGridView1.Rows.Count == 0)
 			{
-				MessageBoxEx msgBoxEx = ServiceLocator.GetMessageBoxEx();
-				msgBoxEx.Caption = Localizer.GetTranslation("Suorakorvauslomake", "ei_riveja_otsikko");
-				msgBoxEx.Text = Localizer.GetTranslation("Suorakorvauslomake", "ei_riveja_teksti");
+				MessageBoxEx msgBoxEx = ServiceFactory.CreateMessageBox();
+				msgBoxEx.Caption = Translator.Translate("Suorakorvauslomake", "ei_riveja_otsikko");
+				msgBoxEx.Text = Translator.Translate("Suorakorvauslomake", "ei_riveja_teksti");
 				msgBoxEx.Show();
 				return;
 			}
@@ -276,9 +276,9 @@ namespace asiakashallinta
 			lueKentat();
 			if(!lueRivit())
 			{
-				MessageBoxEx msgBoxEx = ServiceLocator.GetMessageBoxEx();
-				msgBoxEx.Caption = Localizer.GetTranslation("Suorakorvauslomake", "virheita_otsikko");
-				msgBoxEx.Text = Localizer.GetTranslation("Suorakorvauslomake", "virheita_teksti");
+				MessageBoxEx msgBoxEx = ServiceFactory.CreateMessageBox();
+				msgBoxEx.Caption = Translator.Translate("Suorakorvauslomake", "virheita_otsikko");
+				msgBoxEx.Text = Translator.Translate("Suorakorvauslomake", "virheita_teksti");
 				msgBoxEx.Show();
 				return;
 			}
@@ -286,17 +286,17 @@ namespace asiakashallinta
 			// copied into the claim even when this check stops the save.
 			if(suorakorvaus.Rivit.Count > RivejaYhteensa)
 			{
-				MessageBoxEx msgBoxEx = ServiceLocator.GetMessageBoxEx();
-				msgBoxEx.Caption = Localizer.GetTranslation("Suorakorvauslomake", "liikaa_riveja_otsikko");
-				msgBoxEx.Text = Localizer.GetTranslation("Suorakorvauslomake", "liikaa_riveja_1") + RivejaYhteensa + Localizer.GetTranslation("Suorakorvauslomake", "liikaa_riveja_2");
+				MessageBoxEx msgBoxEx = ServiceFactory.CreateMessageBox();
+				msgBoxEx.Caption = Translator.Translate("Suorakorvauslomake", "liikaa_riveja_otsikko");
+				msgBoxEx.Text = Translator.Translate("Suorakorvauslomake", "liikaa_riveja_1") + RivejaYhteensa + Translator.Translate("Suorakorvauslomake", "liikaa_riveja_2");
 				msgBoxEx.Show();
 				return;
 			}
 
             try
             {
-                ISuorakorvausDAO skdao = ServiceLocator.annaSuorakorvausDAO();
-                ISuorakorvausRiviDAO skrividao = ServiceLocator.annaSuorakorvausriviDAO();
+                ISuorakorvausDAO skdao = ServiceFactory.annaSuorakorvausDAO();
+                ISuorakorvausRiviDAO skrividao = ServiceFactory.annaSuorakorvausriviDAO();
 
                 // An id of 0 means the claim is not stored yet, so it is inserted; otherwise it is
                 // updated.
@@ -324,9 +324,9 @@ namespace asiakashallinta
                     }
                 }
 
-                MessageBoxEx msgBoxEx = ServiceLocator.GetMessageBoxEx();
-                msgBoxEx.Caption = Localizer.GetTranslation("Suorakorvauslomake", "tallennus_otsikko");
-                msgBoxEx.Text = Localizer.GetTranslation("Suorakorvauslomake", "tallennus_teksti");
+                MessageBoxEx msgBoxEx = ServiceFactory.CreateMessageBox();
+                msgBoxEx.Caption = Translator.Translate("Suorakorvauslomake", "tallennus_otsikko");
+                msgBoxEx.Text = Translator.Translate("Suorakorvauslomake", "tallennus_teksti");
                 msgBoxEx.Show();
             }
             catch (Exception ex)
@@ -344,9 +344,9 @@ namespace asiakashallinta
         {
             if (LicenseForm.IsDemo)
             {
-                MessageBoxEx msgBoxEx = ServiceLocator.GetMessageBoxEx();
-                msgBoxEx.Caption = Localizer.GetTranslation("Suorakorvauslomake", "demo_tulostus_otsikko");
-                msgBoxEx.Text = Localizer.GetTranslation("Suorakorvauslomake", "demo_tulostus");
+                MessageBoxEx msgBoxEx = ServiceFactory.CreateMessageBox();
+                msgBoxEx.Caption = Translator.Translate("Suorakorvauslomake", "demo_tulostus_otsikko");
+                msgBoxEx.Text = Translator.Translate("Suorakorvauslomake", "demo_tulostus");
                 msgBoxEx.Show();
                 return;
             }
@@ -354,9 +354,9 @@ namespace asiakashallinta
             // Printing needs a claim object, which a new form has only after a save attempt.
             if (suorakorvaus == null)
             {
-                MessageBoxEx msgBoxEx = ServiceLocator.GetMessageBoxEx();
-                msgBoxEx.Caption = Localizer.GetTranslation("Suorakorvauslomake", "tulostus_tallenna_otsikko");
-                msgBoxEx.Text = Localizer.GetTranslation("Suorakorvauslomake", "tulostus_tallenna");
+                MessageBoxEx msgBoxEx = ServiceFactory.CreateMessageBox();
+                msgBoxEx.Caption = Translator.Translate("Suorakorvauslomake", "tulostus_tallenna_otsikko");
+                msgBoxEx.Text = Translator.Translate("Suorakorvauslomake", "tulostus_tallenna");
                 msgBoxEx.Show();
                 return;
             }
@@ -544,7 +544,7 @@ namespace asiakashallinta
 			List<SuorakorvausRivi> rivit;
 			try
 			{
-				ISuorakorvausRiviDAO rividao = ServiceLocator.annaSuorakorvausriviDAO();
+				ISuorakorvausRiviDAO rividao = ServiceFactory.annaSuorakorvausriviDAO();
 				
 				rivit = rividao.annaOdottavat();
 			}
@@ -559,9 +559,9 @@ namespace asiakashallinta
 			// An empty result only shows a notice; the grid is left as it is.
 			if(rivit.Count == 0)
 			{
-                MessageBoxEx msgBoxEx = ServiceLocator.GetMessageBoxEx();
-				msgBoxEx.Caption = Localizer.GetTranslation("Suorakorvauslomake", "mene_kayntil_otsikko");
-				msgBoxEx.Text = Localizer.GetTranslation("Suorakorvauslomake", "mene_kayntil_teksti");
+                MessageBoxEx msgBoxEx = ServiceFactory.CreateMessageBox();
+				msgBoxEx.Caption = Translator.Translate("Suorakorvauslomake", "mene_kayntil_otsikko");
+				msgBoxEx.Text = Translator.Translate("Suorakorvauslomake", "mene_kayntil_teksti");
 				msgBoxEx.Show();
 				return;
 			}

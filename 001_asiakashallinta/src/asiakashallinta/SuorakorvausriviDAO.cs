@@ -69,7 +69,7 @@ namespace asiakashallinta
                     catch (Exception r)
                     {
                         log.Error(r.Message);
-                        MainForm.Connection.yhdistetaanUudelleen();
+                        MainForm.Instance.yhdistetaanUudelleen();
                     }
                 }
                 // A Suorakorvaus_id of 0 marks a row that is still pending; rows with Poistettu
@@ -84,7 +84,7 @@ namespace asiakashallinta
             catch (Exception e) { 
                 // The session is aborted before the rollback; the exception is then rethrown to
                 // the caller, so nothing is shown to the user here.
-                ServiceFactory.AbortSession();
+                ServiceFactory.ResetSession();
                 if (transaction != null)
                     transaction.Rollback();
                 throw e;
@@ -120,7 +120,7 @@ namespace asiakashallinta
                     catch (Exception r)
                     {
                         log.Error(r.Message);
-                        MainForm.Connection.yhdistetaanUudelleen();
+                        MainForm.Instance.yhdistetaanUudelleen();
                     }
                 }
                 // The values are bound as named parameters rather than concatenated into the HQL
@@ -135,7 +135,7 @@ namespace asiakashallinta
             }
             catch (Exception e)
             {
-                ServiceFactory.AbortSession();
+                ServiceFactory.ResetSession();
                 if (transaction != null)
                     transaction.Rollback();
                 throw e;
@@ -176,7 +176,7 @@ namespace asiakashallinta
                     catch (Exception r)
                     {
                         log.Error(r.Message);
-                        MainForm.Connection.yhdistetaanUudelleen();
+                        MainForm.Instance.yhdistetaanUudelleen();
                     }
                 }
                 IList suorakorvausRivit_ = session.CreateQuery("from asiakashallinta.SuorakorvausRivi as suorakorvausrivi where suorakorvausrivi.Suorakorvaus_id = :id and suorakorvausrivi.Poistettu = 0")
@@ -188,7 +188,7 @@ namespace asiakashallinta
             }
             catch (Exception e)
             {
-                ServiceFactory.AbortSession();
+                ServiceFactory.ResetSession();
                 if (transaction != null)
                     transaction.Rollback();
                 throw e;

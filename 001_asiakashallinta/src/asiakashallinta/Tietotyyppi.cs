@@ -4,7 +4,6 @@ using System.Data;
 using MySql.Data.MySqlClient;
 using log4net;
 using System.Windows.Forms;
-using MessageBoxExLib;
 
 namespace asiakashallinta
 {

@@ -93,8 +93,8 @@ namespace asiakashallinta
             {
                 log.Error(e.ToString());
                 MessageBoxEx ex = ServiceFactory.CreateMessageBox();
-                ex.Caption = Translator.Get("Toimenpide", "luku_virhe_otsikko");
-                ex.Text = Translator.Get("Toimenpide", "luku_virhe");
+                ex.Caption = Translator.Translate("Toimenpide", "luku_virhe_otsikko");
+                ex.Text = Translator.Translate("Toimenpide", "luku_virhe");
                 ex.Show();
             }
         }

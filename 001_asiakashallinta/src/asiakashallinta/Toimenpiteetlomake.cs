@@ -38,7 +38,7 @@ namespace asiakashallinta
 		public Toimenpiteetlomake() 
 		{
 			InitializeComponent();
-			IToimenpideDAO tpideDAO = ServiceLocator.annaToimenpideDAO();
+			IToimenpideDAO tpideDAO = ServiceFactory.annaToimenpideDAO();
 			lista = new BindingList<Toimenpide>(tpideDAO.annaKaikki());
 			populoiListBox();
 			paivitaTekstit();
@@ -90,9 +90,9 @@ namespace asiakashallinta
 			
 			if (nimi.Length == 0)
 			{
-				MessageBoxEx msgBox = ServiceLocator.annaMessageBox();
-				msgBox.Caption = Localizer.annaString(formNimi, "ei_nimea_otsikko");
-				msgBox.Text = Localizer.annaString(formNimi, "ei_nimea"); 
+				MessageBoxEx msgBox = ServiceFactory.CreateMessageBox();
+				msgBox.Caption = Translator.Translate(formNimi, "ei_nimea_otsikko");
+				msgBox.Text = Translator.Translate(formNimi, "ei_nimea"); 
 				msgBox.Show();
 				return;
 			}
@@ -107,9 +107,9 @@ namespace asiakashallinta
 			// Samanniminen toimenpide on jo listassa.
 			if (rs == ErrorType.Exists)
 			{		
-				MessageBoxEx msgBox = ServiceLocator.annaMessageBox();
-				msgBox.Caption = Localizer.annaString(formNimi, "sama_nimi_otsikko");
-				msgBox.Text = Localizer.annaString(formNimi, "sama_nimi"); 
+				MessageBoxEx msgBox = ServiceFactory.CreateMessageBox();
+				msgBox.Caption = Translator.Translate(formNimi, "sama_nimi_otsikko");
+				msgBox.Text = Translator.Translate(formNimi, "sama_nimi"); 
 				msgBox.Show();			
 			}
 		}
@@ -128,7 +128,7 @@ namespace asiakashallinta
 		  try
 		  {
 		  	tpide.Poistettu = 0;
-		  	IToimenpideDAO tpDAO = ServiceLocator.annaToimenpideDAO();
+		  	IToimenpideDAO tpDAO = ServiceFactory.annaToimenpideDAO();
 		  	tpDAO.tallenna(tpide);
 		  	// The item joins lista only after tallenna returns. If tallenna throws, the list is
 		  	// left unchanged.
@@ -145,16 +145,16 @@ namespace asiakashallinta
 		
 		private void paivitaTekstit()
 		{
-			this.Text = Localizer.annaString(formNimi, "form_otsikko");
-			label_nimi.Text = Localizer.annaString(formNimi, label_nimi.Name);
-			label_korvaus.Text = Localizer.annaString(formNimi, label_korvaus.Name);
-			label_koodi.Text = Localizer.annaString(formNimi, label_koodi.Name);
-			button_lisaa.Text = Localizer.annaString(formNimi, button_lisaa.Name);
-			button_poista.Text = Localizer.annaString(formNimi, button_poista.Name);
-			button_tallenna.Text = Localizer.annaString(formNimi, button_tallenna.Name);
-			button_sulje.Text = Localizer.annaString(formNimi, button_sulje.Name);		
-			groupBox1.Text = Localizer.annaString(formNimi, "groupWrapper");	
-			button_tuoVakiot.Text = Localizer.annaString(formNimi, button_tuoVakiot.Name);	
+			this.Text = Translator.Translate(formNimi, "form_otsikko");
+			label_nimi.Text = Translator.Translate(formNimi, label_nimi.Name);
+			label_korvaus.Text = Translator.Translate(formNimi, label_korvaus.Name);
+			label_koodi.Text = Translator.Translate(formNimi, label_koodi.Name);
+			button_lisaa.Text = Translator.Translate(formNimi, button_lisaa.Name);
+			button_poista.Text = Translator.Translate(formNimi, button_poista.Name);
+			button_tallenna.Text = Translator.Translate(formNimi, button_tallenna.Name);
+			button_sulje.Text = Translator.Translate(formNimi, button_sulje.Name);		
+			groupBox1.Text = Translator.Translate(formNimi, "groupWrapper");	
+			button_tuoVakiot.Text = Translator.Translate(formNimi, button_tuoVakiot.Name);	
 		}
 
 		void ListBox1SelectedIndexChanged(object sender, EventArgs e)
@@ -214,9 +214,9 @@ namespace asiakashallinta
 			}
 			if (nimi.Length == 0)
 			{
-				MessageBoxEx msgBox = ServiceLocator.annaMessageBox();
-				msgBox.Caption = Localizer.annaString(formNimi, "ei_nimea_otsikko");
-				msgBox.Text = Localizer.annaString(formNimi, "ei_nimea"); 
+				MessageBoxEx msgBox = ServiceFactory.CreateMessageBox();
+				msgBox.Caption = Translator.Translate(formNimi, "ei_nimea_otsikko");
+				msgBox.Text = Translator.Translate(formNimi, "ei_nimea"); 
 				msgBox.Show();
 				return;
 			}
@@ -235,7 +235,7 @@ namespace asiakashallinta
 		{
 			try
 		  	{		  	
-		  		IToimenpideDAO tpDAO = ServiceLocator.annaToimenpideDAO();
+		  		IToimenpideDAO tpDAO = ServiceFactory.annaToimenpideDAO();
 		  	 	tpDAO.paivita(tpide);	
 		  	}	
 		  	catch (Exception ex)
@@ -257,9 +257,9 @@ namespace asiakashallinta
 				
 		void Button_tuoVakiotClick(object sender, EventArgs e)
 		{
-			MessageBoxEx msgBox = ServiceLocator.annaKyllaEiMessageBox();
-			msgBox.Caption =  Localizer.annaString(formNimi, "tuonti_info_caption");
-			msgBox.Text = Localizer.annaString(formNimi, "tuonti_info");
+			MessageBoxEx msgBox = ServiceFactory.CreateConfirmMessageBox();
+			msgBox.Caption =  Translator.Translate(formNimi, "tuonti_info_caption");
+			msgBox.Text = Translator.Translate(formNimi, "tuonti_info");
 			
 			// The yes/no box reports No as the string "ei".
 			if (msgBox.Show() == "ei")
@@ -283,9 +283,9 @@ namespace asiakashallinta
 			// Jos löytyi samannimisiä toimenpiteitä
 			if (loytyiSamat)
 			{
-				msgBox = ServiceLocator.annaMessageBox();
-				msgBox.Caption = Localizer.annaString(formNimi, "samoja_nimia_otsikko");
-				msgBox.Text = Localizer.annaString(formNimi, "samoja_nimia");
+				msgBox = ServiceFactory.CreateMessageBox();
+				msgBox.Caption = Translator.Translate(formNimi, "samoja_nimia_otsikko");
+				msgBox.Text = Translator.Translate(formNimi, "samoja_nimia");
 				msgBox.Show();
 			}			
 						
@@ -373,8 +373,8 @@ namespace asiakashallinta
 				{
 					// On a read error the items parsed so far are still returned, and currMode
 					// shows which element kind was being read.
-					MessageBoxEx msgBox = ServiceLocator.annaMessageBox();
-					msgBox.Text = Localizer.annaString("Toimenpiteetlomake", "toimenpiteet_tiedosto_lukuvirhe") + " " + currMode.ToString();
+					MessageBoxEx msgBox = ServiceFactory.CreateMessageBox();
+					msgBox.Text = Translator.Translate("Toimenpiteetlomake", "toimenpiteet_tiedosto_lukuvirhe") + " " + currMode.ToString();
 					msgBox.Show();
 				}
 				finally
@@ -387,8 +387,8 @@ namespace asiakashallinta
 			}
 			else
 			{
-				MessageBoxEx msgBox = ServiceLocator.annaMessageBox();
-				msgBox.Text = Localizer.annaString("Toimenpiteetlomake", "toimenpiteet_tiedosto_puuttuu");
+				MessageBoxEx msgBox = ServiceFactory.CreateMessageBox();
+				msgBox.Text = Translator.Translate("Toimenpiteetlomake", "toimenpiteet_tiedosto_puuttuu");
 				msgBox.Show();
 			}
 			return tpList;

@@ -3,7 +3,7 @@ using System.Collections.Generic;
 
 namespace asiakashallinta
 {
-    public class TyontekijaLokaaliDAO : IEmployeeRepository
+    public class TyontekijaLokaaliDAO : EmployeeRepository
     {
         private GeneerinenLokaaliDAO<Tyontekija> genDao = new GeneerinenLokaaliDAO<Tyontekija>();
 

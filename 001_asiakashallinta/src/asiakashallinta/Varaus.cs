@@ -230,7 +230,7 @@ namespace asiakashallinta {
 			if (aika_paattyy.CompareTo(aika_alkaa) <= 0) {
 				// Messages accumulate across calls, since virheet is never cleared here. It starts
 				// null and concatenation treats null as empty.
-				virheet += Translator.Hae("Varaus", "virheellinen_aika") + "\r\n";
+				virheet += Translator.Translate("Varaus", "virheellinen_aika") + "\r\n";
 				palautettava = false;
 			}
 			return palautettava;
@@ -246,9 +246,9 @@ namespace asiakashallinta {
 			// Tauko values 1-4 mark a break, and their label replaces the customer details
 			// entirely. The values 3 and 4 take their text from settings instead of translations.
 			if (tauko == 1)
-				return Translator.Hae("Yleiset", "ruokatauko");
+				return Translator.Translate("Yleiset", "ruokatauko");
 			else if (tauko == 2)
-				return Translator.Hae("Yleiset", "tauko");
+				return Translator.Translate("Yleiset", "tauko");
 			else if (tauko == 3)
 				return Settings.Editable1;
 			else if (tauko == 4)
@@ -259,7 +259,7 @@ namespace asiakashallinta {
 			string asiakas_etunimi = (nainenasiakas == null) ? "" : nainenasiakas.Etunimi;
 			string asiakas_sukunimi = (nainenasiakas == null) ? "" : nainenasiakas.Sukunimi;
 			return "\r\nAjankohta: " + Aika_alkaa.ToString("dd.MM klo HH:mm") + " - " + Aika_paattyy.ToString("HH:mm")
-				+ ", Asiakas: " + asiakas_etunimi + " " + asiakas_sukunimi + ", Työntekijä: " + ServiceFactory.nimi(Tyontekija_id);
+				+ ", Asiakas: " + asiakas_etunimi + " " + asiakas_sukunimi + ", Työntekijä: " + ServiceFactory.annaTyontekijaStr(Tyontekija_id);
 		}
 
 		/// <summary>
@@ -271,9 +271,9 @@ namespace asiakashallinta {
 			// A break shows its label. Tauko values beyond 4 leave the text empty and skip the
 			// customer name as well, because the name is built only when tauko is 0.
 			if (tauko == 1)
-				palautettava = Translator.Hae("Yleiset", "ruokatauko");
+				palautettava = Translator.Translate("Yleiset", "ruokatauko");
 			else if (tauko == 2)
-				palautettava = Translator.Hae("Yleiset", "tauko");
+				palautettava = Translator.Translate("Yleiset", "tauko");
 			else if (tauko == 3)
 				palautettava = Settings.Editable1;
 			else if (tauko == 4)
@@ -316,7 +316,7 @@ namespace asiakashallinta {
 					}
 				}
 				else {
-					palautettava = Translator.Hae("Varaus", "tuntematon");
+					palautettava = Translator.Translate("Varaus", "tuntematon");
 				}
 
 			}

@@ -8,10 +8,10 @@ using System.Windows.Forms;
 namespace asiakashallinta
 {
     /// <summary>
-    /// Local-database IBookingRepository; saving and lookup by id use GeneerinenLokaaliDAO, and the
+    /// Local-database ReservationRepository; saving and lookup by id use GeneerinenLokaaliDAO, and the
     /// searches build SQL over the varaukset table.
     /// </summary>
-    public class VarausLokaaliDAO : IBookingRepository
+    public class VarausLokaaliDAO : ReservationRepository
     {
         public List<Varaus> haeAsiakkaalla(int asiakas_id)
         {

@@ -60,7 +60,7 @@ namespace asiakashallinta
         {
             this.Alkaa = vanha.Alkaa;
             this.Paattyy = vanha.Paattyy;
-            this.Nimi = vanha.Nimi + Translator.kaannos("Tyovuorovaihtoehto", "kopio");
+            this.Nimi = vanha.Nimi + Translator.Translate("Tyovuorovaihtoehto", "kopio");
             this.Vain_nettivaraus = vanha.Vain_nettivaraus;
             this.Ma_alkaa = vanha.Ma_alkaa;
             this.Ma_loppuu = vanha.Ma_loppuu;
@@ -272,67 +272,67 @@ namespace asiakashallinta
             // absent.
             if (this.ma_loppuu.Hour == 0 && this.ma_loppuu.Minute == 0)
             {
-                tooltipteksti = tooltipteksti + Translator.kaannos("Yleiset", "maanantai") + ": " + Translator.kaannos("Tyoryhmalomake", "ei_paikalla") + "\r\n";
+                tooltipteksti = tooltipteksti + Translator.Translate("Yleiset", "maanantai") + ": " + Translator.Translate("Tyoryhmalomake", "ei_paikalla") + "\r\n";
             }
             else
             {
-                tooltipteksti = tooltipteksti + Translator.kaannos("Yleiset", "maanantai") + ": " + this.ma_alkaa.ToString("HH:mm") + " - " + this.aikaKeskiyoksi(this.ma_loppuu) + "\r\n";
+                tooltipteksti = tooltipteksti + Translator.Translate("Yleiset", "maanantai") + ": " + this.ma_alkaa.ToString("HH:mm") + " - " + this.aikaKeskiyoksi(this.ma_loppuu) + "\r\n";
             }
 
 
             if (this.ti_loppuu.Hour == 0 && this.ti_loppuu.Minute == 0)
             {
-                tooltipteksti = tooltipteksti + Translator.kaannos("Yleiset", "tiistai") + ": " + Translator.kaannos("Tyoryhmalomake", "ei_paikalla") + "\r\n";
+                tooltipteksti = tooltipteksti + Translator.Translate("Yleiset", "tiistai") + ": " + Translator.Translate("Tyoryhmalomake", "ei_paikalla") + "\r\n";
             }
             else
             {
-                tooltipteksti = tooltipteksti + Translator.kaannos("Yleiset", "tiistai") + ": " + this.ti_alkaa.ToString("HH:mm") + " - " + this.aikaKeskiyoksi(this.ti_loppuu) + "\r\n";
+                tooltipteksti = tooltipteksti + Translator.Translate("Yleiset", "tiistai") + ": " + this.ti_alkaa.ToString("HH:mm") + " - " + this.aikaKeskiyoksi(this.ti_loppuu) + "\r\n";
             }
 
 
             if (this.ke_loppuu.Hour == 0 && this.ke_loppuu.Minute == 0)
             {
-                tooltipteksti = tooltipteksti + Translator.kaannos("Yleiset", "keskiviikko") + ": " + Translator.kaannos("Tyoryhmalomake", "ei_paikalla") + "\r\n";
+                tooltipteksti = tooltipteksti + Translator.Translate("Yleiset", "keskiviikko") + ": " + Translator.Translate("Tyoryhmalomake", "ei_paikalla") + "\r\n";
             }
             else
             {
-                tooltipteksti = tooltipteksti + Translator.kaannos("Yleiset", "keskiviikko") + ": " + this.ke_alkaa.ToString("HH:mm") + " - " + this.aikaKeskiyoksi(this.ke_loppuu) + "\r\n";
+                tooltipteksti = tooltipteksti + Translator.Translate("Yleiset", "keskiviikko") + ": " + this.ke_alkaa.ToString("HH:mm") + " - " + this.aikaKeskiyoksi(this.ke_loppuu) + "\r\n";
             }
 
             if (this.to_loppuu.Hour == 0 && this.to_loppuu.Minute == 0)
             {
-                tooltipteksti = tooltipteksti + Translator.kaannos("Yleiset", "torstai") + ": " + Translator.kaannos("Tyoryhmalomake", "ei_paikalla") + "\r\n";
+                tooltipteksti = tooltipteksti + Translator.Translate("Yleiset", "torstai") + ": " + Translator.Translate("Tyoryhmalomake", "ei_paikalla") + "\r\n";
             }
             else
             {
-                tooltipteksti = tooltipteksti + Translator.kaannos("Yleiset", "torstai") + ": " + this.to_alkaa.ToString("HH:mm") + " - " + this.aikaKeskiyoksi(this.to_loppuu) + "\r\n";
+                tooltipteksti = tooltipteksti + Translator.Translate("Yleiset", "torstai") + ": " + this.to_alkaa.ToString("HH:mm") + " - " + this.aikaKeskiyoksi(this.to_loppuu) + "\r\n";
             }
 
             if (this.pe_loppuu.Hour == 0 && this.pe_loppuu.Minute == 0)
             {
-                tooltipteksti = tooltipteksti + Translator.kaannos("Yleiset", "perjantai") + ": " + Translator.kaannos("Tyoryhmalomake", "ei_paikalla") + "\r\n";
+                tooltipteksti = tooltipteksti + Translator.Translate("Yleiset", "perjantai") + ": " + Translator.Translate("Tyoryhmalomake", "ei_paikalla") + "\r\n";
             }
             else
             {
-                tooltipteksti = tooltipteksti + Translator.kaannos("Yleiset", "perjantai") + ": " + this.pe_alkaa.ToString("HH:mm") + " - " + this.aikaKeskiyoksi(this.pe_loppuu) + "\r\n";
+                tooltipteksti = tooltipteksti + Translator.Translate("Yleiset", "perjantai") + ": " + this.pe_alkaa.ToString("HH:mm") + " - " + this.aikaKeskiyoksi(this.pe_loppuu) + "\r\n";
             }
 
             if (this.la_loppuu.Hour == 0 && this.la_loppuu.Minute == 0)
             {
-                tooltipteksti = tooltipteksti + Translator.kaannos("Yleiset", "lauantai") + ": " + Translator.kaannos("Tyoryhmalomake", "ei_paikalla") + "\r\n";
+                tooltipteksti = tooltipteksti + Translator.Translate("Yleiset", "lauantai") + ": " + Translator.Translate("Tyoryhmalomake", "ei_paikalla") + "\r\n";
             }
             else
             {
-                tooltipteksti = tooltipteksti + Translator.kaannos("Yleiset", "lauantai") + ": " + this.la_alkaa.ToString("HH:mm") + " - " + this.aikaKeskiyoksi(this.la_loppuu) + "\r\n";
+                tooltipteksti = tooltipteksti + Translator.Translate("Yleiset", "lauantai") + ": " + this.la_alkaa.ToString("HH:mm") + " - " + this.aikaKeskiyoksi(this.la_loppuu) + "\r\n";
             }
 
             if (this.su_loppuu.Hour == 0 && this.su_loppuu.Minute == 0)
             {
-                tooltipteksti = tooltipteksti + Translator.kaannos("Yleiset", "sunnuntai") + ": " + Translator.kaannos("Tyoryhmalomake", "ei_paikalla");
+                tooltipteksti = tooltipteksti + Translator.Translate("Yleiset", "sunnuntai") + ": " + Translator.Translate("Tyoryhmalomake", "ei_paikalla");
             }
             else
             {
-                tooltipteksti = tooltipteksti + Translator.kaannos("Yleiset", "sunnuntai") + ": " + this.su_alkaa.ToString("HH:mm") + " - " + this.aikaKeskiyoksi(this.su_loppuu);
+                tooltipteksti = tooltipteksti + Translator.Translate("Yleiset", "sunnuntai") + ": " + this.su_alkaa.ToString("HH:mm") + " - " + this.aikaKeskiyoksi(this.su_loppuu);
             }
 
 
