@@ -117,8 +117,8 @@ public partial class InvoiceForm : BrivavikForm
 			ehdottaja.Dispose();
 			ehdottaja = null;
 		}
-        if (paivitaVarausnakymaSuljettaessa && AppContext.obs != null) {
-			AppContext.obs.UudetInfotEsitetty();
+        if (paivitaVarausnakymaSuljettaessa && AppContext.Instance != null) {
+			AppContext.Instance.UudetInfotEsitetty();
         }
 	}
 	

@@ -488,8 +488,8 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 			// tietoaEiHaeta re-enables only the search and close buttons, so open and go-to stay
 			// disabled until a row is entered again.
 			tietoaHaetaan();
-			if (AppContext.Varausnakyma != null) {
-				AppContext.Varausnakyma.mene(varaus);
+			if (AppContext.Instance != null) {
+				AppContext.Instance.mene(varaus);
 			}
 			tietoaEiHaeta();
 

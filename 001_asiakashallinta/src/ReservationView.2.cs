@@ -719,9 +719,9 @@ public partial class ReservationView : UserControl
 
     private void Varausvalikko_poistaClick(object sender, EventArgs e)
     {
-        if (dataGridView_Varaukset.SelectedCells[0].Value != DBNull.Value && AppContext.ajanvarausForm != null)
+        if (dataGridView_Varaukset.SelectedCells[0].Value != DBNull.Value && AppContext.Instance != null)
         {
-            AppContext.ajanvarausForm.poistaVaraus((dataGridView_Varaukset.SelectedCells[0].Value as Varaus));
+            AppContext.Instance.poistaVaraus((dataGridView_Varaukset.SelectedCells[0].Value as Varaus));
         }
     }
 
@@ -743,9 +743,9 @@ public partial class ReservationView : UserControl
             forml.Show();
             leikepoyta = forml;
 
-            if (AppContext.ajanvarausForm != null)
+            if (AppContext.Instance != null)
             {
-                AppContext.ajanvarausForm.haePaiva(); //päivitetään ajanvaraukset
+                AppContext.Instance.haePaiva(); //päivitetään ajanvaraukset
             }
         }
 
@@ -870,9 +870,9 @@ public partial class ReservationView : UserControl
         }
 
         liitaVaraus(time1, varaaja, paljon, pituus, paiva);
-        if (AppContext.ajanvarausForm != null)
+        if (AppContext.Instance != null)
         {
-            AppContext.ajanvarausForm.haePaiva(); //päivitetään ajanvaraukset
+            AppContext.Instance.haePaiva(); //päivitetään ajanvaraukset
         }
     }
 

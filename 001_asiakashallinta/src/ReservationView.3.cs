@@ -397,9 +397,9 @@ public partial class ReservationView : UserControl
         // Index 0 of the card box passes false to pikavaraukset and any other choice passes true.
         // The booking is made only if a booking form context exists.
         if (boxi_liitetaanko_korttiin.SelectedIndex == 0) {
-            if (AppContext.varauksenMuokkaus != null) AppContext.varauksenMuokkaus.pikavaraukset(pvaraus, asiakasnimi1, asiakasnimi2, false);
+            if (AppContext.Instance != null) AppContext.Instance.pikavaraukset(pvaraus, asiakasnimi1, asiakasnimi2, false);
         } else {
-            if (AppContext.varauksenMuokkaus != null) AppContext.varauksenMuokkaus.pikavaraukset(pvaraus, asiakasnimi1, asiakasnimi2, true);
+            if (AppContext.Instance != null) AppContext.Instance.pikavaraukset(pvaraus, asiakasnimi1, asiakasnimi2, true);
         }
     }
 

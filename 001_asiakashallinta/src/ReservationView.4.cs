@@ -340,9 +340,9 @@ public partial class ReservationView : UserControl
         }
 
         // The view is refreshed even when the steps above failed, so it shows whatever was saved.
-        if (AppContext.Varaustenhallintakuuntelija != null)
+        if (AppContext.Instance != null)
         {
-            AppContext.Varaustenhallintakuuntelija.paivita_tiedot();
+            AppContext.Instance.paivita_tiedot();
         }
     }
     private void Button_tulostaClick(object sender, EventArgs e)
@@ -570,9 +570,9 @@ public partial class ReservationView : UserControl
         poissaoloPaiva = DateTime.Today;
         vanhaPoissaolo = null;
 
-        if (AppContext.Varaustenhallintakuuntelija != null)
+        if (AppContext.Instance != null)
         {
-            AppContext.Varaustenhallintakuuntelija.paivita_tiedot();
+            AppContext.Instance.paivita_tiedot();
         }
     }
     /// <summary>
@@ -844,9 +844,9 @@ public partial class ReservationView : UserControl
             }
         }
 
-        if (AppContext.Varaustenhallintakuuntelija != null)
+        if (AppContext.Instance != null)
         {
-            AppContext.Varaustenhallintakuuntelija.ladataVaraukset(varaukset);
+            AppContext.Instance.ladataVaraukset(varaukset);
         }
     }
 

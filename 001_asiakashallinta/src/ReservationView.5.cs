@@ -452,9 +452,9 @@ public partial class ReservationView : UserControl
 
         // The view is refreshed after success or a caught error. The early returns above skip
         // this.
-        if (AppContext.MainView != null)
+        if (AppContext.Instance != null)
         {
-            AppContext.MainView.RefreshView();
+            AppContext.Instance.RefreshView();
         }
     }
 
@@ -764,9 +764,9 @@ public partial class ReservationView : UserControl
             huom_lomake.ShowDialog();
         }
 
-        if (AppContext.MainView != null)
+        if (AppContext.Instance != null)
         {
-            AppContext.MainView.RefreshView();
+            AppContext.Instance.RefreshView();
         }
     }
 

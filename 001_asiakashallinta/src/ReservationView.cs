@@ -279,8 +279,8 @@ public partial class ReservationView : UserControl
         uusi.Aika_alkaa = alkakoko;
         uusi.Aika_paattyy = loppukoko;
         uusi.Tyontekija_id = tekija_id;
-        if (AppContext.Varaajakanta != null)
-            AppContext.Varaajakanta.lisaaVaraus(uusi);
+        if (AppContext.Instance != null)
+            AppContext.Instance.lisaaVaraus(uusi);
 
         Leikepoyta.Close();
     }
@@ -317,7 +317,7 @@ public partial class ReservationView : UserControl
         Cursor = Cursors.WaitCursor;
         // The controller is called only when the date really differs from the loaded day, so a
         // reassignment of the same date does not reload.
-        if (AppContext.Varaajakanta.ValittuPaiva.Date != dateTimePicker1.Value.Date)
+        if (AppContext.Instance.ValittuPaiva.Date != dateTimePicker1.Value.Date)
             kontrolleri.ChangeDate(dateTimePicker1.Value.Date);
         nappula_eteen.Enabled = true;
         nappula_taakse.Enabled = true;

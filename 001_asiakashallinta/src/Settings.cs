@@ -1509,9 +1509,9 @@ public static class Settings
         set
         {
             // The call happens before the field is assigned, so the callee still sees the old
-            // orientation. It is skipped when the value is unchanged or AppContext.ot is null, for
+            // orientation. It is skipped when the value is unchanged or AppContext.Instance is null, for
             // example while settings load before that object exists.
-            if (vaaka != value && AppContext.ot != null) AppContext.ot.ឮᙂ();
+            if (vaaka != value && AppContext.Instance != null) AppContext.Instance.ឮᙂ();
             vaaka = value;
         }
     }
@@ -1521,8 +1521,8 @@ public static class Settings
         set
         {
             // Same order as LandscapeView: the call runs while the field still holds the old
-            // value, and only when the value really changes and AppContext.ot is not null.
-            if (viikkonakyma != value && AppContext.ot != null) AppContext.ot.ឮᙂ();
+            // value, and only when the value really changes and AppContext.Instance is not null.
+            if (viikkonakyma != value && AppContext.Instance != null) AppContext.Instance.ឮᙂ();
             viikkonakyma = value;
         }
     }

@@ -580,9 +580,9 @@ public partial class SettingsForm : Form
 
             // Only columns that currently have a form open are recoloured. Others pick up the new
             // colours when they are created.
-            if (AppContext.ReservationBook != null)
+            if (AppContext.Instance != null)
             {
-                List<ReservationViewController> valitutTyontekijat = AppContext.ReservationBook.SelectedStaffColumns;
+                List<ReservationViewController> valitutTyontekijat = AppContext.Instance.SelectedStaffColumns;
                 foreach (ReservationViewController tyontekijaSarake in valitutTyontekijat)
                 {
                     if (tyontekijaSarake.Form != null)
@@ -599,11 +599,11 @@ public partial class SettingsForm : Form
 
                 }
 
-                if (AppContext.ReservationBook != null)
+                if (AppContext.Instance != null)
                 {
                     // A full view refresh follows the per-column styling, so booking cells that
                     // depend on other settings are redrawn too.
-                    AppContext.ReservationBook.UpdateView();
+                    AppContext.Instance.UpdateView();
                 }
 
             }

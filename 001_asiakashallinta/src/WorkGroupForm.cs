@@ -2017,9 +2017,9 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
 
         // Every open view is reloaded so it shows the edits. All views are disabled before any
         // reload and re-enabled only after all have reloaded.
-        if (AppContext.MainView != null)
+        if (AppContext.Instance != null)
         {
-            var nakymat = AppContext.MainView.Views;
+            var nakymat = AppContext.Instance.Views;
             foreach (var nakyma in nakymat)
             {
                 if (nakyma.Form != null)
@@ -2041,9 +2041,9 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
                     nakyma.Form.UpdatesEnabled = true;
                 }
             }
-            if (AppContext.MainView != null)
+            if (AppContext.Instance != null)
             {
-                AppContext.MainView.RefreshAll();
+                AppContext.Instance.RefreshAll();
             }
         }
 

@@ -13,8 +13,8 @@ namespace asiakashallinta {
             int VK_D = 0x0044;
             if (m.Msg == WM_KEYDOWN) {
                 var wP = m.WParam;
-                if (wP.ToInt32() == VK_D && ((GetKeyState(VK_CONTROL) & (1 << 15)) == (1 << 15)) && AppContext.MainWindow != null) {
-                    AppContext.MainWindow.DebugWindow.piilota_tai_nayta();
+                if (wP.ToInt32() == VK_D && ((GetKeyState(VK_CONTROL) & (1 << 15)) == (1 << 15)) && MainForm.Instance != null) {
+                    MainForm.Instance.DebugWindow.piilota_tai_nayta();
                     return true;
                 }
             }

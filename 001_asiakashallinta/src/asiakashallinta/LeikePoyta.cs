@@ -82,9 +82,9 @@ namespace asiakashallinta
             // reservation is always cleared when this dialog goes away.
             ReservationView.CutReservation = null;
             // The booking view may not exist, so its clock is refreshed only when it does.
-            if (AppContext.bokkaaBrivavikForm != null)
+            if (AppContext.Instance != null)
             {
-                AppContext.bokkaaBrivavikForm.paivitaKelloAjasta_IGUI();
+                AppContext.Instance.paivitaKelloAjasta_IGUI();
             }
         }
         protected override void Dispose(bool disposing)

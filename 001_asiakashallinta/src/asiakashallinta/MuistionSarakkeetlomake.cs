@@ -45,7 +45,7 @@ namespace asiakashallinta
 			try{
 				IGeneerinenDAO<MuistionSarake> ddao = ServiceFactory.annaGeneerinenDAO<MuistionSarake>();
 				List<MuistionSarake> ds = ddao.annaKaikki();
-				ColumnSorter.jarjestaMuistionSarakkeet(ds);
+				AppUtilities.jarjestaMuistionSarakkeet(ds);
 				foreach(MuistionSarake ms3 in ds){
 					if( ms3.Poistettu != 1 ){
 						listBox1.Items.Add( ms3 );

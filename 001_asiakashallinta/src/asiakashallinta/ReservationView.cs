@@ -159,9 +159,9 @@ using asiakashallinta;
                 comboBox_Asiakaspalvelija.Visible = false;
             }
             // The other view may not exist yet, so it is refreshed only when present.
-            if (AppContext.ot != null)
+            if (AppContext.Instance != null)
             {
-                AppContext.ot.paivita();
+                AppContext.Instance.paivita();
             }
             button_nakyma.Enabled = true;
             this.Cursor = Cursors.Default;
@@ -472,9 +472,9 @@ using asiakashallinta;
             #endregion
             // Reached after the no-lists notice, after a finished deletion, or after a caught
             // error.
-            if (AppContext.ot!=null)
+            if (AppContext.Instance!=null)
             {
-                AppContext.ot.paivita();
+                AppContext.Instance.paivita();
             }
         }
 
@@ -517,7 +517,7 @@ using asiakashallinta;
             if(!Settings.LandscapeView && paivitaSolunKoko)
             {
                 solunLeveys = e.Column.Width;
-                AppContext.ot.HidePanel();
+                AppContext.Instance.HidePanel();
             }
         }
 

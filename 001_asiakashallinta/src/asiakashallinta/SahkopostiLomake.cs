@@ -78,7 +78,7 @@ namespace asiakashallinta
                 }
                 try
                 {
-                    ColumnSorter.lahetaSahkoposti(vastaanottaja, this.text_otsikko.Text, this.text_viesti.Text, tiedostot);
+                    AppUtilities.lahetaSahkoposti(vastaanottaja, this.text_otsikko.Text, this.text_viesti.Text, tiedostot);
                     lahetetty++;
                 }
                 catch (Exception ex)

@@ -360,7 +360,7 @@ namespace asiakashallinta
 			                }
 			                else if (currMode == XmlElementKind.Reimbursement)
 							{
-			                	currTpide.Korvaus = Convert.ToDouble(ColumnSorter.yritaMuuttaaStringDecimaliksiTaiNaytaVirhe(reader.Value));
+			                	currTpide.Korvaus = Convert.ToDouble(AppUtilities.yritaMuuttaaStringDecimaliksiTaiNaytaVirhe(reader.Value));
 							}				                							
 							else if (currMode == XmlElementKind.Unknown)
 							{
