@@ -69,9 +69,9 @@ public partial class InvoiceForm : BrivavikForm
           
 
         // Järjestele kaikki listat päivämmäärän mukaan uusin ensin ensimmäisenä
-        a_kaynnit.Sort((x, y) => y.Paiva.CompareTo(x.Paiva));
-        varaukset.Sort((x, y) => y.Paivamaara.CompareTo(x.Paivamaara));
-        tunnukset.Sort((x, y) => y.Paiva.CompareTo(x.Paiva));
+        a_kaynnit.Sort((x, y) => y.Paivamaara.CompareTo(x.Paivamaara));
+        varaukset.Sort((x, y) => y.Aika_alkaa.CompareTo(x.Aika_alkaa));
+        tunnukset.Sort((x, y) => y.Paivamaara.CompareTo(x.Paivamaara));
 
         //Näytetään jokaisesta käynnistä tapahtumista maksun tyyppi sekä käynnin päivämäärä. Varaus myös. 
         combo_tapahtumat.Items.Add(Translator.Translate("Laskulomake", "muu_tapahtuma"));
@@ -152,7 +152,7 @@ public partial class InvoiceForm : BrivavikForm
           ReferralService2 pDAO    = new ReferralService2();
           List<Lahete> kaytlist = pDAO.haeAsiakkaanLahetteet(asiakas.Asiakas_id);
           // Sorted newest start date first; deleted referrals are skipped.
-          kaytlist.Sort((x,y) => DateTime.Compare(y.Alkupaiva, x.Alkupaiva));
+          kaytlist.Sort((x,y) => DateTime.Compare(y.Paivamaara, x.Paivamaara));
 
           foreach(Lahete k in kaytlist)
           {

@@ -149,34 +149,6 @@ public partial class InvoiceForm : BrivavikForm
     private TextBox text_numero;
     private Label label_numero;
 
-    private static Comparison<Kaynti> VisitComparison = delegate(Kaynti k1, Kaynti k2)
-        {
-            return k1.Paivamaara.CompareTo(k2.Paivamaara);
-        };
-
-    private static Comparison<Varaus> BookingComparison = delegate(Varaus v1, Varaus v2)
-        {
-            return v1.pvm.CompareTo(v2.pvm);
-        };
-
-    private static Comparison<Varastotapahtuma> StockEventComparison = delegate(Varastotapahtuma v1, Varastotapahtuma v2)
-        {
-            return v1.Kirjauspaiva.CompareTo(v2.Kirjauspaiva);
-    };
-
-    private static Comparison<Lahete> ShipmentComparison = delegate(Lahete l1, Lahete l2)
-    {
-        // Names are compared with the culture-sensitive string CompareTo, as "first last", so the
-        // result depends on the current culture. Both names come from the object itself; a null
-        // Nimi or Sukunimi concatenates as empty.
-        return (l1.Nimi + " " + l1.Sukunimi).CompareTo(l2.Nimi + " " + l2.Sukunimi);
-    };
-
-    private static Comparison<Tyontekija> WorkerComparison = delegate(Tyontekija t1, Tyontekija t2)
-    {
-        return (t1.Nimi + " " + t1.Sukunimi).CompareTo(t2.Nimi + " " + t2.Sukunimi);
-    };
-
     private void yhteisetAlustukset()
     {
         InitializeComponent();
