@@ -298,11 +298,12 @@ public partial class InvoiceForm : BrivavikForm
 
 		void Button_asiakas_valitseClick(object sender, EventArgs e)
 		{
-      // ForceRefresh is set after opening the customer form, so a second click before the refresh
-      // happens is ignored.
+      // ForceRefresh is set while the customer form opened here is open, so a second click opens
+      // no second one; closing it clears the flag.
       if(ForceRefresh) return;
       CustomerForm muutmas = new CustomerForm();
       muutmas.MdiParent = (Form)ServiceFactory.GetMainForm();
+      muutmas.FormClosed += delegate { ForceRefresh = false; };
       if(combo_asiakas.SelectedIndex < 0)
       {
         muutmas.OpenWithInvoice(this, false);
@@ -518,13 +519,18 @@ public partial class InvoiceForm : BrivavikForm
   	      }
 
   	      lt.Asiakas_id                     = (combo_asiakas.Items[combo_asiakas.SelectedIndex] as asiakashallinta.Asiakas).Asiakas_id;
+  	      // Type 7 (procedure) rows show no price, quantity or VAT; their stored reimbursement
+  	      // basis is kept as it is.
+  	      if(lt.Tyyppi != 7)
+  	      {
   	      lt.MaaraYht                       = Convert.ToDouble(row.Cells["column_maara"].Value);
           // The grid holds the unit price including tax, so the stored Hinta is the line total:
           // 12.50 times 3 gives 37.5.
           lt.Hinta                          = Convert.ToDouble(row.Cells["column_verollinen_kplhinta"].Value) * lt.MaaraYht;
   	      lt.Alv                            = Convert.ToInt32(row.Cells["column_alv"].Value);
-  	      lt.Selite                         = Convert.ToString(row.Cells["column_selite"].Value);
   	      lt.Ale_prosentti                  = Convert.ToInt32(row.Cells["column_ale_prosentti"].Value);
+  	      }
+  	      lt.Selite                         = Convert.ToString(row.Cells["column_selite"].Value);
 
   	      tmpLista.Add(lt);
         }
@@ -645,6 +651,9 @@ public partial class InvoiceForm : BrivavikForm
       {
         lasku.Tulosta_yht_henkilon_nimi    |= 2;
       }
+      // An old paid invoice's paid state was shown as a payment row, which is saved below as a
+      // real payment, so the old state is cleared and the payment is not counted twice.
+      lasku.muutaUudeksiTallennettaessa();
       if(combo_maksutapa.SelectedIndex >= 0)
       {
         lasku.Maksutapa_id                  = combo_maksutapa.SelectedIndex;
@@ -789,7 +798,7 @@ public partial class InvoiceForm : BrivavikForm
         if(suorakorvaus != null)
         {
           suorakorvaus.Tapahtuma_id           = lasku.Lasku_id;
-          if(suorakorvaus.Suorakorvaus_id == 0 || suorakorvaus.Suorakorvaus_id == -1)
+          if(suorakorvaus.Suorakorvausrivi_id == 0 || suorakorvaus.Suorakorvausrivi_id == -1)
           {
             skDAO.tallenna(suorakorvaus);
           }

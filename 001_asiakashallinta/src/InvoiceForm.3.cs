@@ -680,6 +680,7 @@ public partial class InvoiceForm : BrivavikForm {
 
 		CustomerForm asiakasLomake = new CustomerForm();
 		asiakasLomake.MdiParent = ServiceFactory.GetMainForm();
+		asiakasLomake.FormClosed += delegate { ForceRefresh = false; };
 
 		if (maksaja == null) {
 			asiakasLomake.OpenWithInvoice(this, true);
@@ -687,7 +688,7 @@ public partial class InvoiceForm : BrivavikForm {
 			asiakasLomake.OpenExistingWithInvoice(this, maksaja, true);
 		}
 
-		// The flag blocks a second payer window until it is reset elsewhere.
+		// The flag blocks a second payer window until this one is closed.
 		ForceRefresh = true;
 	}
 	#endregion Maksaja napit

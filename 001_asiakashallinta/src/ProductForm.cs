@@ -112,9 +112,10 @@ public partial class ProductForm : BrivavikForm {
 		labelTuote.Text = Translator.Translate("Tuotteidenhallintalomake", "label_tuote") + (comboTuote.SelectedIndex + 1) + " / "
 			+ tuote_lista.Count;
 		textNimi.Text = tuote_lista[comboTuote.SelectedIndex].Nimi;
+		// VAT first, so the net price shown for the price is worked out at this product's VAT.
+		numericAlv.Value = tuote_lista[comboTuote.SelectedIndex].Alv;
 		textHinta.Text = tuote_lista[comboTuote.SelectedIndex].A_hinta.ToString("f2");
 		textLisatiedot.Text = tuote_lista[comboTuote.SelectedIndex].Lisatiedot;
-		numericAlv.Value = tuote_lista[comboTuote.SelectedIndex].Alv;
 
 		// Any value other than 0 or 1 is shown as type 2.
 		if (tuote_lista[comboTuote.SelectedIndex].Aineellinen == 0)
@@ -292,8 +293,16 @@ public partial class ProductForm : BrivavikForm {
 		Help.ShowHelp(this,"Asiakashallinta.chm",HelpNavigator.Topic, "tuoteHallinta.htm");
 	}
 
+	/// <summary>
+	/// Set while one price box writes the other, so the other box's handler does not write back
+	/// a rounded value (10.00 at 24 % would become 9.99).
+	/// </summary>
+	private bool hintaPaivittyy = false;
+
 	void TextHintaTextChanged(object sender, EventArgs e)
 	{
+		if (hintaPaivittyy) return;
+		hintaPaivittyy = true;
 		try
 		{
 			decimal hinta = Convert.ToDecimal(textHinta.Text);
@@ -303,17 +312,21 @@ public partial class ProductForm : BrivavikForm {
 			textVerotonHinta.Text=veroton_hinta.ToString("f2");
 		}
 		catch (Exception) { }
+		hintaPaivittyy = false;
 	}
 	void TextVerotonHintaTextChanged(object sender, EventArgs e)
 	{
+		if (hintaPaivittyy) return;
+		hintaPaivittyy = true;
 		try
 		{
 			decimal veroton_hinta = Convert.ToDecimal(textVerotonHinta.Text);
 			// This is the reverse of the gross-to-net step: 100.00 at 24 % gives 124.00. Each
-			// handler writes the other box, and unparseable text leaves the other box unchanged.
+			// handler writes only the other box, and unparseable text leaves the other box unchanged.
 			decimal hinta = veroton_hinta + (veroton_hinta * ( numericAlv.Value / 100 ) );
 			textHinta.Text = hinta.ToString("f2");
 		}
 		catch (Exception ) { }
+		hintaPaivittyy = false;
 	}
 }

@@ -99,7 +99,7 @@ public class SalesForm : BrivavikForm
 	/// Only rows added after this call get the new customer. Rows already in the list keep the
 	/// customer they were added with.
 	/// </summary>
-	public void paivitaAsiakas(Asiakas asiakas)
+	public void SetCustomer(Asiakas asiakas)
 	{
 		valittu_asiakas = asiakas;
 		textAsiakas.Text = asiakas.ToString();

@@ -78,9 +78,9 @@ public class StatisticsPresenter
         for (int i = 0; i < myynnit.Count; )
         {
             Varastotapahtuma mt = myynnit[i];
-            // The date test is done on .Date of both sides and includes loppu.Date, the day after
-            // the chosen end. Rows are still only produced for the days the loop below visits.
-            if (!(mt.Paivamaara.Date >= alku.Date && mt.Paivamaara.Date <= loppu.Date))
+            // The date test is done on .Date of both sides and stops before loppu.Date, the day
+            // after the chosen end.
+            if (!(mt.Paivamaara.Date >= alku.Date && mt.Paivamaara.Date < loppu.Date))
             {
                 // Items are removed in place, so i is advanced only when an item is kept.
                 myynnit.RemoveAt(i);
@@ -92,7 +92,7 @@ public class StatisticsPresenter
         for (int i = 0; i < laskut.Count; )
         {
             Lasku lasku = laskut[i];
-            if (!(lasku.Paivamaara.Date >= alku.Date && lasku.Paivamaara.Date <= loppu.Date))
+            if (!(lasku.Paivamaara.Date >= alku.Date && lasku.Paivamaara.Date < loppu.Date))
             {
                 laskut.RemoveAt(i);
             }
@@ -125,8 +125,11 @@ public class StatisticsPresenter
         double muutHintaYhteensa = 0;
 
         // Lasketaan päivä/kuukausi -riviä kohden ja lisätään listaan
-        while (kuukausi == false && alku.Date <= loppu.Date ||
-            kuukausi == true && alku.Year * 100 + alku.Month <= loppu.Year * 100 + loppu.Month)
+        // loppu is the day after the chosen end, so the last day and month counted are those of
+        // loppu minus one day.
+        DateTime viimeinen = loppu.AddDays(-1);
+        while (kuukausi == false && alku.Date <= viimeinen.Date ||
+            kuukausi == true && alku.Year * 100 + alku.Month <= viimeinen.Year * 100 + viimeinen.Month)
         {
             // Kutsutaan paivan/kuukausittaisia laskentametodeita, nappaa tuloksen niistä.
             int kaynnit_kpl = kaynnitKpl(kaynnit, alku, kuukausi);
@@ -355,7 +358,7 @@ public class StatisticsPresenter
                         && myyntiP.Toimipiste_id == vertailtava.Toimipiste_id
                         && myyntiP.Tyontekija_id == vertailtava.Tyontekija_id
                         && vertailtava.Poistettu != 1
-                        && vertailtava.Selite.CompareTo(Translator.Translate("VTapahtumalomake", "selite_vastakirjaus")) == 0)
+                        && String.Compare(vertailtava.Selite, Translator.Translate("VTapahtumalomake", "selite_vastakirjaus")) == 0)
                     {
                         onkoVastakirjaus = true;
                         break;
@@ -400,7 +403,7 @@ public class StatisticsPresenter
                         && myyntiP.Toimipiste_id == vertailtava.Toimipiste_id
                         && myyntiP.Tyontekija_id == vertailtava.Tyontekija_id
                         && vertailtava.Poistettu != 1
-                        && vertailtava.Selite.CompareTo(Translator.Translate("VTapahtumalomake", "selite_vastakirjaus")) == 0)
+                        && String.Compare(vertailtava.Selite, Translator.Translate("VTapahtumalomake", "selite_vastakirjaus")) == 0)
                     {
                         onkoVastakirjaus = true;
                         break;

@@ -194,6 +194,20 @@ public class StockTransactionsForm : BrivavikForm {
             if (vt == null) {
                 return false;
             }
+            // A counter-entry is not itself reversed, and a row is reversed once: a reversal is
+            // found as in the statistics, by the same product, place, customer, visit, employee
+            // and price with the opposite change.
+            string vastakirjaus = Translator.Translate("VTapahtumalomake", "selite_vastakirjaus");
+            if (String.Compare(vt.Selite, vastakirjaus) == 0) {
+                return false;
+            }
+            foreach (Varastotapahtuma v in vtapahtuma_lista) {
+                if (v.Poistettu != 1 && v.Muutos == -vt.Muutos && v.Tuote_id == vt.Tuote_id && v.Toimipiste_id == vt.Toimipiste_id
+                    && v.Asiakas_id == vt.Asiakas_id && v.Kaynti_id == vt.Kaynti_id && v.Tyontekija_id == vt.Tyontekija_id
+                    && v.Hinta == vt.Hinta && String.Compare(v.Selite, vastakirjaus) == 0) {
+                    return false;
+                }
+            }
             // toimipiste-olio
             toimipiste = ServiceFactory.annaToimipiste(vt.Toimipiste_id);
             if (toimipiste == null) {
@@ -230,8 +244,8 @@ public class StockTransactionsForm : BrivavikForm {
             // haetaan työntekijä, jos Varastotapahtuma osoittaa yhteenkään
             if ((vt.Tyontekija_id != 0) && (vt.Tyontekija_id != -1)) {
                 tyontekija = ServiceFactory.annaTyontekija(vt.Tyontekija_id);
-                // A returned employee whose own id is 0 or -1 is treated as no employee.
-                if ((tyontekija.Tyontekija_id == 0) || (tyontekija.Tyontekija_id == -1)) {
+                // A missing employee, or one whose own id is 0 or -1, is treated as no employee.
+                if ((tyontekija != null) && ((tyontekija.Tyontekija_id == 0) || (tyontekija.Tyontekija_id == -1))) {
                     tyontekija = null;
                 }
             }

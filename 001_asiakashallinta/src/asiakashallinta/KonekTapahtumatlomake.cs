@@ -115,6 +115,8 @@ namespace asiakashallinta {
                 IBillingTransactionService tdao = ServiceFactory.GetBillingTransactionService();
                 IMaksusuoritusDAO mdao = ServiceFactory.annaMaksusuoritusDAO();
                 laskut = ldao.annaKaikki();
+                // Deleted invoices take no payments.
+                laskut.RemoveAll(l => l.Poistettu == 1);
                 tapahtumat = tdao.annaKaikki();
                 suoritukset = mdao.annaKaikki();
             } catch (Exception e) {
@@ -317,7 +319,9 @@ namespace asiakashallinta {
                     // differences are ignored. For example, 120.5 and 120.50 both give "120.50".
                     if (tapa.Tapahtuman_rahamaara.ToString("f2") == (lasku.kokonaisSumma(tapahtumat) - lasku.maksettuYhteensa(tapahtumat, suoritukset)).ToString("f2")) { //kahden desimaalin tarkkuus
                         nykyiset_ehdotukset.Add(lasku);
-                    } else if (tapa.Maksupaiva.Date >= lasku.Erapaiva.AddDays(-5).Date && tapa.Maksupaiva.Date <= lasku.Erapaiva.AddDays(5).Date) {
+                    } else if (tapa.Maksupaiva.Date >= lasku.Erapaiva.AddDays(-5).Date && tapa.Maksupaiva.Date <= lasku.Erapaiva.AddDays(5).Date
+                        && Math.Round(lasku.kokonaisSumma(tapahtumat) - lasku.maksettuYhteensa(tapahtumat, suoritukset), 2) > 0) {
+                        // By due date only invoices still open are suggested.
                         nykyiset_ehdotukset.Add(lasku);
                     }
                 }
@@ -358,10 +362,9 @@ namespace asiakashallinta {
         /// </summary>
         void Button_yhdistaClick(object sender, EventArgs e) {
             // dataGridView2 allows a single selection, so SelectedRows[0] is the chosen invoice.
-            // Its grid row index is used as the laskutaulu row index, which holds only while the
-            // grid shows the table in its own order.
+            // Its bound row is read, so the invoice is right also after the grid is sorted.
             if (dataGridView1.SelectedRows.Count > 0 && dataGridView2.SelectedRows.Count > 0) {
-                    Lasku lasku = (Lasku)(laskutaulu.Rows[dataGridView2.SelectedRows[0].Index]["ColumnLaskuLasku"]);
+                    Lasku lasku = (Lasku)(((DataRowView)dataGridView2.SelectedRows[0].DataBoundItem)["ColumnLaskuLasku"]);
                     // Every selected transaction is ticked and overwrites any invoice it was
                     // suggested, including one found by reference.
                     foreach (DataGridViewRow rivi in dataGridView1.SelectedRows) {
@@ -460,8 +463,7 @@ namespace asiakashallinta {
                 label_lasku_erapaiva_arvo.Text = "";
                 return;
             }
-            int i = dataGridView2.SelectedRows[0].Index;
-            Lasku lasku = (Lasku)(laskutaulu.Rows[i]["ColumnLaskuLasku"]);
+            Lasku lasku = (Lasku)(((DataRowView)dataGridView2.SelectedRows[0].DataBoundItem)["ColumnLaskuLasku"]);
             CustomerDao adao = new CustomerDao();
             Asiakas asiakas = adao.annaAsiakas(lasku.Asiakas_id);
             Asiakas maksaja = null;

@@ -21,8 +21,8 @@ namespace asiakashallinta
 	public class KonekTiliotelomake : BrivavikForm
 	{
 		private static log4net.ILog log = log4net.LogManager.GetLogger( typeof( KonekTiliotelomake ) );
-    private const int buffer_size = 262144;
     private const int read_size = 16384;
+    private const int yhteyden_odotus = 120000;
 
     private static TcpListener listener = null;
     private const string config_tiedosto = "Pankkiyhteys.exe.config";
@@ -110,29 +110,36 @@ namespace asiakashallinta
 			{
         luo_config_tiedosto();
         
-        System.Diagnostics.Process.Start( "Pankkiyhteys.exe", Settings.Pankki_portti + " " + komentoriviArvo( Settings.Pankki_client_cert_serial ) + " " + komentoriviArvo( para1 ) + " " + komentoriviArvo( para2 ) + " " + komentoriviArvo( para3 ) );
-        
+        // The listener listens before the helper starts, so a helper that answers at once finds it.
         if( listener == null )
 				{
 					listener = new TcpListener( IPAddress.Loopback, Settings.Pankki_portti );
 				}
 				
 				listener.Start();
+        
+        System.Diagnostics.Process.Start( "Pankkiyhteys.exe", Settings.Pankki_portti + " " + komentoriviArvo( Settings.Pankki_client_cert_serial ) + " " + komentoriviArvo( para1 ) + " " + komentoriviArvo( para2 ) + " " + komentoriviArvo( para3 ) );
 				
-				// Blocks until the helper connects.
-				TcpClient client = listener.AcceptTcpClient();
+				// Waits for the helper to connect, at most yhteyden_odotus milliseconds; a helper that
+				// never connects ends in the error below instead of a frozen window.
+				System.Threading.Tasks.Task<TcpClient> yhteys = listener.AcceptTcpClientAsync();
+				if( !yhteys.Wait( yhteyden_odotus ) )
+				{
+					throw new TimeoutException( "Pankkiyhteys.exe ei vastannut." );
+				}
+				TcpClient client = yhteys.Result;
 				
 				NetworkStream stream = client.GetStream();
 				
-				byte[] buffer = new byte[ buffer_size ];
+				byte[] buffer = new byte[ read_size ];
+				MemoryStream vastaanotettu = new MemoryStream();
 				
-				int result = 0;
-				
-				do
+				// The helper closes the connection after its reply, so reading goes on until then.
+				int result;
+				while( ( result = stream.Read( buffer, 0, read_size ) ) > 0 )
 				{
-					result = result + stream.Read( buffer, result, read_size );
+					vastaanotettu.Write( buffer, 0, result );
 				}
-				while( stream.DataAvailable );
 				
 				stream.Close();
 				client.Close();
@@ -144,10 +151,15 @@ namespace asiakashallinta
         
         poista_config_tiedosto();
 				
-				return Encoding.UTF8.GetString( buffer, 0, result );
+				return Encoding.UTF8.GetString( vastaanotettu.ToArray() );
 			}
 			catch( Exception ex )
       {
+        if( listener != null )
+        {
+          listener.Stop();
+        }
+        
         // The config file is removed on failure too.
         poista_config_tiedosto();
         
@@ -230,7 +242,9 @@ namespace asiakashallinta
 			string para5 = Settings.Pankki_aineistoryhma;
 			string para6 = "tilit";
 			
-			String tiedot = para1 + "," + para4 + "," + para5 + "," + para2 + "," + para3;
+			// The sixth field is the date range of the listed files, "start:end", here the last month.
+			String aikavali = DateTime.Now.AddMonths( -1 ).ToString( "yyyy-MM-dd" ) + ":" + DateTime.Now.ToString( "yyyy-MM-dd" );
+			String tiedot = para1 + "," + para4 + "," + para5 + "," + para2 + "," + para3 + "," + aikavali;
 
 			String vastaus = pankki_yhteys( para6, tiedot, "" );
 			

@@ -190,7 +190,8 @@ namespace asiakashallinta
         }
 
         /// <summary>
-        /// Clears the paid state before saving, so a copied invoice starts unpaid.
+        /// Clears the old paid state before saving; the invoice form has turned it into a payment
+        /// row by then.
         /// </summary>
         public void muutaUudeksiTallennettaessa()
         {
@@ -796,7 +797,7 @@ namespace asiakashallinta
             }
             // A non-empty Teksti6 replaces the person name and is wrapped at 300 wide. Bit 1 then
             // adds the person name under it.
-            if (asiakas.Teksti6.Length > 0)
+            if (!String.IsNullOrEmpty(asiakas.Teksti6))
             {
                 String t6 = asiakas.Teksti6;
                 if (c_o)
@@ -830,7 +831,7 @@ namespace asiakashallinta
             asiakasRivi += asiakasVali;
             graphic.DrawString(AppUtilities.GetPostalAndCityPart(asiakas.Osoite), normalfont, Brushes.Black, 80, asiakasRivi);
             asiakasRivi += asiakasVali;
-            // The null check here matters because Teksti6 above is used without one.
+            // A placeholder customer (new Asiakas) has null texts, hence the null checks.
             if (asiakas.Teksti7 != null && asiakas.Teksti7.Length > 0)
             {
                 graphic.DrawString(Translator.Translate("Lasku", "tulostus_ytunnus") + ": " + asiakas.Teksti7, normalfont, Brushes.Black, 80, asiakasRivi);
@@ -1551,7 +1552,7 @@ namespace asiakashallinta
             }
 
             graphic.DrawString(Saaja, normalfont, Brushes.Black, 110, pageheigth - 325);
-            if (asiakas.Teksti6.Length > 0)
+            if (!String.IsNullOrEmpty(asiakas.Teksti6))
             {
                 graphic.DrawString(asiakas.Teksti6, normalfont, Brushes.Black, 110, pageheigth - 255);
                 if ((Tulosta_yht_henkilon_nimi & 1) != 0)
@@ -1889,7 +1890,7 @@ namespace asiakashallinta
             else
             {
                 String asiakasNimi;
-                if (sahkopostinSaaja.Teksti6.Length > 0)
+                if (!String.IsNullOrEmpty(sahkopostinSaaja.Teksti6))
                 {
                     asiakasNimi = sahkopostinSaaja.Teksti6;
                 }

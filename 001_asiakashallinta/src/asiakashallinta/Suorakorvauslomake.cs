@@ -18,6 +18,12 @@ namespace asiakashallinta
         private static readonly ILog log = LogManager.GetLogger(typeof(Suorakorvauslomake));
 
         private string salausavain = "ENCRYPTION_KEY_PLACEHOLDER";
+
+        /// <summary>
+        /// The row objects shown in the grid, so that saving keeps what the grid does not show
+        /// (type, invoice or visit link) and can release rows removed from the claim.
+        /// </summary>
+        private List<SuorakorvausRivi> ladatutRivit = new List<SuorakorvausRivi>();
         
         /// <summary>
         /// Number of rows printed on page 1, and also the count above which a second page is
@@ -134,10 +140,16 @@ namespace asiakashallinta
 			// object.
 			foreach (DataGridViewRow row in dataGridView1.Rows)
 			{
-				SuorakorvausRivi rivi = new SuorakorvausRivi();
+				SuorakorvausRivi rivi = null;
 				
 				try
 				{
+					int rivi_id = Convert.ToInt32(row.Cells[9].Value);
+					rivi = ladatutRivit.Find(r => r.Suorakorvausrivi_id != 0 && r.Suorakorvausrivi_id == rivi_id);
+					if (rivi == null)
+					{
+						rivi = new SuorakorvausRivi();
+					}
 					rivi.Numero = Convert.ToInt32(row.Cells[1].Value); //hae integer-arvo TableCell Value propertysta
 					rivi.Kateismaksu_paiva = Convert.ToDateTime(row.Cells[4].Value); //hae datetime-arvo TableCell Value propertysta
 					rivi.Tilisiirron_erapaiva = Convert.ToDateTime(row.Cells[5].Value); //hae datetime-arvo TableCell Value propertysta
@@ -235,6 +247,7 @@ namespace asiakashallinta
                     rivi_data[8] = rivi.Omavastuu;
                     rivi_data[9] = rivi.Suorakorvausrivi_id;
                     rivi_data[11] = asiakas;
+                    ladatutRivit.Add(rivi);
                     // Attaching the customer here gives the print a name for rows that came in
                     // through the constructor.
                     rivi.Asiakas = asiakas;
@@ -323,6 +336,15 @@ namespace asiakashallinta
                         skrividao.paivita(rivi);
                     }
                 }
+                // Rows removed from the grid leave the claim and wait for a claim again.
+                foreach (SuorakorvausRivi rivi in ladatutRivit)
+                {
+                    if (rivi.Suorakorvaus_id == suorakorvaus.Suorakorvaus_id && rivi.Suorakorvausrivi_id != 0 && !suorakorvaus.Rivit.Contains(rivi))
+                    {
+                        rivi.Suorakorvaus_id = 0;
+                        skrividao.paivita(rivi);
+                    }
+                }
 
                 MessageBoxEx msgBoxEx = ServiceFactory.CreateMessageBox();
                 msgBoxEx.Caption = Translator.Translate("Suorakorvauslomake", "tallennus_otsikko");
@@ -365,6 +387,8 @@ namespace asiakashallinta
             pd.PrintPage += new PrintPageEventHandler(tulostaSuorakorvaus);
             PrintDialog pdialog = new PrintDialog();
             pdialog.Document = pd;
+            // The form and its coordinates are laid out for landscape A4.
+            pd.DefaultPageSettings.Landscape = true;
             // The page counter must be set back to 1 before each print job, because the PrintPage
             // handler only ever advances it.
             TulostusSivu = 1;
@@ -388,6 +412,7 @@ namespace asiakashallinta
             // Each page has its own background image, "lomake_suorakorvaus1.dat" or
             // "lomake_suorakorvaus2.dat", unpacked by BackupManager.
             MemoryStream ms = decXml.PuraMuistiin("lomake_suorakorvaus" + TulostusSivu + ".dat");
+            ms.Position = 0;
 
             Image image = Image.FromStream(ms);
             ms.Close();
