@@ -1994,8 +1994,8 @@ namespace asiakashallinta
                         new PrintPageEventHandler(tulostaLaskuTiedostoon);
                     tulostettava_dokumentti.PrinterSettings.PrintToFile = true;
                     tulostettava_dokumentti.PrinterSettings.PrinterName = "Microsoft XPS Document Writer";
-                    tulostettava_dokumentti.PrinterSettings.PrintFileName = hakemisto + "\\" +
-                        tulostettavat[tulostettava].annaLaskunTiedostonimi() + ".xps";
+                    tulostettava_dokumentti.PrinterSettings.PrintFileName = Path.Combine(hakemisto,
+                        tulostettavat[tulostettava].annaLaskunTiedostonimi() + ".xps");
 
                     PaperSize a4paper = null;
                     foreach (PaperSize paperSize in tulostettava_dokumentti.PrinterSettings.PaperSizes)
@@ -2035,10 +2035,10 @@ namespace asiakashallinta
             while (tulostettava < tulostettavat.Count)
             {
                 Lasku lasku = tulostettavat[tulostettava];
-                String xps = hakemisto + "\\" + lasku.annaLaskunTiedostonimi() + ".xps";
+                String xps = Path.Combine(hakemisto, lasku.annaLaskunTiedostonimi() + ".xps");
                 // The PDF name is derived again from the same method, so it matches the XPS file
                 // written above only while customer data is unchanged.
-                String pdf = hakemisto + "\\" + lasku.annaLaskunTiedostonimi() + ".pdf";
+                String pdf = Path.Combine(hakemisto, lasku.annaLaskunTiedostonimi() + ".pdf");
 
                 try
                 {
