@@ -204,6 +204,15 @@ public class InvoicingTests
             Assert.Equal("186,00", summat.Rows[5].Cells[1].Value);
             Assert.Equal("186,00", summat.Rows[7].Cells[1].Value);
             yhteenveto.Close();
+
+            // Marked paid, they drop out of the default search for unpaid invoices.
+            LomakeApu.Kentta<Button>(reskontra, "button_maksetuiksi").PerformClick();
+            LomakeApu.Pumppaa();
+            foreach (Lasku lasku in new LaskuLokaaliDAO().annaKaikki().FindAll(l => l.Asiakas_id == a.Asiakas_id))
+                Assert.Single(new MaksusuoritusLokaaliDAO().haeLaskulla(lasku.Lasku_id));
+            LomakeApu.Kentta<Button>(reskontra, "button_hae").PerformClick();
+            LomakeApu.Pumppaa();
+            Assert.Equal(0, lista.Rows.Count);
             reskontra.Close();
         }
     }
