@@ -116,4 +116,33 @@ public class BankStatementTests
             Assert.Empty(new MaksusuoritusLokaaliDAO().haeLaskulla(samaEra.Lasku_id));
         }
     }
+
+    [Fact]
+    public void BankDownloadStartsTheHelperAndReportsItsFailure()
+    {
+        using (LomakeApu apu = new LomakeApu())
+        {
+            // The helper's WCF configuration is hidden (TextDecoder), and no certificate with these
+            // serials is in the store: the helper answers with its empty signal.
+            Settings.Pankki_asiakasnumero = "12345678";
+            Settings.Pankki_aineistoryhma = "TITO";
+            Settings.Pankki_client_cert_serial = "0a1b2c";
+            Settings.Pankki_server_cert_serial = "0d1e2f";
+            Settings.Pankki_portti = 20000 + new Random().Next(20000);
+            string loki = "pankki_log.txt";
+            int riveja = File.Exists(loki) ? File.ReadAllLines(loki).Length : 0;
+
+            KonekTiliotelomake lomake = new KonekTiliotelomake();
+            lomake.Show();
+            LomakeApu.Pumppaa();
+            DateTime alku = DateTime.Now;
+            LomakeApu.Kutsu(lomake, "Button_lue_tilitClick", null, EventArgs.Empty);
+            lomake.Close();
+
+            Assert.True(DateTime.Now - alku < TimeSpan.FromSeconds(60));
+            Assert.Contains(Translator.Translate("KonekTiliotelomake", "virhe"), apu.Viestit);
+            Assert.True(File.ReadAllLines(loki).Length > riveja);
+            Assert.False(File.Exists("Pankkiyhteys.exe.config"));
+        }
+    }
 }
