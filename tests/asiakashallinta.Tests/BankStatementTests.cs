@@ -145,4 +145,31 @@ public class BankStatementTests
             Assert.False(File.Exists("Pankkiyhteys.exe.config"));
         }
     }
+
+    [Fact]
+    public void CertificateSetupRecordsTheBankSettings()
+    {
+        using (LomakeApu apu = new LomakeApu())
+        {
+            Settings.Pankki_client_cert_serial = "";
+            SertAsennus lomake = new SertAsennus();
+            lomake.Show();
+            LomakeApu.Pumppaa();
+            LomakeApu.Kentta<Button>(lomake, "button_tallenna").PerformClick();
+            Assert.NotEmpty(apu.Viestit);
+            Assert.Equal("", Settings.Pankki_client_cert_serial);
+
+            LomakeApu.Kentta<ComboBox>(lomake, "combo_client_sert").Text = "0A1B2C";
+            LomakeApu.Kentta<TextBox>(lomake, "text_server_sert").Text = "0D1E2F";
+            LomakeApu.Kentta<TextBox>(lomake, "text_asiakasnumero").Text = "12345678";
+            LomakeApu.Kentta<TextBox>(lomake, "text_aineistoryhma").Text = "TITO";
+            LomakeApu.Kentta<Button>(lomake, "button_tallenna").PerformClick();
+            // The helper looks the certificate up by its lower-case serial.
+            Assert.Equal("0a1b2c", Settings.Pankki_client_cert_serial);
+            Assert.Equal("0d1e2f", Settings.Pankki_server_cert_serial);
+            Assert.Equal("12345678", Settings.Pankki_asiakasnumero);
+            Assert.Equal("TITO", Settings.Pankki_aineistoryhma);
+            Assert.True(lomake.IsDisposed || !lomake.Visible);
+        }
+    }
 }
