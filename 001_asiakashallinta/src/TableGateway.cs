@@ -508,7 +508,7 @@ public class TableGateway
                 {
                     ReleaseConnection();
                 }
-                if (returnPrimaryKeyAs >= 0 && sqliteEx.ErrorCode == SQLiteErrorCode.Constraint)
+                if (returnPrimaryKeyAs >= 0 && sqliteEx.ResultCode == SQLiteErrorCode.Constraint)
                 {
                     Update(row, trans); // Update
                     return returnPrimaryKeyAs;
