@@ -121,10 +121,10 @@ Public Class UpdateDownloader
 				' Onko tiedostoa jo olemassa?
 				Dim nimi = filename
 				If nimi.EndsWith(".xml") Then
-					nimi = "lang\" & nimi
+					nimi = Path.Combine("lang", nimi)
 				End If
 				If (Not File.Exists(nimi)) OrElse (File.GetLastWriteTime(nimi) < pvm) Then
-					If Not nimi.EndsWith(".xml") OrElse Not File.Exists("lang\noupdate") Then
+					If Not nimi.EndsWith(".xml") OrElse Not File.Exists(Path.Combine("lang", "noupdate")) Then
 						Dim uusi As FileEntry = New FileEntry()
 						uusi.LastModified = pvm
 						uusi.Name = filename
