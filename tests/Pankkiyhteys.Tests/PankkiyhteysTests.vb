@@ -6,20 +6,24 @@ Imports System.Threading
 Imports System.Xml
 
 ' A client certificate with its private key in Mono's store (CurrentUser\My): made with openssl,
-' put there with certmgr (the pfx in the legacy PBE that Mono reads); the certificate is removed
-' afterwards (the key pair stays in ~/.config/.mono/keypairs).
+' put there with certmgr (the pfx in the legacy PBE that Mono reads), and removed afterwards.
 Public Class TestCertificate
 	Implements IDisposable
 	Public ReadOnly Serial As String = "5" & Guid.NewGuid().ToString("N").Substring(0, 15)
+	Private ReadOnly KeyPairs As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), ".mono", "keypairs")
+	Private ReadOnly KeyFiles As String()
 
 	Public Sub New()
 		Dim folder As String = Path.Combine(Path.GetTempPath(), "sert_" & Serial)
 		Directory.CreateDirectory(folder)
+		Directory.CreateDirectory(KeyPairs)
+		Dim before As String() = Directory.GetFiles(KeyPairs)
 		Run(folder, "openssl", "req -x509 -newkey rsa:2048 -nodes -keyout k.pem -out c.pem -days 2 -subj /CN=Pankkiyhteys -set_serial 0x" & Serial)
 		Run(folder, "openssl", "x509 -in c.pem -outform DER -out c.cer")
 		Run(folder, "openssl", "pkcs12 -export -in c.pem -inkey k.pem -out c.pfx -passout pass:testi -certpbe PBE-SHA1-3DES -keypbe PBE-SHA1-3DES -macalg sha1")
 		Run(folder, "certmgr", "-add -c My c.cer")
 		Run(folder, "certmgr", "-importKey -c -p testi My c.pfx")
+		KeyFiles = Directory.GetFiles(KeyPairs).Except(before).ToArray()
 	End Sub
 
 	Private Shared Sub Run(ByVal folder As String, ByVal program As String, ByVal args As String)
@@ -36,6 +40,9 @@ Public Class TestCertificate
 			store.Remove(cert)
 		Next
 		store.Close()
+		For Each f As String In KeyFiles
+			File.Delete(f)
+		Next
 	End Sub
 End Class
 
