@@ -92,7 +92,6 @@ namespace FileTransferCommon
         public byte[] SignatureKey;
         public byte[] EncryptionKey;
         private string Host;
-        private NetMQContext cntxt;
         private long TimeOffset;
 
         public const int RequestHeaderLength = 80;
@@ -114,11 +113,8 @@ namespace FileTransferCommon
             TempDir = tempDir;
             SignatureKey = signatureKey;
             EncryptionKey = encryptionKey;
-            // One NetMQ context is shared by every socket that createNewSocket makes for this
-            // instance.
-            cntxt = NetMQContext.Create();
             FileDatabase = new Database(dbFile);
-            // This must stay last. getTimeOffset opens a socket, which needs Host and cntxt
+            // This must stay last. getTimeOffset opens a socket, which needs Host
             // already set, and it throws when the server cannot be reached.
             getTimeOffset();
         }
@@ -128,7 +124,7 @@ namespace FileTransferCommon
             NetMQ.Sockets.RequestSocket socket;
             try
             {
-                socket = cntxt.CreateRequestSocket();
+                socket = new NetMQ.Sockets.RequestSocket();
                 socket.Connect(Host);
             }
             catch (Exception e)
@@ -138,14 +134,8 @@ namespace FileTransferCommon
                 throw new FileTransferException(FileTransferException.ErrorCodes.CouldNotCreateSocket, e);
             }
 
-            // The timeout is in whole seconds. Zero or a negative value leaves the NetMQ default
-            // send and receive timeouts in place.
-            if (timeout > 0)
-            {
-                socket.Options.ReceiveTimeout = new TimeSpan(0, 0, timeout);
-                socket.Options.SendTimeout = new TimeSpan(0, 0, timeout);
-            }
-
+            // NetMQ 4 sockets have no send and receive timeouts: the action passes its timeout (in
+            // whole seconds) to each send and receive instead.
             return socket;
         }
 
@@ -234,7 +224,7 @@ namespace FileTransferCommon
         }
 
         /// <summary>
-        /// A plain List that is changed from startedAction and finishedAction without any locking.
+        /// A plain List that is changed from startedAction and finishedAction under its lock.
         /// </summary>
         private List<FileAction> runningActions = new List<FileAction>();
 
@@ -258,7 +248,8 @@ namespace FileTransferCommon
 
         public int getNumberOfRunningActions()
         {
-            return runningActions.Count;
+            lock (runningActions)
+                return runningActions.Count;
         }
 
         public List<FileAction> getRunningActions()
@@ -269,9 +260,17 @@ namespace FileTransferCommon
 
         public void cancelRunningActions(bool waitForCompletion)
         {
-            foreach (FileAction action in runningActions)
+            List<FileAction> actions;
+            lock (runningActions)
+                actions = runningActions.ToList();
+            foreach (FileAction action in actions)
             {
                 action.CancelAction();
+            }
+            if (waitForCompletion)
+            {
+                foreach (FileAction action in actions)
+                    action.WaitForCompletion();
             }
         }
 
@@ -321,7 +320,8 @@ namespace FileTransferCommon
 
         private void startedAction(FileAction action)
         {
-            runningActions.Add(action);
+            lock (runningActions)
+                runningActions.Add(action);
             if (RunningActionsChanged != null)
             {
                 RunningActionsChanged(this, new RunningActionsChangedEventArgs(true, action));
@@ -330,7 +330,8 @@ namespace FileTransferCommon
 
         private void finishedAction(FileAction action)
         {
-            runningActions.Remove(action);
+            lock (runningActions)
+                runningActions.Remove(action);
             if (RunningActionsChanged != null)
             {
                 RunningActionsChanged(this, new RunningActionsChangedEventArgs(false, action));
