@@ -4,9 +4,6 @@ using System.Reflection;
 using System.Windows.Forms;
 using asiakashallinta;
 
-// The forms share one window system and one local database, so the tests run one at a time.
-[assembly: Xunit.CollectionBehavior(DisableTestParallelization = true)]
-
 // Drives the forms of invoicing, bank statements, Kela, stock and statistics as a user would:
 // fields filled, buttons pressed, and each dialog answered (MessageBoxEx by the Value of a button,
 // any other dialog closed) by a timer on the test's own thread, so that nothing waits for a user.
@@ -21,6 +18,7 @@ sealed class LomakeApu : IDisposable
     {
         if (!ladattu)
         {
+            Testiymparisto.Alusta();
             Translator.Load();
             ladattu = true;
         }
