@@ -118,7 +118,7 @@ public partial class InvoiceForm : BrivavikForm
 			ehdottaja = null;
 		}
         if (paivitaVarausnakymaSuljettaessa && AppContext.Instance != null) {
-			AppContext.Instance.UudetInfotEsitetty();
+			AppContext.Instance.Refresh();
         }
 	}
 	

@@ -33,7 +33,7 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 	public OpenForms2() {
 		InitializeComponent();
 		paivitaTekstit();
-		LicenseChecker2.kaannaKaikki(this);
+		LicenseChecker2.RegisterForm(this);
 
 		// The static reference always points to the newest instance and is cleared when the form
 		// closes.
@@ -359,7 +359,7 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 	 * Sulkiessa -> päivitä Start formi
 	 */
 	void HakulomakeFormClosing(object sender, FormClosingEventArgs e) {
-		LicenseChecker2.poistaUusinAvattu(this);
+		LicenseChecker2.UnregisterForm(this);
 		avattu = null;
 	}
 

@@ -429,7 +429,7 @@ public class ReservationController
 
         if (AppContext.Instance != null)
         {
-            AppContext.Instance.UpdateGUI();
+            AppContext.Instance.Refresh();
         }
     }
 

@@ -293,7 +293,7 @@ public partial class ReservationView : UserControl
                     // date.
                     listalistat_list.Sort(delegate(Tyovuorolista t1, Tyovuorolista t2)
                         {
-                            return t1.Lista.CompareTo(t2.Lista);
+                            return t1.Tyovuoro_id.CompareTo(t2.Tyovuoro_id);
                         }
                     );
 
@@ -745,7 +745,7 @@ public partial class ReservationView : UserControl
 
             if (AppContext.Instance != null)
             {
-                AppContext.Instance.haePaiva(); //päivitetään ajanvaraukset
+                AppContext.Instance.Refresh(); //päivitetään ajanvaraukset
             }
         }
 
@@ -811,7 +811,7 @@ public partial class ReservationView : UserControl
 
         // paljon is the number of slots the cut booking takes at the current slot length. For
         // example, 60 minutes at 15-minute slots gives 4.
-        TimeSpan pituus = BranchHours.pituus();
+        TimeSpan pituus = BranchHours.GetSlotLength();
         int paljon = leikattu.laskeSolujenMaara(pituus);
 
         // The booking must fit before the end of the time axis. Starting at slot 10 with 4 slots
@@ -872,7 +872,7 @@ public partial class ReservationView : UserControl
         liitaVaraus(time1, varaaja, paljon, pituus, paiva);
         if (AppContext.Instance != null)
         {
-            AppContext.Instance.haePaiva(); //päivitetään ajanvaraukset
+            AppContext.Instance.Refresh(); //päivitetään ajanvaraukset
         }
     }
 

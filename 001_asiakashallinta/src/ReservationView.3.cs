@@ -156,7 +156,7 @@ public partial class ReservationView : UserControl
                     }
                 }
 
-                if (this.ToimipisteenSuljettuAikasumma(e.RowIndex, e.ColumnIndex))
+                if (SoluEiVarattavissa(e.RowIndex, e.ColumnIndex))
                     return;
 
                 string valittuAlkaa = "";
@@ -226,7 +226,7 @@ public partial class ReservationView : UserControl
     private void Timer1Tick(object sender, EventArgs e) {
         // When Muutoksia returns true, the automatic scroll to the current time is skipped on this
         // tick.
-        if (LicenseChecker2.Muutoksia()) return;
+        if (LicenseChecker2.AjastettuVarausIkkunaAuki()) return;
         if (check_automaattivieritys.Checked) {
             ScrollToTime(DateTime.Now);
         }
@@ -440,7 +440,7 @@ public partial class ReservationView : UserControl
                         }
                         if (Settings.WeekView) toimipiste_auki = ToimipisteAuki(j, i);
                     }
-                    toimipisteen_sisaisia_tunteja_suljettu = ToimipisteenSuljettuAikasumma(i, j);
+                    toimipisteen_sisaisia_tunteja_suljettu = SoluEiVarattavissa(i, j);
                     Asiakas asiakas = varaus.asiakas;
                     // The order sets the priority: closed, staff group hours, absence, deleted
                     // customer, deleted booking, then the break types. The first match wins and
@@ -582,7 +582,10 @@ public partial class ReservationView : UserControl
 
     private void MerkitseEiSaapuneeksiToolStripMenuItemClick(object sender, EventArgs e) {
         if (dataGridView_Varaukset.SelectedCells[0].Value != DBNull.Value) {
-            kontrolleri.NotifyReservationSaved(dataGridView_Varaukset.SelectedCells[0].Value as Varaus);
+            Varaus varaus = dataGridView_Varaukset.SelectedCells[0].Value as Varaus;
+            varaus.Eisaapunut = 1;
+            ServiceFactory.GetReservationRepository().paivita(varaus);
+            kontrolleri.NotifyReservationSaved(varaus);
         }
     }
 
@@ -600,7 +603,7 @@ public partial class ReservationView : UserControl
             paiva = paiva.Date;
             // In week view, Siirrentapaiva moves the date first. Adding one day then steps into
             // the next week.
-            paiva = Siirrentapaiva(paiva);
+            paiva = AnnaViikonLoppu(paiva);
             paiva = paiva.AddDays(1);
             dateTimePicker1.Value = paiva;
             dataGridView_Varaukset.Focus();
@@ -615,9 +618,9 @@ public partial class ReservationView : UserControl
             paiva = paiva.Date;
             // Going back, Siirrentapaivaeteen is applied before and after the one-day step, so the
             // result is aligned with the previous week.
-            paiva = Siirrentapaivaeteen(paiva);
+            paiva = GetWeekStart(paiva);
             paiva = paiva.AddDays(-1);
-            paiva = Siirrentapaivaeteen(paiva);
+            paiva = GetWeekStart(paiva);
             dateTimePicker1.Value = paiva;
             dataGridView_Varaukset.Focus();
         }

@@ -116,7 +116,7 @@ public partial class ReservationView : UserControl
             {
                 // Only cells for which paivanVuoroa returns true are recoloured. Other cells keep
                 // their current colours.
-                if (paivanVuoroa(r, c))
+                if (SoluEiVarattavissa(r, c))
                 {
                     dataGridView_Varaukset.Rows[r].Cells[c].Style.BackColor = Settings.BackColorStaffGroup;
                     dataGridView_Varaukset.Rows[r].Cells[c].Style.ForeColor = Settings.TextStaffGroup;
@@ -342,7 +342,7 @@ public partial class ReservationView : UserControl
         // The view is refreshed even when the steps above failed, so it shows whatever was saved.
         if (AppContext.Instance != null)
         {
-            AppContext.Instance.paivita_tiedot();
+            AppContext.Instance.Refresh();
         }
     }
     private void Button_tulostaClick(object sender, EventArgs e)
@@ -390,7 +390,7 @@ public partial class ReservationView : UserControl
                 otsikko += tyontekija.ToString() + ", ";
             }
 
-            otsikko += "Viikko " + AnnaViikko(dateTimePicker1.Value) + " (" + il(dateTimePicker1.Value).ToShortDateString() + " - " + im(dateTimePicker1.Value).ToShortDateString() + ")";
+            otsikko += "Viikko " + AnnaViikko(dateTimePicker1.Value) + " (" + GetWeekStart(dateTimePicker1.Value).ToShortDateString() + " - " + AnnaViikonLoppu(dateTimePicker1.Value).ToShortDateString() + ")";
         }
         else
         {
@@ -497,7 +497,7 @@ public partial class ReservationView : UserControl
             if (Settings.WeekView)
             {
                 poissaoloTyontekija = comboBox_Asiakaspalvelija.SelectedItem as Tyontekija;
-                poissaoloPaiva = il(dateTimePicker1.Value);
+                poissaoloPaiva = GetWeekStart(dateTimePicker1.Value);
                 if (Settings.LandscapeView)
                 {
                     poissaoloPaiva = poissaoloPaiva.AddDays(tyontekijaSolu.RowIndex);
@@ -572,7 +572,7 @@ public partial class ReservationView : UserControl
 
         if (AppContext.Instance != null)
         {
-            AppContext.Instance.paivita_tiedot();
+            AppContext.Instance.Refresh();
         }
     }
     /// <summary>

@@ -29,7 +29,7 @@ public partial class ReservationView : UserControl
         {
             tekija = comboBox_Asiakaspalvelija.SelectedItem as Tyontekija;
 
-            pvm = alkaaKello8(pvm);
+            pvm = GetWeekStart(pvm);
 
             if (Settings.LandscapeView)
             {
@@ -235,7 +235,7 @@ public partial class ReservationView : UserControl
                 valitseVuorolista.Vaihtoehto_id = tvehto.Vaihtoehto_id;
                 valitseVuorolista.Voimassaolo_alkaa = tyovuoronAlkuPaiva(pvm);
                 valitseVuorolista.Voimassaolo_paattyy = tyovuoronLoppuPaiva(pvm);
-                valitseVuorolista.Nimi = Translator.Translate("Yleiset", "viikko") + " " + paivaEsitys(valitseVuorolista.Voimassaolo_alkaa, valitseVuorolista.Voimassaolo_paattyy);
+                valitseVuorolista.Nimi = Translator.Translate("Yleiset", "viikko") + " " + FormatWeekRange(valitseVuorolista.Voimassaolo_alkaa, valitseVuorolista.Voimassaolo_paattyy);
                 tvuorolista_dao.tallenna(valitseVuorolista);
 
                 // The employee is linked to the new group only after the group and its list exist.
@@ -322,7 +322,7 @@ public partial class ReservationView : UserControl
                     valitseVuorolista.Voimassaolo_paattyy = tyovuoronLoppuPaiva(pvm);
                     // In this method ryhmanTyoIndeksi is never raised, so the number suffix is
                     // always made from 0.
-                    valitseVuorolista.Nimi = Translator.Translate("Yleiset", "viikko") + " " + paivaEsitys(valitseVuorolista.Voimassaolo_alkaa, valitseVuorolista.Voimassaolo_paattyy) + ryhmanTyonumero(ryhmanTyoIndeksi);
+                    valitseVuorolista.Nimi = Translator.Translate("Yleiset", "viikko") + " " + FormatWeekRange(valitseVuorolista.Voimassaolo_alkaa, valitseVuorolista.Voimassaolo_paattyy) + ryhmanTyonumero(ryhmanTyoIndeksi);
                     tvuorolista_dao.tallenna(valitseVuorolista);
                 }
                 else
@@ -454,7 +454,7 @@ public partial class ReservationView : UserControl
         // this.
         if (AppContext.Instance != null)
         {
-            AppContext.Instance.RefreshView();
+            AppContext.Instance.Refresh();
         }
     }
 
@@ -479,7 +479,7 @@ public partial class ReservationView : UserControl
 
         if (Settings.WeekView)
         {
-            pvm = alkaaKello8(pvm);
+            pvm = GetWeekStart(pvm);
 
             if (Settings.LandscapeView)
             {
@@ -646,7 +646,7 @@ public partial class ReservationView : UserControl
                     valitseVuorolista.Vaihtoehto_id = tvehto.Vaihtoehto_id;
                     valitseVuorolista.Voimassaolo_alkaa = tyovuoronAlkuPaiva(pvm);
                     valitseVuorolista.Voimassaolo_paattyy = tyovuoronLoppuPaiva(pvm);
-                    valitseVuorolista.Nimi = Translator.Translate("Yleiset", "viikko") + " " + paivaEsitys(valitseVuorolista.Voimassaolo_alkaa, valitseVuorolista.Voimassaolo_paattyy) + ryhmanTyonumero(ryhmanTyoIndeksi);
+                    valitseVuorolista.Nimi = Translator.Translate("Yleiset", "viikko") + " " + FormatWeekRange(valitseVuorolista.Voimassaolo_alkaa, valitseVuorolista.Voimassaolo_paattyy) + ryhmanTyonumero(ryhmanTyoIndeksi);
                     tvuorolista_dao.tallenna(valitseVuorolista);
                 }
                 else
@@ -766,7 +766,7 @@ public partial class ReservationView : UserControl
 
         if (AppContext.Instance != null)
         {
-            AppContext.Instance.RefreshView();
+            AppContext.Instance.Refresh();
         }
     }
 

@@ -55,7 +55,7 @@ public partial class ReservationView : UserControl
         // Week view names the week and its first and last day; day view names the week, the
         // weekday and day.month.
         if (Settings.WeekView)
-            label_paiva.Text = Translator.Translate("Yleiset", "viikko") + " " + AnnaViikko(paiva) + " ( " + AnnaViikonAlku(paiva).ToString("d") + " - " + AnnaViikonLoppu(paiva).ToString("d") + " )";
+            label_paiva.Text = Translator.Translate("Yleiset", "viikko") + " " + AnnaViikko(paiva) + " ( " + GetWeekStart(paiva).ToString("d") + " - " + AnnaViikonLoppu(paiva).ToString("d") + " )";
         else
             label_paiva.Text = "( " + Translator.Translate("Yleiset", "viikko") + " " + AnnaViikko(paiva) + " ) " + viikonpaivat[Convert.ToInt32(paiva.DayOfWeek)] + " " + paiva.ToString("dd.MM");
     }

@@ -233,9 +233,9 @@ public class ReservationViewController
             // With no employee selected, id stays 0, so absences and reservations are matched only
             // against employee id 0.
             int id = 0;
-            if (lomake.EmployeeSelector().SelectedIndex > -1)
+            if (lomake.SelectedEmployee != null)
             {
-                id = (lomake.EmployeeSelector().SelectedItem as Tyontekija).Tyontekija_id;
+                id = lomake.SelectedEmployee.Tyontekija_id;
             }
 
             log.Info("Debug: Lisää työntekijät");
@@ -385,7 +385,7 @@ public class ReservationViewController
 
     public void SetCurrentTime()
     {
-        if (lomake.FollowCurrentTime)
+        if (lomake.IsAutoScrollChecked)
         {
             lomake.ScrollToTime(DateTime.Now);
         }

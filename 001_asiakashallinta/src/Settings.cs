@@ -1511,7 +1511,7 @@ public static class Settings
             // The call happens before the field is assigned, so the callee still sees the old
             // orientation. It is skipped when the value is unchanged or AppContext.Instance is null, for
             // example while settings load before that object exists.
-            if (vaaka != value && AppContext.Instance != null) AppContext.Instance.ឮᙂ();
+            if (vaaka != value && AppContext.Instance != null) AppContext.Instance.NakymaVaihtuu();
             vaaka = value;
         }
     }
@@ -1522,7 +1522,7 @@ public static class Settings
         {
             // Same order as LandscapeView: the call runs while the field still holds the old
             // value, and only when the value really changes and AppContext.Instance is not null.
-            if (viikkonakyma != value && AppContext.Instance != null) AppContext.Instance.ឮᙂ();
+            if (viikkonakyma != value && AppContext.Instance != null) AppContext.Instance.NakymaVaihtuu();
             viikkonakyma = value;
         }
     }

@@ -223,7 +223,7 @@ public class TabsForm : BaseForm
 		if(check_automaattipaivitys.Checked)
 		{
 			
-			kontrolleri.paivitaNakyma();
+			kontrolleri.Refresh();
 			kontrolleri.paivitaValilehdet();
 		}
 	}

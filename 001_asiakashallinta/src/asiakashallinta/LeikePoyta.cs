@@ -84,7 +84,7 @@ namespace asiakashallinta
             // The booking view may not exist, so its clock is refreshed only when it does.
             if (AppContext.Instance != null)
             {
-                AppContext.Instance.paivitaKelloAjasta_IGUI();
+                AppContext.Instance.Refresh();
             }
         }
         protected override void Dispose(bool disposing)

@@ -145,7 +145,7 @@ using asiakashallinta;
             this.Cursor = Cursors.WaitCursor;
             // The mode is toggled before the calls below, so they run with the new view setting.
             Settings.WeekView=!Settings.WeekView;
-            Settings.alustaKalenterinayttoAlku();
+            Settings.Save();
             paivitaTekstit();
             paivitaPaivaLabel(dateTimePicker1.Value);
 
@@ -161,7 +161,7 @@ using asiakashallinta;
             // The other view may not exist yet, so it is refreshed only when present.
             if (AppContext.Instance != null)
             {
-                AppContext.Instance.paivita();
+                AppContext.Instance.Refresh();
             }
             button_nakyma.Enabled = true;
             this.Cursor = Cursors.Default;
@@ -331,7 +331,7 @@ using asiakashallinta;
                 // In week view the grid shows one day per row (landscape) or column (portrait).
                 // The selected index is the day offset from the week start, so column 2 of a week
                 // starting Monday gives Wednesday.
-                paiva = viikonAlkuPaiva(paiva);
+                paiva = GetWeekStart(paiva);
                 if (Settings.LandscapeView)
                 {
                     paiva = paiva.AddDays(dataGridView_Varaukset.SelectedCells[0].RowIndex);
@@ -474,7 +474,7 @@ using asiakashallinta;
             // error.
             if (AppContext.Instance!=null)
             {
-                AppContext.Instance.paivita();
+                AppContext.Instance.Refresh();
             }
         }
 

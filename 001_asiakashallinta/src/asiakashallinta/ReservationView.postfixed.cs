@@ -12,7 +12,7 @@ using System.Drawing.Printing;
 using asiakashallinta;
     public partial class ReservationView : UserControl
     {
-        public bool IsReady;
+        public bool UpdatesEnabled;
         private bool paivitaSolunKoko;
 		private DateTime poissaoloPaiva;
 		
@@ -432,7 +432,7 @@ using asiakashallinta;
         /// </summary>
         public ReservationView(int toimipiste_id, AppContext vllk)
         {
-            IsReady = true;
+            UpdatesEnabled = true;
             paivitaSolunKoko = true;
             poissaoloPaiva = DateTime.Today;
             InitializeComponent();
@@ -642,7 +642,7 @@ using asiakashallinta;
         /// </summary>
         private static System.Comparison<Tyovuorolista> ShiftComparer = delegate(Tyovuorolista x, Tyovuorolista y)
 {
-return x.ViikonPaiva.CompareTo(y.ViikonPaiva);
+return x.Voimassaolo_alkaa.DayOfWeek.CompareTo(y.Voimassaolo_alkaa.DayOfWeek);
 };
         /// <summary>
         /// Lomakekomponentit
