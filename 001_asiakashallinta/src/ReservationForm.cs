@@ -179,7 +179,7 @@ public partial class ReservationForm : BrivavikForm
         comboBox_tyontekija.Items.Clear();
         foreach (Tyontekija t in ServiceFactory.GetEmployees())
         {
-            if (t.Poistettu == 1 || (toimipiste_id > 0 && t.Toimipiste_id != toimipiste_id && t.Tyontekija_id != valittava))
+            if (t.Poistettu == 1 || (toimipiste_id != -1 && t.Toimipiste_id != toimipiste_id && t.Tyontekija_id != valittava))
             {
                 continue;
             }
@@ -269,7 +269,7 @@ public partial class ReservationForm : BrivavikForm
         // Uudelle varaukselle palvelun kesto antaa päättymisajan.
         Palvelu palvelu = comboBox_palvelu.SelectedItem as Palvelu;
         DateTime alku;
-        if (vanha == null && palvelu != null && palvelu.Palvelu_id > 0 && palvelu.Kesto > 0 && lueAika(comboBox_alkaa.Text, out alku))
+        if (vanha == null && palvelu != null && palvelu.Palvelu_id != 0 && palvelu.Palvelu_id != -1 && palvelu.Kesto > 0 && lueAika(comboBox_alkaa.Text, out alku))
         {
             DateTime loppu = alku.AddMinutes(palvelu.Kesto);
             comboBox_loppuu.Text = loppu.Date > alku.Date ? "24:00" : loppu.ToString("HH:mm");
@@ -324,7 +324,7 @@ public partial class ReservationForm : BrivavikForm
         varaus.Aika_alkaa = alku;
         varaus.Aika_paattyy = loppu;
         varaus.Tyontekija_id = tekija.Tyontekija_id;
-        varaus.Toimipiste_id = toimipiste_id > 0 ? toimipiste_id : tekija.Toimipiste_id;
+        varaus.Toimipiste_id = toimipiste_id != -1 ? toimipiste_id : tekija.Toimipiste_id;
         varaus.Palvelu_id = (comboBox_palvelu.SelectedItem as Palvelu).Palvelu_id;
         varaus.Teksti1 = textBox_teksti1.Text;
         varaus.Teksti2 = textBox_teksti2.Text;

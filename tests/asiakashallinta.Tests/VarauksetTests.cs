@@ -1,0 +1,415 @@
+using System;
+using System.Collections.Generic;
+using System.Drawing;
+using System.Drawing.Printing;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using asiakashallinta;
+using Xunit;
+
+// B1-B13: the booking calendar of one site, driven through its own menus, the booking form and
+// the booking search, against the local database. A site, two employees and a service are put
+// into the database as input.
+public class VarauksetTests : IDisposable
+{
+    private static Toimipiste paikka;
+    private static Tyontekija tekija1, tekija2;
+    private static Palvelu palvelu;
+    // Monday of next week: the bookings are in the future, and the site is open 08-16.
+    private static readonly DateTime maanantai = ReservationView.GetWeekStart(DateTime.Today).AddDays(7);
+
+    private Form ikkuna;
+    private ReservationView nakyma;
+
+    public VarauksetTests()
+    {
+        Testiymparisto.Alusta();
+        if (paikka == null)
+        {
+            paikka = new Toimipiste { Nimi = "Keskusta" };
+            ServiceFactory.GetToimipisteDAO().tallenna(paikka);
+            ServiceFactory.Aukiolot().tallenna(new Aukiolo { Toimipiste_id = paikka.Toimipiste_id });
+            tekija1 = new Tyontekija { Etunimi = "Tiina", Sukunimi = "Terapeutti", Toimipiste_id = paikka.Toimipiste_id };
+            tekija2 = new Tyontekija { Etunimi = "Pekka", Sukunimi = "Hieroja", Toimipiste_id = paikka.Toimipiste_id };
+            ServiceFactory.GetEmployeeRepository().tallenna(tekija1);
+            ServiceFactory.GetEmployeeRepository().tallenna(tekija2);
+            palvelu = new Palvelu { Nimi = "Hieronta 60 min", Kesto = 60, Toimipiste_id = paikka.Toimipiste_id };
+            ServiceFactory.annaPalveluDAO().tallenna(palvelu);
+        }
+        Settings.WeekView = false;
+        Settings.LandscapeView = false;
+        nakyma = new ReservationView(paikka.Toimipiste_id, new AppContext(null, null));
+        ikkuna = new Form { Size = new Size(900, 700) };
+        ikkuna.Controls.Add(nakyma);
+        ikkuna.Show();
+        AppContext.Instance.ChangeDate(maanantai);
+        Application.DoEvents();
+    }
+
+    public void Dispose()
+    {
+        foreach (Form f in Application.OpenForms.Cast<Form>().Where(f => f is ReservationForm || f is LeikePoyta).ToList())
+            f.Close();
+        ikkuna.Close();
+        ikkuna.Dispose();
+    }
+
+    private static T Kentta<T>(object olio, string nimi)
+    {
+        return (T)olio.GetType().GetField(nimi, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(olio);
+    }
+
+    private static void Kutsu(object olio, string nimi, params object[] parametrit)
+    {
+        olio.GetType().GetMethod(nimi, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(olio, parametrit);
+    }
+
+    private DataGridView Ruudukko
+    {
+        get { return nakyma.ReservationGrid; }
+    }
+
+    /// <summary>Portrait view: one column per employee, one row per slot "HH:mm".</summary>
+    private int Sarake(Tyontekija t)
+    {
+        DataGridView tekijat = Kentta<DataGridView>(nakyma, "dataGridView_Tekijat");
+        for (int c = 0; c < tekijat.Columns.Count; c++)
+            if ((tekijat.Rows[0].Cells[c].Value as Tyontekija).Tyontekija_id == t.Tyontekija_id)
+                return c;
+        throw new InvalidOperationException("employee not shown");
+    }
+
+    private int Rivi(string aika)
+    {
+        return Ruudukko.Rows.Cast<DataGridViewRow>().Single(r => r.HeaderCell.Value.ToString() == aika).Index;
+    }
+
+    private Varaus Solu(Tyontekija t, string aika)
+    {
+        return Ruudukko.Rows[Rivi(aika)].Cells[Sarake(t)].Value as Varaus;
+    }
+
+    private void Valitse(Tyontekija t, params string[] ajat)
+    {
+        Ruudukko.ClearSelection();
+        foreach (string aika in ajat)
+            Ruudukko.Rows[Rivi(aika)].Cells[Sarake(t)].Selected = true;
+    }
+
+    private void Valikosta(string kohta)
+    {
+        ContextMenuStrip valikko = Kentta<ContextMenuStrip>(nakyma, "Varausvalikko");
+        Kutsu(nakyma, "VarausvalikkoOpening", valikko, new System.ComponentModel.CancelEventArgs());
+        ToolStripItem item = Kentta<ToolStripItem>(nakyma, kohta);
+        Assert.True(item.Enabled, kohta + " is disabled");
+        item.PerformClick();
+        Application.DoEvents();
+    }
+
+    private static Varaus Tallenna(Tyontekija t, string alkaa, string loppuu, Action<Varaus> muuta = null)
+    {
+        Varaus v = new Varaus
+        {
+            Tyontekija_id = t.Tyontekija_id,
+            Toimipiste_id = paikka.Toimipiste_id,
+            Aika_alkaa = maanantai.Add(TimeSpan.Parse(alkaa)),
+            Aika_paattyy = maanantai.Add(TimeSpan.Parse(loppuu)),
+            Teksti1 = "",
+            Teksti2 = "",
+        };
+        if (muuta != null)
+            muuta(v);
+        ServiceFactory.GetReservationRepository().tallenna(v);
+        return v;
+    }
+
+    private static Varaus Lue(int id)
+    {
+        return ServiceFactory.GetReservationRepository().anna(id);
+    }
+
+    private ReservationForm AvoinLomake()
+    {
+        return Application.OpenForms.OfType<ReservationForm>().Single();
+    }
+
+    [Fact]
+    public void PaivanJaViikonRuudukkoRakentuuAukioloistaTyontekijoistaJaVarauksista()
+    {
+        Varaus v = Tallenna(tekija1, "09:00", "10:00");
+        ServiceFactory.annaPoissaoloDAO().tallenna(new Poissaolo { Tyontekija_id = tekija2.Tyontekija_id, Alkaa = maanantai, Paattyy = new DateTime(2000, 1, 1), Lisatietoja = "" });
+        AppContext.Instance.Refresh();
+
+        // Day view: 08:00-16:00 in 15-minute slots, the closing time as a hidden last row.
+        Assert.Equal("08:00", Ruudukko.Rows[0].HeaderCell.Value);
+        Assert.Equal("16:00", Ruudukko.Rows[Ruudukko.Rows.Count - 1].HeaderCell.Value);
+        Assert.Equal(v.Varaus_id, Solu(tekija1, "09:00").Varaus_id);
+        Assert.Equal(v.Varaus_id, Solu(tekija1, "09:45").Varaus_id);
+        Assert.Null(Solu(tekija1, "10:00"));
+        // The absent employee's column is shaded.
+        Assert.Equal(Settings.BackColorAbsence.ToArgb(), Ruudukko.Columns[Sarake(tekija2)].DefaultCellStyle.BackColor.ToArgb());
+
+        // Week view: one column per weekday for the chosen employee; Saturday and Sunday are closed.
+        Settings.WeekView = true;
+        AppContext.Instance.Refresh();
+        Kentta<ComboBox>(nakyma, "comboBox_Asiakaspalvelija").SelectedItem = Kentta<ComboBox>(nakyma, "comboBox_Asiakaspalvelija").Items.Cast<Tyontekija>().Single(t => t.Tyontekija_id == tekija1.Tyontekija_id);
+        Application.DoEvents();
+        Assert.Equal(7, Ruudukko.Columns.Count);
+        Assert.Equal(v.Varaus_id, (Ruudukko.Rows[Rivi("09:00")].Cells[0].Value as Varaus).Varaus_id);
+        Assert.Equal(Settings.BackColorClosed.ToArgb(), Ruudukko.Rows[Rivi("09:00")].Cells[5].Style.BackColor.ToArgb());
+        Settings.WeekView = false;
+    }
+
+    [Fact]
+    public void UusiVarausTallentuuJaNakyyRuudukossa()
+    {
+        Valitse(tekija1, "11:00", "11:15", "11:30", "11:45");
+        Valikosta("Varausvalikko_varaa_valittuihin");
+        ReservationForm lomake = AvoinLomake();
+        Assert.Equal("12:00", Kentta<ComboBox>(lomake, "comboBox_loppuu").Text);
+        Kentta<TextBox>(lomake, "textBox_etunimi").Text = "Maija";
+        Kentta<TextBox>(lomake, "textBox_sukunimi").Text = "Meikäläinen";
+        Kentta<ComboBox>(lomake, "comboBox_palvelu").SelectedItem = Kentta<ComboBox>(lomake, "comboBox_palvelu").Items.Cast<Palvelu>().Single(p => p.Palvelu_id == palvelu.Palvelu_id);
+        List<string> ilmoitukset = Dialogit.Vastaa("ok");
+        Kentta<Button>(lomake, "button_tallenna").PerformClick();
+        Application.DoEvents();
+
+        Assert.True(lomake.IsDisposed);
+        Varaus tallennettu = Solu(tekija1, "11:30");
+        Assert.NotNull(tallennettu);
+        Assert.Equal(maanantai.AddHours(12), tallennettu.Aika_paattyy);
+        Assert.Equal(palvelu.Palvelu_id, tallennettu.Palvelu_id);
+        Assert.Equal("Maija", ServiceFactory.annaAsiakas(tallennettu.Asiakas_id).Etunimi);
+        Assert.StartsWith("Varaus tallennettu:", ilmoitukset.Single());
+    }
+
+    [Fact]
+    public void PaallekkainenVarausHylataanJaDemorajaPitaa()
+    {
+        Varaus olemassa = Tallenna(tekija2, "13:00", "14:00");
+        ReservationForm lomake = new ReservationForm();
+        lomake.alustaUusi("13:30", "14:30", maanantai, tekija2.Tyontekija_id, paikka.Toimipiste_id);
+        List<string> ilmoitukset = Dialogit.Vastaa("ok");
+        Kentta<Button>(lomake, "button_tallenna").PerformClick();
+        Application.DoEvents();
+        Assert.Equal("Työntekijällä on jo varaus tälle ajalle.", ilmoitukset.Single());
+        Assert.False(lomake.IsDisposed);
+        lomake.Close();
+
+        // In demo mode the booking table may hold at most DemoAppointmentLimit rows.
+        Assert.True(LicenseForm.IsDemo);
+        TableGateway taulu = new TableGateway("varaukset");
+        List<Varaus> lisatyt = new List<Varaus>();
+        while (taulu.CountRows() < LicenseForm.DemoAppointmentLimit)
+            lisatyt.Add(Tallenna(tekija2, "15:00", "15:15", x => x.Poistettu = 1));
+        ilmoitukset = Dialogit.Vastaa("ok");
+        Assert.False(new ReservationController().SaveReservation(new Varaus { Tyontekija_id = tekija2.Tyontekija_id, Aika_alkaa = maanantai.AddHours(8), Aika_paattyy = maanantai.AddHours(9) }, null, null, null, false));
+        Assert.Contains("100", ilmoitukset.Single());
+        foreach (Varaus v in lisatyt)
+            taulu.Delete("varaus_id=" + v.Varaus_id);
+    }
+
+    [Fact]
+    public void VarauksenMuokkausTallentaaMuutoksen()
+    {
+        Varaus v = Tallenna(tekija1, "14:00", "14:30", x => x.Teksti2 = "vanha");
+        AppContext.Instance.Refresh();
+        Valitse(tekija1, "14:00");
+        Valikosta("Varausvalikko_avaa");
+        ReservationForm lomake = AvoinLomake();
+        Assert.Equal("14:30", Kentta<ComboBox>(lomake, "comboBox_loppuu").Text);
+        Kentta<ComboBox>(lomake, "comboBox_loppuu").Text = "15:00";
+        Kentta<TextBox>(lomake, "textBox_teksti2").Text = "uusi";
+        List<string> ilmoitukset = Dialogit.Vastaa("ok");
+        Kentta<Button>(lomake, "button_tallenna").PerformClick();
+        Application.DoEvents();
+
+        Varaus luettu = Lue(v.Varaus_id);
+        Assert.Equal(maanantai.AddHours(15), luettu.Aika_paattyy);
+        Assert.Equal("uusi", luettu.Teksti2);
+        Assert.StartsWith("Varaus päivitetty:", ilmoitukset.Single());
+        Assert.Equal(v.Varaus_id, Solu(tekija1, "14:45").Varaus_id);
+    }
+
+    [Fact]
+    public void ToistuvanVarauksenPeruutusPoistaaTulevatToistot()
+    {
+        ReservationForm lomake = new ReservationForm();
+        lomake.alustaUusi("10:00", "10:30", maanantai, tekija2.Tyontekija_id, paikka.Toimipiste_id);
+        Kentta<CheckBox>(lomake, "checkBox_toistuva").Checked = true;
+        Kentta<NumericUpDown>(lomake, "numericUpDown_kerrat").Value = 3;
+        Dialogit.Vastaa("ok");
+        Kentta<Button>(lomake, "button_tallenna").PerformClick();
+        Application.DoEvents();
+        Varaus ensimmainen = Solu(tekija2, "10:00");
+        List<Varaus> sarja = ServiceFactory.GetReservationRepository().haeToistuvat(ensimmainen.Varaus_id);
+        Assert.Equal(new[] { 0, 7, 14 }, sarja.Select(x => (x.Aika_alkaa - maanantai.AddHours(10)).Days).OrderBy(x => x));
+
+        Valitse(tekija2, "10:00");
+        List<string> ilmoitukset = Dialogit.Vastaa("kylla", "kylla", "ok");
+        Valikosta("Varausvalikko_poista");
+        Assert.Equal(3, ilmoitukset.Count);
+        Assert.All(ServiceFactory.GetReservationRepository().haeToistuvat(ensimmainen.Varaus_id), x => Assert.Equal(1, x.Poistettu));
+        Assert.Null(Solu(tekija2, "10:00"));
+    }
+
+    [Fact]
+    public void LeikattuVarausLiitetaanToiseenAikaanJaTyontekijalle()
+    {
+        Varaus v = Tallenna(tekija1, "08:00", "08:30");
+        AppContext.Instance.Refresh();
+        Valitse(tekija1, "08:00", "08:15");
+        Valikosta("Varausvalikko_leikkaa");
+        Assert.NotNull(ReservationView.CutReservation);
+        Assert.Null(Solu(tekija1, "08:00"));
+
+        Valitse(tekija2, "12:00");
+        Valikosta("Varausvalikko_liimaa");
+        Varaus siirretty = Lue(v.Varaus_id);
+        Assert.Equal(tekija2.Tyontekija_id, siirretty.Tyontekija_id);
+        Assert.Equal(maanantai.AddHours(12), siirretty.Aika_alkaa);
+        Assert.Equal(maanantai.AddHours(12.5), siirretty.Aika_paattyy);
+        Assert.Null(ReservationView.CutReservation);
+        Assert.Equal(v.Varaus_id, Solu(tekija2, "12:15").Varaus_id);
+    }
+
+    [Fact]
+    public void TaukoJaRuokataukoVarataanValittuihin()
+    {
+        Valitse(tekija2, "15:30", "15:45");
+        Valikosta("Varausvalikko_varaa_tauko");
+        Varaus tauko = Solu(tekija2, "15:45");
+        Assert.Equal(2, tauko.Tauko);
+        Assert.Equal(maanantai.AddHours(16), tauko.Aika_paattyy);
+
+        Valitse(tekija1, "12:30");
+        Valikosta("varausvalikko_varaa_ruokatauko");
+        Assert.Equal(1, Solu(tekija1, "12:30").Tauko);
+        Assert.Equal(Settings.BackColorLunchBreak.ToArgb(), Ruudukko.Rows[Rivi("12:30")].Cells[Sarake(tekija1)].Style.BackColor.ToArgb());
+    }
+
+    [Fact]
+    public void VarauksenMerkinnatTallentuvat()
+    {
+        Varaus v = Tallenna(tekija2, "09:00", "09:30", x => x.Poistettu = 2);
+        AppContext.Instance.Refresh();
+
+        Valitse(tekija2, "09:00");
+        Valikosta("varausvalikko_eisaapunut");
+        Assert.Equal(1, Lue(v.Varaus_id).Eisaapunut);
+
+        Valitse(tekija2, "09:00");
+        Valikosta("varausvalikko_vahvistaNettivaraus");
+        Assert.Equal(0, Lue(v.Varaus_id).Poistettu);
+
+        Valitse(tekija2, "09:00");
+        Valikosta("vapaa2ToolStripMenuItem");
+        Assert.True(Lue(v.Varaus_id).VapaaValintainen(1));
+
+        Valitse(tekija2, "09:00");
+        Kentta<ToolStripTextBox>(nakyma, "toolStripTextBox_varauksen_lisatiedot").Text = "soita ennen";
+        Valikosta("toolStripMenuItem_tallenna_lisat");
+        Assert.Equal("soita ennen", Lue(v.Varaus_id).Teksti2);
+        Assert.Equal(Settings.BackColorNotArrived.ToArgb(), Ruudukko.Rows[Rivi("09:00")].Cells[Sarake(tekija2)].Style.BackColor.ToArgb());
+    }
+
+    [Fact]
+    public void PoissaoloMerkitaanJaPoistetaanOtsikonValikosta()
+    {
+        DateTime tiistai = maanantai.AddDays(1);
+        AppContext.Instance.ChangeDate(tiistai);
+        DataGridView tekijat = Kentta<DataGridView>(nakyma, "dataGridView_Tekijat");
+        ContextMenuStrip valikko = Kentta<ContextMenuStrip>(nakyma, "tekijaValikko");
+        ToolStripItem kohta = Kentta<ToolStripItem>(nakyma, "merkitsePoissaolevaksiToolStripMenuItem");
+        Func<List<Poissaolo>> poissaolot = () => ServiceFactory.annaPoissaoloDAO().annaKaikki().Where(p => p.Tyontekija_id == tekija1.Tyontekija_id && p.Alkaa.Date == tiistai && p.Poistettu == 0).ToList();
+
+        Kutsu(nakyma, "DataGridView_TekijatCellMouseEnter", tekijat, new DataGridViewCellEventArgs(Sarake(tekija1), 0));
+        Kutsu(nakyma, "TekijaValikkoOpening", valikko, new System.ComponentModel.CancelEventArgs());
+        kohta.PerformClick();
+        Assert.Single(poissaolot());
+        Assert.Equal(Settings.BackColorAbsence.ToArgb(), Ruudukko.Columns[Sarake(tekija1)].DefaultCellStyle.BackColor.ToArgb());
+
+        Kutsu(nakyma, "DataGridView_TekijatCellMouseEnter", tekijat, new DataGridViewCellEventArgs(Sarake(tekija1), 0));
+        Kutsu(nakyma, "TekijaValikkoOpening", valikko, new System.ComponentModel.CancelEventArgs());
+        Assert.Equal("Poista poissaolo", kohta.Text);
+        kohta.PerformClick();
+        Assert.Empty(poissaolot());
+    }
+
+    [Fact]
+    public void PikavuoroLuoTyoryhmanListanJaVaihtoehdon()
+    {
+        DateTime keskiviikko = maanantai.AddDays(2);
+        AppContext.Instance.ChangeDate(keskiviikko);
+        Valitse(tekija2, "08:00", "11:45");
+        // New work group, then a new shift list for the week.
+        Dialogit.Vastaa("kylla", "ok");
+        Valikosta("asetaTyovuoroYksinkToolStripMenuItem");
+        Tyontekija luettu = ServiceFactory.GetEmployeeRepository().annaKaikki().Single(t => t.Tyontekija_id == tekija2.Tyontekija_id);
+        Assert.True(luettu.Tyovuororyhma_id != 0 && luettu.Tyovuororyhma_id != -1);
+        List<Tyovuorovaihtoehto> vuorot = ReservationView.annaTyontekijanTyoajat(luettu, keskiviikko);
+        Assert.Equal(new DateTime(2000, 1, 1, 8, 0, 0), vuorot.Single().Ke_alkaa);
+        Assert.Equal(new DateTime(2000, 1, 1, 12, 0, 0), vuorot.Single().Ke_loppuu);
+        tekija2.Tyovuororyhma_id = luettu.Tyovuororyhma_id;
+    }
+
+    [Fact]
+    public void VaraushakuLoytaaNimellaJaAikavalilla()
+    {
+        Asiakas asiakas = new Asiakas { Etunimi = "Hakija", Sukunimi = "Hakuniemi" };
+        ServiceFactory.GetCustomerRepository().tallenna(asiakas);
+        Varaus v = Tallenna(tekija1, "15:00", "15:30", x => x.Asiakas_id = asiakas.Asiakas_id);
+        OpenForms2 haku = new OpenForms2();
+        haku.Show();
+        Kentta<TextBox>(haku, "boxi_hakuteksti").Text = "hakunie";
+        Kentta<CheckBox>(haku, "check_aikavali").Checked = true;
+        Kentta<DateTimePicker>(haku, "date_alku").Value = maanantai;
+        Kentta<DateTimePicker>(haku, "date_loppu").Value = maanantai;
+        Kentta<Button>(haku, "nappula_hae").PerformClick();
+        DataGridView tulos = Kentta<DataGridView>(haku, "dataGrid_varaus");
+        Assert.Equal(v.Varaus_id, (int)tulos.Rows.Cast<DataGridViewRow>().Single().Cells["varaus_id"].Value);
+        Assert.Equal("Tiina Terapeutti", tulos.Rows[0].Cells["tyontekijan_nimi"].Value);
+
+        // The next day's range finds nothing.
+        Kentta<DateTimePicker>(haku, "date_alku").Value = maanantai.AddDays(1);
+        Kentta<DateTimePicker>(haku, "date_loppu").Value = maanantai.AddDays(1);
+        Kentta<Button>(haku, "nappula_hae").PerformClick();
+        Assert.Empty(tulos.Rows.Cast<DataGridViewRow>());
+        haku.Close();
+    }
+
+    [Fact]
+    public void PaivanakymaTulostuuKuvaksiVarauksineen()
+    {
+        Tallenna(tekija1, "10:00", "10:30");
+        AppContext.Instance.Refresh();
+        PrintDocument dokumentti = new PrintDocument();
+        dokumentti.DefaultPageSettings.Margins = new Margins(0, 0, 50, 50);
+        DataGridViewPrinter tulostin = new DataGridViewPrinter(Ruudukko, dokumentti, true, true, "Keskusta", new Font("Arial", 12), Color.Black, false);
+        int sivuja = 0;
+        using (Bitmap kuva = new Bitmap(dokumentti.DefaultPageSettings.Bounds.Width, dokumentti.DefaultPageSettings.Bounds.Height))
+        {
+            bool lisaa = true;
+            while (lisaa && sivuja < 10)
+            {
+                using (Graphics g = Graphics.FromImage(kuva))
+                {
+                    g.Clear(Color.White);
+                    lisaa = tulostin.Draw(g);
+                }
+                sivuja++;
+                if (sivuja == 1)
+                {
+                    // The booking's background colour is on the first page.
+                    bool loytyi = false;
+                    for (int x = 0; x < kuva.Width && !loytyi; x += 2)
+                        for (int y = 0; y < kuva.Height && !loytyi; y += 2)
+                            loytyi = kuva.GetPixel(x, y).ToArgb() == Settings.BookingBackColor.ToArgb();
+                    Assert.True(loytyi);
+                }
+            }
+        }
+        Assert.InRange(sivuja, 1, 9);
+    }
+}
