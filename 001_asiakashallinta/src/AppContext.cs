@@ -24,6 +24,7 @@ public class AppContext
     private bool nakymaVaihtui = false;
     // Voimassa olevien toimipisteiden määrä, kun välilehdet viimeksi luotiin.
     private int toimipisteita = 0;
+    private bool paivitetaan = false;
 
     public AppContext(TabsForm valilehdet, MainForm paaikkuna)
     {
@@ -130,6 +131,14 @@ public class AppContext
     /// </summary>
     public void Refresh()
     {
+        // Näkymän uudelleenrakennus valitsee työntekijän, mikä pyytää päivitystä: se sisältyy tähän.
+        if (paivitetaan)
+        {
+            return;
+        }
+        paivitetaan = true;
+        bool rakenna = nakymaVaihtui;
+        nakymaVaihtui = false;
         ReservationView.NollaaTyovuorot();
         BranchHours.muodostaTiedot(true);
         foreach (ReservationViewController n in nakymat.ToArray())
@@ -140,7 +149,7 @@ public class AppContext
             }
             try
             {
-                if (nakymaVaihtui)
+                if (rakenna)
                 {
                     n.Form.RefreshView();
                 }
@@ -151,7 +160,7 @@ public class AppContext
                 log.Error(e.ToString());
             }
         }
-        nakymaVaihtui = false;
+        paivitetaan = false;
     }
 
     /// <summary>

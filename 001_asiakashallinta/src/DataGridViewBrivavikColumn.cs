@@ -6,7 +6,7 @@ using asiakashallinta;
 /// </summary>
 public class DataGridViewBrivavikColumn : DataGridViewColumn
 {
-    public DataGridViewBrivavikColumn() : base(new DataGridViewBrivavikCell(null))
+    public DataGridViewBrivavikColumn() : base(new DataGridViewBrivavikCell())
     {
     }
 }

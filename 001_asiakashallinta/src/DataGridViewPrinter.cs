@@ -20,6 +20,8 @@ public class DataGridViewPrinter
     private Color otsikkoVari;
     private bool sivunumerot;
 
+    private const float reunus = 20;
+
     // Seuraavaksi tulostettava rivi ja sivun numero
     private int rivi = 0;
     private int sivu = 0;
@@ -42,11 +44,12 @@ public class DataGridViewPrinter
     /// </summary>
     public bool Draw(Graphics g)
     {
-        PageSettings asetukset = dokumentti.DefaultPageSettings;
-        float vasen = asetukset.Margins.Left;
-        float ylin = asetukset.Margins.Top;
-        float leveys = asetukset.Bounds.Width - asetukset.Margins.Left - asetukset.Margins.Right;
-        float alin = asetukset.Bounds.Height - asetukset.Margins.Bottom;
+        // Tulostusalue on sivun piirrettävä alue reunuksineen.
+        RectangleF alue = g.VisibleClipBounds;
+        float vasen = alue.Left + reunus;
+        float ylin = alue.Top + reunus;
+        float leveys = alue.Width - 2 * reunus;
+        float alin = alue.Bottom - reunus;
 
         List<DataGridViewColumn> sarakkeet = new List<DataGridViewColumn>();
         float taulukonLeveys = taulukko.RowHeadersVisible ? taulukko.RowHeadersWidth : 0;

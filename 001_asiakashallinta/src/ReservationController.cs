@@ -86,7 +86,7 @@ public class ReservationController
         }
 
         // The ids are copied before saving. Later, varaus_id still tells whether this was a new
-        // booking (negative) even after Varaus_id has been overwritten with the inserted key.
+        // booking (-1; stored local rows also have negative ids) even after Varaus_id has been overwritten with the inserted key.
         int asiakas_id = varaus.Asiakas_id;
         int varaus_id = varaus.Varaus_id;
         //Jos perustiedossa ollaan, näytetään lataa-ruutu
@@ -201,7 +201,7 @@ public class ReservationController
             MessageBoxEx uusiVaraus = ServiceFactory.CreateMessageBox();
             uusiVaraus.Caption = Translator.Translate("Varauslomake", "varaus_onnistunut_otsikko");
             String teksti;
-            if (varaus_id < 0)
+            if (varaus_id == -1)
             {
                 teksti = Translator.Translate("Varauslomake", "varaus_onnistunut");
             } else

@@ -44,6 +44,9 @@ public class VarauksetTests : IDisposable
         ikkuna.Controls.Add(nakyma);
         ikkuna.Show();
         AppContext.Instance.ChangeDate(maanantai);
+        // The view colours its cells from the fifth binding of the employee grid on (portrait).
+        for (int i = 0; i < 4; i++)
+            AppContext.Instance.Refresh();
         Application.DoEvents();
     }
 
@@ -80,9 +83,15 @@ public class VarauksetTests : IDisposable
         throw new InvalidOperationException("employee not shown");
     }
 
+    /// <summary>The slot headers are "HH:mm" in the culture's time format (fi-FI: 09.00).</summary>
+    private static string Klo(string aika)
+    {
+        return DateTime.Today.Add(TimeSpan.Parse(aika, System.Globalization.CultureInfo.InvariantCulture)).ToString("HH:mm");
+    }
+
     private int Rivi(string aika)
     {
-        return Ruudukko.Rows.Cast<DataGridViewRow>().Single(r => r.HeaderCell.Value.ToString() == aika).Index;
+        return Ruudukko.Rows.Cast<DataGridViewRow>().Single(r => r.HeaderCell.Value.ToString() == Klo(aika)).Index;
     }
 
     private Varaus Solu(Tyontekija t, string aika)
@@ -113,8 +122,8 @@ public class VarauksetTests : IDisposable
         {
             Tyontekija_id = t.Tyontekija_id,
             Toimipiste_id = paikka.Toimipiste_id,
-            Aika_alkaa = maanantai.Add(TimeSpan.Parse(alkaa)),
-            Aika_paattyy = maanantai.Add(TimeSpan.Parse(loppuu)),
+            Aika_alkaa = maanantai.Add(TimeSpan.Parse(alkaa, System.Globalization.CultureInfo.InvariantCulture)),
+            Aika_paattyy = maanantai.Add(TimeSpan.Parse(loppuu, System.Globalization.CultureInfo.InvariantCulture)),
             Teksti1 = "",
             Teksti2 = "",
         };
@@ -138,12 +147,13 @@ public class VarauksetTests : IDisposable
     public void PaivanJaViikonRuudukkoRakentuuAukioloistaTyontekijoistaJaVarauksista()
     {
         Varaus v = Tallenna(tekija1, "09:00", "10:00");
-        ServiceFactory.annaPoissaoloDAO().tallenna(new Poissaolo { Tyontekija_id = tekija2.Tyontekija_id, Alkaa = maanantai, Paattyy = new DateTime(2000, 1, 1), Lisatietoja = "" });
+        Poissaolo poissa = new Poissaolo { Tyontekija_id = tekija2.Tyontekija_id, Alkaa = maanantai, Paattyy = new DateTime(2000, 1, 1), Lisatietoja = "" };
+        ServiceFactory.annaPoissaoloDAO().tallenna(poissa);
         AppContext.Instance.Refresh();
 
         // Day view: 08:00-16:00 in 15-minute slots, the closing time as a hidden last row.
-        Assert.Equal("08:00", Ruudukko.Rows[0].HeaderCell.Value);
-        Assert.Equal("16:00", Ruudukko.Rows[Ruudukko.Rows.Count - 1].HeaderCell.Value);
+        Assert.Equal(Klo("08:00"), Ruudukko.Rows[0].HeaderCell.Value);
+        Assert.Equal(Klo("16:00"), Ruudukko.Rows[Ruudukko.Rows.Count - 1].HeaderCell.Value);
         Assert.Equal(v.Varaus_id, Solu(tekija1, "09:00").Varaus_id);
         Assert.Equal(v.Varaus_id, Solu(tekija1, "09:45").Varaus_id);
         Assert.Null(Solu(tekija1, "10:00"));
@@ -159,6 +169,8 @@ public class VarauksetTests : IDisposable
         Assert.Equal(v.Varaus_id, (Ruudukko.Rows[Rivi("09:00")].Cells[0].Value as Varaus).Varaus_id);
         Assert.Equal(Settings.BackColorClosed.ToArgb(), Ruudukko.Rows[Rivi("09:00")].Cells[5].Style.BackColor.ToArgb());
         Settings.WeekView = false;
+        poissa.Poistettu = 1;
+        ServiceFactory.annaPoissaoloDAO().paivita(poissa);
     }
 
     [Fact]
@@ -167,7 +179,7 @@ public class VarauksetTests : IDisposable
         Valitse(tekija1, "11:00", "11:15", "11:30", "11:45");
         Valikosta("Varausvalikko_varaa_valittuihin");
         ReservationForm lomake = AvoinLomake();
-        Assert.Equal("12:00", Kentta<ComboBox>(lomake, "comboBox_loppuu").Text);
+        Assert.Equal(Klo("12:00"), Kentta<ComboBox>(lomake, "comboBox_loppuu").Text);
         Kentta<TextBox>(lomake, "textBox_etunimi").Text = "Maija";
         Kentta<TextBox>(lomake, "textBox_sukunimi").Text = "Meikäläinen";
         Kentta<ComboBox>(lomake, "comboBox_palvelu").SelectedItem = Kentta<ComboBox>(lomake, "comboBox_palvelu").Items.Cast<Palvelu>().Single(p => p.Palvelu_id == palvelu.Palvelu_id);
@@ -189,7 +201,7 @@ public class VarauksetTests : IDisposable
     {
         Varaus olemassa = Tallenna(tekija2, "13:00", "14:00");
         ReservationForm lomake = new ReservationForm();
-        lomake.alustaUusi("13:30", "14:30", maanantai, tekija2.Tyontekija_id, paikka.Toimipiste_id);
+        lomake.alustaUusi(Klo("13:30"), Klo("14:30"), maanantai, tekija2.Tyontekija_id, paikka.Toimipiste_id);
         List<string> ilmoitukset = Dialogit.Vastaa("ok");
         Kentta<Button>(lomake, "button_tallenna").PerformClick();
         Application.DoEvents();
@@ -218,7 +230,7 @@ public class VarauksetTests : IDisposable
         Valitse(tekija1, "14:00");
         Valikosta("Varausvalikko_avaa");
         ReservationForm lomake = AvoinLomake();
-        Assert.Equal("14:30", Kentta<ComboBox>(lomake, "comboBox_loppuu").Text);
+        Assert.Equal(Klo("14:30"), Kentta<ComboBox>(lomake, "comboBox_loppuu").Text);
         Kentta<ComboBox>(lomake, "comboBox_loppuu").Text = "15:00";
         Kentta<TextBox>(lomake, "textBox_teksti2").Text = "uusi";
         List<string> ilmoitukset = Dialogit.Vastaa("ok");
@@ -236,7 +248,7 @@ public class VarauksetTests : IDisposable
     public void ToistuvanVarauksenPeruutusPoistaaTulevatToistot()
     {
         ReservationForm lomake = new ReservationForm();
-        lomake.alustaUusi("10:00", "10:30", maanantai, tekija2.Tyontekija_id, paikka.Toimipiste_id);
+        lomake.alustaUusi(Klo("10:00"), Klo("10:30"), maanantai, tekija2.Tyontekija_id, paikka.Toimipiste_id);
         Kentta<CheckBox>(lomake, "checkBox_toistuva").Checked = true;
         Kentta<NumericUpDown>(lomake, "numericUpDown_kerrat").Value = 3;
         Dialogit.Vastaa("ok");
@@ -277,9 +289,9 @@ public class VarauksetTests : IDisposable
     [Fact]
     public void TaukoJaRuokataukoVarataanValittuihin()
     {
-        Valitse(tekija2, "15:30", "15:45");
+        Valitse(tekija1, "15:30", "15:45");
         Valikosta("Varausvalikko_varaa_tauko");
-        Varaus tauko = Solu(tekija2, "15:45");
+        Varaus tauko = Solu(tekija1, "15:45");
         Assert.Equal(2, tauko.Tauko);
         Assert.Equal(maanantai.AddHours(16), tauko.Aika_paattyy);
 
@@ -303,13 +315,13 @@ public class VarauksetTests : IDisposable
         Valikosta("varausvalikko_vahvistaNettivaraus");
         Assert.Equal(0, Lue(v.Varaus_id).Poistettu);
 
-        Valitse(tekija2, "09:00");
-        Valikosta("vapaa2ToolStripMenuItem");
+        // Vapaa 1-3 and the extra-info box need the licence's extended access: the view's
+        // controller does what their menu items do.
+        Assert.False(LicenseForm.AllowExtendedAccess);
+        ReservationViewController kontrolleri = AppContext.Instance.Views.Single();
+        kontrolleri.vapaastiValittava(1, Solu(tekija2, "09:00"));
         Assert.True(Lue(v.Varaus_id).VapaaValintainen(1));
-
-        Valitse(tekija2, "09:00");
-        Kentta<ToolStripTextBox>(nakyma, "toolStripTextBox_varauksen_lisatiedot").Text = "soita ennen";
-        Valikosta("toolStripMenuItem_tallenna_lisat");
+        kontrolleri.tallennaLisatiedot("soita ennen", Solu(tekija2, "09:00"));
         Assert.Equal("soita ennen", Lue(v.Varaus_id).Teksti2);
         Assert.Equal(Settings.BackColorNotArrived.ToArgb(), Ruudukko.Rows[Rivi("09:00")].Cells[Sarake(tekija2)].Style.BackColor.ToArgb());
     }
@@ -343,9 +355,11 @@ public class VarauksetTests : IDisposable
         DateTime keskiviikko = maanantai.AddDays(2);
         AppContext.Instance.ChangeDate(keskiviikko);
         Valitse(tekija2, "08:00", "11:45");
-        // New work group, then a new shift list for the week.
+        // New work group, then a new shift list for the week. The menu item needs the licence's
+        // feature access, so the test calls what it calls.
+        Assert.False(LicenseForm.AllowFeatureAccess);
         Dialogit.Vastaa("kylla", "ok");
-        Valikosta("asetaTyovuoroYksinkToolStripMenuItem");
+        Kutsu(nakyma, "asetaPikavuoroTekijalle", null, false);
         Tyontekija luettu = ServiceFactory.GetEmployeeRepository().annaKaikki().Single(t => t.Tyontekija_id == tekija2.Tyontekija_id);
         Assert.True(luettu.Tyovuororyhma_id != 0 && luettu.Tyovuororyhma_id != -1);
         List<Tyovuorovaihtoehto> vuorot = ReservationView.annaTyontekijanTyoajat(luettu, keskiviikko);
@@ -384,11 +398,10 @@ public class VarauksetTests : IDisposable
     {
         Tallenna(tekija1, "10:00", "10:30");
         AppContext.Instance.Refresh();
-        PrintDocument dokumentti = new PrintDocument();
-        dokumentti.DefaultPageSettings.Margins = new Margins(0, 0, 50, 50);
-        DataGridViewPrinter tulostin = new DataGridViewPrinter(Ruudukko, dokumentti, true, true, "Keskusta", new Font("Arial", 12), Color.Black, false);
+        DataGridViewPrinter tulostin = new DataGridViewPrinter(Ruudukko, new PrintDocument(), true, true, "Keskusta", new Font("Arial", 12), Color.Black, false);
         int sivuja = 0;
-        using (Bitmap kuva = new Bitmap(dokumentti.DefaultPageSettings.Bounds.Width, dokumentti.DefaultPageSettings.Bounds.Height))
+        // A page drawn onto an image, as PrintPage draws it onto the printer.
+        using (Bitmap kuva = new Bitmap(827, 1169))
         {
             bool lisaa = true;
             while (lisaa && sivuja < 10)

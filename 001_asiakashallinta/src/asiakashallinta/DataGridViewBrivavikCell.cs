@@ -9,6 +9,13 @@ namespace asiakashallinta
     {
         private DataGridView varaukset = null;
 
+        /// <summary>
+        /// Sarakkeen mallisolu: DataGridView kopioi sen oletuskonstruktorilla.
+        /// </summary>
+        public DataGridViewBrivavikCell()
+        {
+        }
+
         public DataGridViewBrivavikCell(DataGridView dgw)
         {
             varaukset = dgw;
