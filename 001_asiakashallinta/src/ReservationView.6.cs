@@ -729,6 +729,7 @@ public partial class ReservationView : UserControl
 		this.ennusteBoxi.Size = new System.Drawing.Size(200, 23);
 		this.ennusteBoxi.ToolTipText = "Ehdotettavat ennusteet asiakkaan nimeksi (käynnit, varaukset)";
 		this.ennusteBoxi.TextChanged += new System.EventHandler(this.valittu_ennuste_muuttui);
+		this.ennusteBoxi.SelectedIndexChanged += new System.EventHandler(this.valittu_ennuste_muuttui);
 		// 
 		// nappula_pikavaraus_vanha
 		// 

@@ -425,4 +425,46 @@ public class VarauksetTests : IDisposable
         }
         Assert.InRange(sivuja, 1, 9);
     }
+
+    [Fact]
+    public void ValilehtiJokaiselleToimipisteelleLisenssinRajoissa()
+    {
+        // Demo mode allows LicenseForm.BranchCount sites; a notice tells of the rest.
+        Dialogit.Vastaa("ok");
+        TabsForm valilehdet = new TabsForm(null);
+        TabControl tabit = Kentta<TabControl>(valilehdet, "tabControl1");
+        int paikkoja = ServiceFactory.GetBranches(true).Count(t => t.Poistettu != 1);
+        Assert.Equal(Math.Min(paikkoja, LicenseForm.BranchCount), tabit.TabPages.Count);
+        Assert.Equal(tabit.TabPages.Count, AppContext.Instance.Views.Count);
+        Assert.IsType<ReservationView>(tabit.TabPages[0].Controls[0]);
+        valilehdet.Dispose();
+    }
+
+    [Fact]
+    public void PikavarausKirjoitetaanRuudukkoon()
+    {
+        Valitse(tekija1, "13:00", "13:15");
+        ToolStripTextBox teksti = Kentta<ToolStripTextBox>(nakyma, "pikaVaraus");
+        ToolStripItem varaa = Kentta<ToolStripItem>(nakyma, "varaaPikavarausToolStripMenuItem");
+        Assert.False(varaa.Enabled);
+        teksti.Text = "Ville Virtanen niska jumissa";
+        Assert.True(varaa.Enabled);
+        Kentta<ToolStripComboBox>(nakyma, "boxi_liitetaanko_korttiin").SelectedIndex = 0;
+        varaa.PerformClick();
+        Application.DoEvents();
+
+        Varaus pika = Solu(tekija1, "13:15");
+        Assert.Equal(maanantai.AddHours(13.5), pika.Aika_paattyy);
+        Assert.Equal("niska jumissa", pika.Teksti1);
+        Asiakas asiakas = ServiceFactory.annaAsiakas(pika.Asiakas_id);
+        Assert.Equal("Virtanen", asiakas.Sukunimi);
+
+        // Typing the name again offers the customer, and booking for them opens the booking form.
+        Valitse(tekija1, "14:00");
+        teksti.Text = "Ville Virt";
+        ToolStripComboBox ennusteet = Kentta<ToolStripComboBox>(nakyma, "ennusteBoxi");
+        ennusteet.SelectedItem = ennusteet.Items.Cast<Asiakas>().Single(a => a.Asiakas_id == asiakas.Asiakas_id);
+        Kentta<ToolStripItem>(nakyma, "nappula_pikavaraus_vanha").PerformClick();
+        Assert.Equal("Virtanen", Kentta<TextBox>(AvoinLomake(), "textBox_sukunimi").Text);
+    }
 }
