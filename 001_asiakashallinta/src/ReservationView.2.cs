@@ -537,7 +537,9 @@ public partial class ReservationView : UserControl
         // yet, and the counter never resets, so every later binding runs the full styling.
         ++Alkulataus;
         //kun paivitetty 4 kertaa vaakanakymassa ja 5 kertaa pystynakymassa
-        if ((Settings.LandscapeView && Alkulataus < 4) || (!Settings.LandscapeView && Alkulataus < 5)) return;
+        // Mono binds the grid once per load, so a grid that already holds the employees is styled
+        // without waiting for the passes.
+        if (((Settings.LandscapeView && Alkulataus < 4) || (!Settings.LandscapeView && Alkulataus < 5)) && dataGridView_Tekijat.Columns.Count == 0) return;
 
 
 

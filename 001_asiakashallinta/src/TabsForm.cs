@@ -200,7 +200,8 @@ public class TabsForm : BaseForm
 	
 	void ValilehdetlomakeResize(object sender, EventArgs e)
 	{
-		if(this.WindowState != FormWindowState.Minimized)
+		// Mono raises Resize again on every border assignment, so the border is set only when it changes.
+		if(this.WindowState != FormWindowState.Minimized && this.FormBorderStyle != FormBorderStyle.None)
 		{
 			this.FormBorderStyle = FormBorderStyle.None;
 		}

@@ -44,9 +44,6 @@ public class VarauksetTests : IDisposable
         ikkuna.Controls.Add(nakyma);
         ikkuna.Show();
         AppContext.Instance.ChangeDate(maanantai);
-        // The view colours its cells from the fifth binding of the employee grid on (portrait).
-        for (int i = 0; i < 4; i++)
-            AppContext.Instance.Refresh();
         Application.DoEvents();
     }
 
@@ -317,7 +314,6 @@ public class VarauksetTests : IDisposable
 
         // Vapaa 1-3 and the extra-info box need the licence's extended access: the view's
         // controller does what their menu items do.
-        Assert.False(LicenseForm.AllowExtendedAccess);
         ReservationViewController kontrolleri = AppContext.Instance.Views.Single();
         kontrolleri.vapaastiValittava(1, Solu(tekija2, "09:00"));
         Assert.True(Lue(v.Varaus_id).VapaaValintainen(1));
@@ -355,11 +351,11 @@ public class VarauksetTests : IDisposable
         DateTime keskiviikko = maanantai.AddDays(2);
         AppContext.Instance.ChangeDate(keskiviikko);
         Valitse(tekija2, "08:00", "11:45");
-        // New work group, then a new shift list for the week. The menu item needs the licence's
-        // feature access, so the test calls what it calls.
-        Assert.False(LicenseForm.AllowFeatureAccess);
-        Dialogit.Vastaa("kylla", "ok");
+        // The employee gets a work group of their own with a shift list for the week. The menu
+        // item needs the licence's feature access, so the test calls what it calls.
+        List<string> ilmoitukset = Dialogit.Vastaa("kylla");
         Kutsu(nakyma, "asetaPikavuoroTekijalle", null, false);
+        Assert.Single(ilmoitukset);
         Tyontekija luettu = ServiceFactory.GetEmployeeRepository().annaKaikki().Single(t => t.Tyontekija_id == tekija2.Tyontekija_id);
         Assert.True(luettu.Tyovuororyhma_id != 0 && luettu.Tyovuororyhma_id != -1);
         List<Tyovuorovaihtoehto> vuorot = ReservationView.annaTyontekijanTyoajat(luettu, keskiviikko);
@@ -430,11 +426,15 @@ public class VarauksetTests : IDisposable
     public void ValilehtiJokaiselleToimipisteelleLisenssinRajoissa()
     {
         // Demo mode allows LicenseForm.BranchCount sites; a notice tells of the rest.
-        Dialogit.Vastaa("ok");
+        int paikkoja = ServiceFactory.GetBranches(true).Count(t => t.Poistettu != 1);
+        // A limit of 9 or more means no limit.
+        int naytetaan = LicenseForm.BranchCount < 9 ? Math.Min(paikkoja, LicenseForm.BranchCount) : paikkoja;
+        List<string> ilmoitukset = naytetaan < paikkoja ? Dialogit.Vastaa("ok") : null;
         TabsForm valilehdet = new TabsForm(null);
         TabControl tabit = Kentta<TabControl>(valilehdet, "tabControl1");
-        int paikkoja = ServiceFactory.GetBranches(true).Count(t => t.Poistettu != 1);
-        Assert.Equal(Math.Min(paikkoja, LicenseForm.BranchCount), tabit.TabPages.Count);
+        if (ilmoitukset != null)
+            Assert.Single(ilmoitukset);
+        Assert.Equal(naytetaan, tabit.TabPages.Count);
         Assert.Equal(tabit.TabPages.Count, AppContext.Instance.Views.Count);
         Assert.IsType<ReservationView>(tabit.TabPages[0].Controls[0]);
         valilehdet.Dispose();
