@@ -317,6 +317,7 @@ public partial class ReservationView : UserControl
             {
                 lt.Lasku_id = lasku.Lasku_id;
                 ltdao.tallenna(lt);
+                tapahtumat.Add(lt);
             }
 
             List<Maksusuoritus> maksut = mdao.haeLaskulla(lasku.Lasku_id);
@@ -327,8 +328,7 @@ public partial class ReservationView : UserControl
             m.Selite = "";
             m.Arkistointitunnus = "";
             // The payment equals whatever is still owed. Example: a total of 50.0 with 20.0
-            // already paid records 30.0. The total is worked out from the list loaded before the
-            // new transaction was saved.
+            // already paid records 30.0. The total includes the transaction saved just above.
             m.Summa = lasku.kokonaisSumma(tapahtumat) - lasku.maksettuYhteensa(tapahtumat, maksut);
             mdao.tallenna(m);
         }

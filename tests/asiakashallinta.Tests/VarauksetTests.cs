@@ -34,7 +34,7 @@ public class VarauksetTests : IDisposable
             tekija2 = new Tyontekija { Etunimi = "Pekka", Sukunimi = "Hieroja", Toimipiste_id = paikka.Toimipiste_id };
             ServiceFactory.GetEmployeeRepository().tallenna(tekija1);
             ServiceFactory.GetEmployeeRepository().tallenna(tekija2);
-            palvelu = new Palvelu { Nimi = "Hieronta 60 min", Kesto = 60, Toimipiste_id = paikka.Toimipiste_id };
+            palvelu = new Palvelu { Nimi = "Hieronta 60 min", Kesto = 60, Hinta = 50, Toimipiste_id = paikka.Toimipiste_id };
             ServiceFactory.annaPalveluDAO().tallenna(palvelu);
         }
         Settings.WeekView = false;
@@ -466,5 +466,25 @@ public class VarauksetTests : IDisposable
         ennusteet.SelectedItem = ennusteet.Items.Cast<Asiakas>().Single(a => a.Asiakas_id == asiakas.Asiakas_id);
         Kentta<ToolStripItem>(nakyma, "nappula_pikavaraus_vanha").PerformClick();
         Assert.Equal("Virtanen", Kentta<TextBox>(AvoinLomake(), "textBox_sukunimi").Text);
+    }
+
+    [Fact]
+    public void MaksetuksiMerkittyVarausVaritetaanMaksetuksi()
+    {
+        DateTime torstai = maanantai.AddDays(3);
+        AppContext.Instance.ChangeDate(torstai);
+        Varaus v = Tallenna(tekija2, "09:00", "10:00", x =>
+        {
+            x.Aika_alkaa = x.Aika_alkaa.AddDays(3);
+            x.Aika_paattyy = x.Aika_paattyy.AddDays(3);
+            x.Palvelu_id = palvelu.Palvelu_id;
+        });
+        AppContext.Instance.Refresh();
+        Valitse(tekija2, "09:00");
+        Valikosta("merkitseMaksetuksiToolStripMenuItem");
+
+        Laskutapahtuma rivi = ServiceFactory.GetBillingTransactionService().annaKaikki().Single(t => t.Tyyppi == 3 && t.Tapahtuma_id == v.Varaus_id);
+        Assert.Equal(palvelu.Hinta, ServiceFactory.annaMaksusuoritusDAO().haeLaskulla(rivi.Lasku_id).Sum(m => m.Summa));
+        Assert.Equal(Settings.BackColorPaid.ToArgb(), Ruudukko.Rows[Rivi("09:00")].Cells[Sarake(tekija2)].Style.BackColor.ToArgb());
     }
 }
