@@ -158,8 +158,13 @@ public class VarauksetTests : IDisposable
         Assert.Equal(Settings.BackColorAbsence.ToArgb(), Ruudukko.Columns[Sarake(tekija2)].DefaultCellStyle.BackColor.ToArgb());
 
         // Week view: one column per weekday for the chosen employee; Saturday and Sunday are closed.
+        // The view is rebuilt and keeps the colours of the settings.
+        Color tyhja = Settings.BackColorEmpty;
+        Settings.BackColorEmpty = Color.Honeydew;
         Settings.WeekView = true;
         AppContext.Instance.Refresh();
+        Assert.Equal(Color.Honeydew.ToArgb(), Ruudukko.DefaultCellStyle.BackColor.ToArgb());
+        Settings.BackColorEmpty = tyhja;
         Kentta<ComboBox>(nakyma, "comboBox_Asiakaspalvelija").SelectedItem = Kentta<ComboBox>(nakyma, "comboBox_Asiakaspalvelija").Items.Cast<Tyontekija>().Single(t => t.Tyontekija_id == tekija1.Tyontekija_id);
         Application.DoEvents();
         Assert.Equal(7, Ruudukko.Columns.Count);

@@ -398,6 +398,13 @@ using asiakashallinta;
             // written to the newly created controls.
             InitializeComponent();
             paivitaTekstit();
+            // The new grid takes the colours and font of the settings, as in the constructor.
+            dataGridView_Varaukset.BackgroundColor = Settings.BackColorBackground;
+            dataGridView_Varaukset.DefaultCellStyle.BackColor = Settings.BackColorEmpty;
+            dataGridView_Varaukset.DefaultCellStyle.SelectionBackColor = Settings.BackColorSelection;
+            dataGridView_Varaukset.DefaultCellStyle.SelectionForeColor = Settings.TextSelection;
+            dataGridView_Varaukset.GridColor = Settings.BackColorBorders;
+            dataGridView_Varaukset.DefaultCellStyle.Font = Settings.BookingFont;
             dataGridView_Varaukset.AllowUserToResizeRows = true;
             // The layout is set up before week view, and the row-resize flag set here overrides
             // the default true set above.
