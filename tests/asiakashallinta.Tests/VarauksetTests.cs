@@ -37,6 +37,9 @@ public class VarauksetTests : IDisposable
             palvelu = new Palvelu { Nimi = "Hieronta 60 min", Kesto = 60, Hinta = 50, Toimipiste_id = paikka.Toimipiste_id };
             ServiceFactory.annaPalveluDAO().tallenna(palvelu);
         }
+        // A main window closed by an earlier test is no parent for the booking windows.
+        if (MainForm.Instance != null && MainForm.Instance.IsDisposed)
+            MainForm.Instance = null;
         Settings.WeekView = false;
         Settings.LandscapeView = false;
         nakyma = new ReservationView(paikka.Toimipiste_id, new AppContext(null, null));
