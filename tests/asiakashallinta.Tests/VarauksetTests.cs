@@ -370,6 +370,19 @@ public class VarauksetTests : IDisposable
         Assert.Equal(new DateTime(2000, 1, 1, 8, 0, 0), vuorot.Single().Ke_alkaa);
         Assert.Equal(new DateTime(2000, 1, 1, 12, 0, 0), vuorot.Single().Ke_loppuu);
         tekija2.Tyovuororyhma_id = luettu.Tyovuororyhma_id;
+
+        // Thursday of the same week: the list of the week is picked from the dialog and its
+        // shift option gets Thursday's hours.
+        DateTime torstai = maanantai.AddDays(3);
+        AppContext.Instance.ChangeDate(torstai);
+        Valitse(tekija2, "10:00", "11:45");
+        Dialogit.Kasittele<ShiftListPickerDialog>(d => Kentta<Button>(d, "button_kayta").PerformClick());
+        ilmoitukset = Dialogit.Vastaa("kylla");
+        Kutsu(nakyma, "asetaPikavuoroTekijalle", null, true);
+        Assert.Single(ilmoitukset);
+        Tyovuorovaihtoehto vuoro = ReservationView.annaTyontekijanTyoajat(luettu, torstai).Single();
+        Assert.Equal(new DateTime(2000, 1, 1, 10, 0, 0), vuoro.To_alkaa);
+        Assert.Equal(new DateTime(2000, 1, 1, 8, 0, 0), vuoro.Ke_alkaa);
     }
 
     [Fact]
