@@ -293,7 +293,7 @@ public partial class ReservationView : UserControl
                     // date.
                     listalistat_list.Sort(delegate(Tyovuorolista t1, Tyovuorolista t2)
                         {
-                            return t1.Lista.CompareTo(t2.Lista);
+                            return t1.Tyovuoro_id.CompareTo(t2.Tyovuoro_id);
                         }
                     );
 
@@ -537,7 +537,9 @@ public partial class ReservationView : UserControl
         // yet, and the counter never resets, so every later binding runs the full styling.
         ++Alkulataus;
         //kun paivitetty 4 kertaa vaakanakymassa ja 5 kertaa pystynakymassa
-        if ((Settings.LandscapeView && Alkulataus < 4) || (!Settings.LandscapeView && Alkulataus < 5)) return;
+        // Mono binds the grid once per load, so a grid that already holds the employees is styled
+        // without waiting for the passes.
+        if (((Settings.LandscapeView && Alkulataus < 4) || (!Settings.LandscapeView && Alkulataus < 5)) && dataGridView_Tekijat.Columns.Count == 0) return;
 
 
 
@@ -745,7 +747,7 @@ public partial class ReservationView : UserControl
 
             if (AppContext.Instance != null)
             {
-                AppContext.Instance.haePaiva(); //päivitetään ajanvaraukset
+                AppContext.Instance.Refresh(); //päivitetään ajanvaraukset
             }
         }
 
@@ -811,7 +813,7 @@ public partial class ReservationView : UserControl
 
         // paljon is the number of slots the cut booking takes at the current slot length. For
         // example, 60 minutes at 15-minute slots gives 4.
-        TimeSpan pituus = BranchHours.pituus();
+        TimeSpan pituus = BranchHours.GetSlotLength();
         int paljon = leikattu.laskeSolujenMaara(pituus);
 
         // The booking must fit before the end of the time axis. Starting at slot 10 with 4 slots
@@ -872,7 +874,7 @@ public partial class ReservationView : UserControl
         liitaVaraus(time1, varaaja, paljon, pituus, paiva);
         if (AppContext.Instance != null)
         {
-            AppContext.Instance.haePaiva(); //päivitetään ajanvaraukset
+            AppContext.Instance.Refresh(); //päivitetään ajanvaraukset
         }
     }
 

@@ -116,7 +116,7 @@ public partial class ReservationView : UserControl
             {
                 // Only cells for which paivanVuoroa returns true are recoloured. Other cells keep
                 // their current colours.
-                if (paivanVuoroa(r, c))
+                if (SoluEiVarattavissa(r, c))
                 {
                     dataGridView_Varaukset.Rows[r].Cells[c].Style.BackColor = Settings.BackColorStaffGroup;
                     dataGridView_Varaukset.Rows[r].Cells[c].Style.ForeColor = Settings.TextStaffGroup;
@@ -317,6 +317,7 @@ public partial class ReservationView : UserControl
             {
                 lt.Lasku_id = lasku.Lasku_id;
                 ltdao.tallenna(lt);
+                tapahtumat.Add(lt);
             }
 
             List<Maksusuoritus> maksut = mdao.haeLaskulla(lasku.Lasku_id);
@@ -327,8 +328,7 @@ public partial class ReservationView : UserControl
             m.Selite = "";
             m.Arkistointitunnus = "";
             // The payment equals whatever is still owed. Example: a total of 50.0 with 20.0
-            // already paid records 30.0. The total is worked out from the list loaded before the
-            // new transaction was saved.
+            // already paid records 30.0. The total includes the transaction saved just above.
             m.Summa = lasku.kokonaisSumma(tapahtumat) - lasku.maksettuYhteensa(tapahtumat, maksut);
             mdao.tallenna(m);
         }
@@ -342,7 +342,7 @@ public partial class ReservationView : UserControl
         // The view is refreshed even when the steps above failed, so it shows whatever was saved.
         if (AppContext.Instance != null)
         {
-            AppContext.Instance.paivita_tiedot();
+            AppContext.Instance.Refresh();
         }
     }
     private void Button_tulostaClick(object sender, EventArgs e)
@@ -390,7 +390,7 @@ public partial class ReservationView : UserControl
                 otsikko += tyontekija.ToString() + ", ";
             }
 
-            otsikko += "Viikko " + AnnaViikko(dateTimePicker1.Value) + " (" + il(dateTimePicker1.Value).ToShortDateString() + " - " + im(dateTimePicker1.Value).ToShortDateString() + ")";
+            otsikko += "Viikko " + AnnaViikko(dateTimePicker1.Value) + " (" + GetWeekStart(dateTimePicker1.Value).ToShortDateString() + " - " + AnnaViikonLoppu(dateTimePicker1.Value).ToShortDateString() + ")";
         }
         else
         {
@@ -497,7 +497,7 @@ public partial class ReservationView : UserControl
             if (Settings.WeekView)
             {
                 poissaoloTyontekija = comboBox_Asiakaspalvelija.SelectedItem as Tyontekija;
-                poissaoloPaiva = il(dateTimePicker1.Value);
+                poissaoloPaiva = GetWeekStart(dateTimePicker1.Value);
                 if (Settings.LandscapeView)
                 {
                     poissaoloPaiva = poissaoloPaiva.AddDays(tyontekijaSolu.RowIndex);
@@ -572,7 +572,7 @@ public partial class ReservationView : UserControl
 
         if (AppContext.Instance != null)
         {
-            AppContext.Instance.paivita_tiedot();
+            AppContext.Instance.Refresh();
         }
     }
     /// <summary>

@@ -408,6 +408,7 @@ public partial class ReservationView : UserControl
 		this.varausvalikko_vahvistaNettivaraus.Name = "varausvalikko_vahvistaNettivaraus";
 		this.varausvalikko_vahvistaNettivaraus.Size = new System.Drawing.Size(260, 22);
 		this.varausvalikko_vahvistaNettivaraus.Text = "Vahvista nettivaraus";
+		this.varausvalikko_vahvistaNettivaraus.Click += new System.EventHandler(this.Varausvalikko_vahvistaNettivarausClick);
 		// 
 		// vapaa1ToolStripMenuItem
 		// 
@@ -728,6 +729,7 @@ public partial class ReservationView : UserControl
 		this.ennusteBoxi.Size = new System.Drawing.Size(200, 23);
 		this.ennusteBoxi.ToolTipText = "Ehdotettavat ennusteet asiakkaan nimeksi (käynnit, varaukset)";
 		this.ennusteBoxi.TextChanged += new System.EventHandler(this.valittu_ennuste_muuttui);
+		this.ennusteBoxi.SelectedIndexChanged += new System.EventHandler(this.valittu_ennuste_muuttui);
 		// 
 		// nappula_pikavaraus_vanha
 		// 

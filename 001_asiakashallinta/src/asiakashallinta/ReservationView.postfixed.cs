@@ -12,7 +12,7 @@ using System.Drawing.Printing;
 using asiakashallinta;
     public partial class ReservationView : UserControl
     {
-        public bool IsReady;
+        public bool UpdatesEnabled;
         private bool paivitaSolunKoko;
 		private DateTime poissaoloPaiva;
 		
@@ -398,6 +398,13 @@ using asiakashallinta;
             // written to the newly created controls.
             InitializeComponent();
             paivitaTekstit();
+            // The new grid takes the colours and font of the settings, as in the constructor.
+            dataGridView_Varaukset.BackgroundColor = Settings.BackColorBackground;
+            dataGridView_Varaukset.DefaultCellStyle.BackColor = Settings.BackColorEmpty;
+            dataGridView_Varaukset.DefaultCellStyle.SelectionBackColor = Settings.BackColorSelection;
+            dataGridView_Varaukset.DefaultCellStyle.SelectionForeColor = Settings.TextSelection;
+            dataGridView_Varaukset.GridColor = Settings.BackColorBorders;
+            dataGridView_Varaukset.DefaultCellStyle.Font = Settings.BookingFont;
             dataGridView_Varaukset.AllowUserToResizeRows = true;
             // The layout is set up before week view, and the row-resize flag set here overrides
             // the default true set above.
@@ -432,7 +439,7 @@ using asiakashallinta;
         /// </summary>
         public ReservationView(int toimipiste_id, AppContext vllk)
         {
-            IsReady = true;
+            UpdatesEnabled = true;
             paivitaSolunKoko = true;
             poissaoloPaiva = DateTime.Today;
             InitializeComponent();
@@ -642,7 +649,7 @@ using asiakashallinta;
         /// </summary>
         private static System.Comparison<Tyovuorolista> ShiftComparer = delegate(Tyovuorolista x, Tyovuorolista y)
 {
-return x.ViikonPaiva.CompareTo(y.ViikonPaiva);
+return x.Voimassaolo_alkaa.DayOfWeek.CompareTo(y.Voimassaolo_alkaa.DayOfWeek);
 };
         /// <summary>
         /// Lomakekomponentit
