@@ -54,7 +54,7 @@ public class AukioloPresenter
         // before any confirmation or database write.
         foreach (AukioloTab al in aukiolot)
         {
-            Aukiolo ao = al.annaAukiolo();
+            Aukiolo ao = al.haeArvot();
             if (ao == null)
             {
                 Utils.MessageBoxExLib.MessageBoxEx viesti = ServiceFactory.CreateMessageBox();
@@ -117,7 +117,7 @@ public class AukioloPresenter
         // database.
         foreach (AukioloTab al in aukiolot)
         {
-            al.importoiAukiolo();
+            al.hoidaKaikkiLuvut();
         }
 
         // Takaisin normoille.

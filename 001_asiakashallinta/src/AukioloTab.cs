@@ -91,11 +91,16 @@ public class AukioloTab : UserControl
 
     /// <summary>
     /// Fills all fourteen boxes from the same time list and selects the saved hours for
-    /// toimipiste_id. It only adds items and never clears them, so a second call would duplicate
-    /// every entry.
+    /// toimipiste_id. The ticks and the items of an earlier call are cleared first, so a call
+    /// after a save shows what is stored now.
     /// </summary>
     public void hoidaKaikkiLuvut()
     {
+        foreach (CheckBox c in new CheckBox[] { check_ma, check_ti, check_ke, check_to, check_pe, check_la, check_su })
+            c.Checked = false;
+        foreach (ComboBox b in new ComboBox[] { boxi_ma_alkaa, boxi_ma_loppuu, boxi_ti_alkaa, boxi_ti_loppuu, boxi_ke_alkaa, boxi_ke_loppuu,
+            boxi_to_alkaa, boxi_to_loppuu, boxi_pe_alkaa, boxi_pe_loppuu, boxi_la_alkaa, boxi_la_loppuu, boxi_su_alkaa, boxi_su_loppuu })
+            b.Items.Clear();
         // The step between list entries comes from BranchHours and must be positive, or the loop
         // below never ends. With a 30-minute step the list is "00:00", "00:30", ..., "23:30",
         // "24:00", which is 49 entries. With a 25-minute step the last entry is "23:45" and

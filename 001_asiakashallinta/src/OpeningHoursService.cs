@@ -16,8 +16,8 @@ public class OpeningHoursService : IOpeningHoursService
     private GeneerinenDAO<Aukiolo> genDao = new GeneerinenDAO<Aukiolo>();
 
     /// <summary>
-    /// After the save, every row of the same office whose Poistettu is not 1 gets Poistettu set to
-    /// 1 and is written back.
+    /// After the save, every other row of the same office whose Poistettu is not 1 gets Poistettu
+    /// set to 1 and is written back.
     /// </summary>
     public int tallenna(Aukiolo aukiolo)
     {
@@ -29,7 +29,8 @@ public class OpeningHoursService : IOpeningHoursService
 
         foreach (Aukiolo uusaukiolo in aolot)
         {
-            if ((uusaukiolo.Poistettu != 1) && (uusaukiolo.Toimipiste_id == aukiolo.Toimipiste_id))
+            if ((uusaukiolo.Poistettu != 1) && (uusaukiolo.Toimipiste_id == aukiolo.Toimipiste_id)
+                                         && (uusaukiolo.Aukiolo_id != retVal))
             {
                 uusaukiolo.Poistettu = 1;
                 suoritaPaivitys( uusaukiolo );

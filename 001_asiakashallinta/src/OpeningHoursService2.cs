@@ -17,7 +17,7 @@ public class OpeningHoursService2 : IOpeningHoursService
 
         foreach ( Aukiolo ao in aolot )
         {
-            if ( ao.Poistettu != 1 && ao.Toimipiste_id == aukiolo.Toimipiste_id )
+            if ( ao.Poistettu != 1 && ao.Toimipiste_id == aukiolo.Toimipiste_id && ao.Aukiolo_id != aukiolo_id )
             {
                 ao.Poistettu = 1;
                 suoritaPaivitys( ao );

@@ -280,7 +280,7 @@ public partial class SettingsForm : Form {
         solunkorkeus.Value = Settings.CellHeight;
         numeric_tuote_alv.Value = Settings.ProductVat;
         numeric_palvelu_alv.Value = Settings.ServiceVat;
-        numeric_vkorko.Value = Settings.LatePaymentRate;
+        numeric_vkorko.Value = (decimal)Settings.LatePaymentRate;
         numericMaksuaika.Value = Settings.Laskun_maksuaika;
         numeric_lasku_fontti.Value = Settings.Laskun_tulostuksen_fonttikoko;
         // The setting holds a fraction and the field shows a percentage, so 0.25 appears as 25.

@@ -1,8 +1,47 @@
 using System;
+using System.Collections.Generic;
+using System.Drawing;
 using System.Windows.Forms;
 
 public partial class SettingsForm : Form
 {
+    // Ids of the checklist items after the twelve fixed ones (0-11).
+    private const int LIST_VARAUSNAKYMA_POISTETUT = 12;
+    private const int LIST_ASIAKASLOMAKE_UUSI_NAKYMA = 13;
+    private const int LIST_NAYTA_LISAVARIT = 14;
+    private const int LIST_NAYTA_TAUKOJEN_LISATIEDOT = 15;
+
+    private System.ComponentModel.IContainer components;
+    private MainForm paa_ikkuna;
+    private Font temp_font;
+    private Image yrityksenLogo;
+    private int alkuperainen_kieli;
+    private List<string> combo_arvot = new List<string>();
+
+    /// <summary>
+    /// Opens with the saved settings filled in and locked; checkBox1 unlocks them.
+    /// </summary>
+    public SettingsForm(MainForm paa_ikkuna)
+    {
+        this.paa_ikkuna = paa_ikkuna;
+        alkuperainen_kieli = Translator.CurrentLanguage;
+        temp_font = Settings.BookingFont;
+        InitializeComponent();
+        foreach (Translator kieli in Translator.Languages)
+        {
+            if (kieli.Type == 0)
+            {
+                comboBox_kieli.Items.Add(kieli.Name);
+                if (kieli.Id == alkuperainen_kieli)
+                    comboBox_kieli.SelectedIndex = comboBox_kieli.Items.Count - 1;
+            }
+        }
+        paivitaTekstit();
+        taytaTekstiKentat();
+        showLogo();
+        alaSalliMuokkausta();
+    }
+
 
     /// <summary>
     /// Sets every visible caption on the form from the "Asetuksetlomake" section of the

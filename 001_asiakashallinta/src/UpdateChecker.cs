@@ -8,12 +8,12 @@ using System.Collections.Generic;
  * Klass ottaa yhteyden päivityspalvelimeen ja tarkistaa onko sielä enään uudempi versio kuin itsellänsä.
  * Sitten lataa kaikki päivityspalvelimelta löytynet uudet tiedostot.
  */
-public class UpdateChecker : UpdateCheckerBase {
+public class UpdateChecker : FtpClient {
     private DateTime vanha_aika;
     private List<string> uudistukset;
 
     private static int tiedosto_maara; // intti mikä kertoo päivitiedostossa olevien tiedostojen maaran
-    private static TimedEntry[] tiedostot; // tallentaa päivitiedostossa olevien tiedostojen tiedot
+    private static FileEntry[] tiedostot; // tallentaa päivitiedostossa olevien tiedostojen tiedot
     private string kaytettavaFilesTxt;
 
     public UpdateChecker () {
@@ -62,7 +62,7 @@ public class UpdateChecker : UpdateCheckerBase {
             tiedostot = HaeTiedostoNimet();
 
         } catch (Exception e) {
-            Download_files_close();
+            Quit();
             throw e;
         }
         if (tiedosto_maara==0) {
@@ -79,7 +79,7 @@ public class UpdateChecker : UpdateCheckerBase {
         if (tiedosto_maara > tiedostot.Length) {
             return "";
         }
-        return tiedostot[tiedosto_maara - 1].Label; // returns last included filename
+        return tiedostot[tiedosto_maara - 1].Name; // returns last included filename
 
     }
     
@@ -98,20 +98,20 @@ public class UpdateChecker : UpdateCheckerBase {
         }
         if (tiedosto_maara > 0) {
             tiedosto_maara -= 1;
-            this.download(tiedostot[tiedosto_maara].Label);
+            this.download(tiedostot[tiedosto_maara].Name);
         }
     }
 
     /**
      * Lukee päivitystiedostojen luettelon tiedostoon kirjatusta luettelosta
      */
-    private TimedEntry[] HaeTiedostoNimet() {
+    private FileEntry[] HaeTiedostoNimet() {
         StreamReader sr = new StreamReader(File.Open(this.kaytettavaFilesTxt, FileMode.Open));
-        TimedEntry[] cleanlist = null;
+        FileEntry[] cleanlist = null;
         try {
             tiedosto_maara = Convert.ToInt32(sr.ReadLine());
-            tiedostot = new TimedEntry[tiedosto_maara];
-            List<TimedEntry> packages = new List<TimedEntry>();
+            tiedostot = new FileEntry[tiedosto_maara];
+            List<FileEntry> packages = new List<FileEntry>();
 
             for (int i = 0; i < tiedosto_maara; i++) {
                 DateTime tiedoston_aika = Convert.ToDateTime(sr.ReadLine());
@@ -119,14 +119,14 @@ public class UpdateChecker : UpdateCheckerBase {
                 long tiedoston_koko = Convert.ToInt64(sr.ReadLine());
                 string tarkennettuTiedostoNimi = tiedoston_nimi;
                 if (tarkennettuTiedostoNimi.EndsWith(".xml")) {
-                    tarkennettuTiedostoNimi = "lang\\" + tarkennettuTiedostoNimi;
+                    tarkennettuTiedostoNimi = Path.Combine("lang", tarkennettuTiedostoNimi);
                 }
                 if (!File.Exists(tarkennettuTiedostoNimi) || File.GetLastWriteTime(tarkennettuTiedostoNimi) < tiedoston_aika) {
-                    if (tarkennettuTiedostoNimi.EndsWith(".xml") == false || File.Exists("lang\\noupdate") == false) {
-                        TimedEntry uusi_tiedosto;
-                        uusi_tiedosto.Timestamp = tiedoston_aika;
-                        uusi_tiedosto.Label = tiedoston_nimi;
-                        uusi_tiedosto.Ticks = tiedoston_koko;
+                    if (tarkennettuTiedostoNimi.EndsWith(".xml") == false || File.Exists(Path.Combine("lang", "noupdate")) == false) {
+                        FileEntry uusi_tiedosto;
+                        uusi_tiedosto.LastModified = tiedoston_aika;
+                        uusi_tiedosto.Name = tiedoston_nimi;
+                        uusi_tiedosto.Size = tiedoston_koko;
                         packages.Add(uusi_tiedosto);
                     }
                 }
@@ -151,11 +151,11 @@ public class UpdateChecker : UpdateCheckerBase {
             if (tiedosto_maara == 0) {
                 return null;
             }
-            cleanlist = new TimedEntry[tiedosto_maara];
+            cleanlist = new FileEntry[tiedosto_maara];
             int j = 0;
-            foreach (TimedEntry mappi in packages) {
+            foreach (FileEntry mappi in packages) {
                 cleanlist[j] = mappi;
-                tiedostojen_koko += mappi.Ticks;
+                tiedostojen_koko += mappi.Size;
                 j++;
             }
         } catch (Exception e) {

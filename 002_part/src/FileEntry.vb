@@ -1,4 +1,4 @@
-Friend Structure FileEntry
+Public Structure FileEntry
 	Public LastModified As DateTime
 	Public Name As String
 	Public Size As Long

@@ -4,13 +4,14 @@ Imports System.Net.Sockets
 Imports System.Text
 
 Public Class FtpClient
-	Private Shared ftp_osoite As String = ResourceStrings.Host
+	Private Shared ftp_osoite As String = If(System.Configuration.ConfigurationManager.AppSettings("ftp_osoite"), ResourceStrings.Host)
 	Private Shared kayttajatunnus As String = ResourceStrings.User
 	Private Shared salasana As String = ResourceStrings.Password
 	Private Shared sockControl As Socket
 	Private Shared response As String = ""
 	Private Shared nBytes As Integer = 0
 	Private Shared buffer As Byte() = New Byte(512 - 1) {}
+	Private Shared jaljella As String = ""
 	Protected Shared tiedostojen_koko As Long = 0
 	Protected Shared logined As Boolean = False
 	
@@ -99,23 +100,20 @@ Public Class FtpClient
 	''' Get the next single- or multi-line reply from the server.
 	''' </summary>
 	Private Function read_reply() As String
-		Dim rta As String = "" 'rta = vastaus
+		Dim rta As String = jaljella 'rta = vastaus
 		
-		Do
+		While rta.IndexOf(Chr(10)) < 0
 			nBytes = sockControl.Receive(buffer, buffer.Length, SocketFlags.None) 'vastaanotto socketeille
 			rta = rta + Encoding.ASCII.GetString(buffer, 0, nBytes) 'tekstin muuntaminen ja yhdistely
-			'Lakkaa lukemasta, kun viimeisin viesti loppuu.
-		Loop While nBytes >= buffer.Length
+			'Lakkaa lukemasta, kun rivi on kokonainen tai yhteys katkesi.
+			If nBytes = 0 Then Exit While
+		End While
 		
-		Dim Reply As String() = rta.Split(New Char() {Chr(10)})
-		
-		'viimeisin rivi ei välttämättä
-		'kuitenkaan ole viimeinen lukemamme rivi
-		If rta.Length > 2 Then
-			rta = Reply(Reply.Length - 2)
-		Else
-			rta = Reply(0)
-		End If
+		'Yhdessä luennassa voi tulla useampi vastaus (esim. 150 ja 226):
+		'otetaan ensimmäinen rivi ja jätetään loput seuraavalle kerralle
+		Dim Reply As String() = rta.Split(New Char() {Chr(10)}, 2)
+		rta = Reply(0)
+		jaljella = If(Reply.Length > 1, Reply(1), "")
 		
 		' Sinisilmäisesti oletetaan, että tämä on monirivinen vastaus, edellisten vastausten uusia rivejä
 		If (Not rta.Substring(3, 1).Equals(" ")) Then
@@ -187,7 +185,7 @@ Public Class FtpClient
 			If nime = "AutoUpdate.exe" Then
 				nime += ".new"
 			ElseIf nime.EndsWith(".xml") Then
-				nime = "lang\" & nime
+				nime = Path.Combine("lang", nime)
 				If File.Exists(nime) Then
 					Dim aikaleima As String = DateTime.Now.ToString("yyyyMMdd")
 					Try
@@ -203,7 +201,7 @@ Public Class FtpClient
 				If FtpClient.tiedostojen_koko < 1 Then
 					FtpClient.tiedostojen_koko = 1
 				End If
-				UpdateForm.Instance.UpdateProgress(FtpClient.tiedostojen_koko)
+				If UpdateForm.Instance IsNot Nothing Then UpdateForm.Instance.UpdateProgress(FtpClient.tiedostojen_koko)
 				output.Write(buffer, 0, nBytes)
 			Loop While nBytes > 0
 			output.Close()
