@@ -144,7 +144,8 @@ public class DatabaseBackupForm : BrivavikForm
         palauta_kaynnit.Visible = false;
         palauta_tyontekijat.Visible = false;
 
-        string lahde = System.Windows.Forms.Application.StartupPath + "\\database.db";
+        // The local database the program uses, in the working directory (as TableGateway opens it).
+        string lahde = "database.db";
         string kohde = boxi_tiedostonimi_talletettava.Text;
         try
         {
@@ -165,15 +166,15 @@ public class DatabaseBackupForm : BrivavikForm
             {
             }
 
-            // This must match the choice in the constructor: zero seats gives a plain .db copy,
-            // and any other value gives an encrypted .dat file.
+            // This must match the choice in the constructor: security level 0 gives a plain .db copy,
+            // and any other level gives an encrypted .dat file.
             if (Settings.SecurityLevel == 0)
             {
                 File.Copy(lahde, kohde);
             }
             else
             {
-                // A relative name resolves against the current working directory, not StartupPath.
+                // A relative name resolves against the current working directory.
                 // A leftover file with this name makes the copy throw.
                 string temp = "database_temp.db";
                 System.IO.File.Copy(lahde, temp);
@@ -712,7 +713,7 @@ public class DatabaseBackupForm : BrivavikForm
             MainForm.Instance.Worker.WorkerThread.Join();
         }
 
-        if (MainForm.ConnectionOpen)
+        if (MainForm.DatabaseInitialized)
         {
             // The connection is closed before renaming, because moving a file that is still held
             // open fails.
@@ -723,8 +724,7 @@ public class DatabaseBackupForm : BrivavikForm
         // Nimetään olemassaolevat tietokannat uudelleen
         try
         {
-            // These relative names resolve against the working directory, while the save reads
-            // StartupPath\database.db.
+            // These relative names resolve against the working directory, as the save's do.
             if (System.IO.File.Exists("database.db"))
             {
                 string vanha = "database.db";

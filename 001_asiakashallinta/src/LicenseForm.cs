@@ -40,6 +40,17 @@ public class LicenseForm : System.Windows.Forms.Form
 	private System.Windows.Forms.TextBox textBox_lisenssikoodi;
 	private System.Windows.Forms.Button button_lisenssilomake_vaihda;
 
+    /// <summary>
+    /// Lisenssin vaihtolomake; pääikkunan otsikko päivittyy, kun kelvollinen koodi otetaan käyttöön.
+    /// </summary>
+    public LicenseForm()
+    {
+        InitializeComponent();
+        paivitaTekstit();
+        mainform = MainForm.Instance;
+        textBox_lisenssikoodi.Text = lisenssikoodi;
+    }
+
     private void paivitaTekstit()
     {
         Text = Translator.Translate("Lisenssinhallinta", "form_otsikko");
@@ -200,6 +211,9 @@ public class LicenseForm : System.Windows.Forms.Form
 		
         if (tallenna)
         {
+            if (!success)
+                return false;
+
 			toimiala = cur_toimiala;
 			salli_online = cur_salli_online;
             toimipisteet = cur_toimipisteet;
@@ -212,9 +226,6 @@ public class LicenseForm : System.Windows.Forms.Form
 			
 			bits1 = cur_bits1;
 			bits2 = cur_bits2;
-
-            if (!success)
-                return false;
 
             demo = false;
 			if (mainform != null)

@@ -201,4 +201,18 @@ public static class ServiceFactory
     public static IPalvelutyyppiDAO GetPalvelutyyppiDAO() { return new PalvelutyyppiLokaaliDAO(); }
     public static IToimenpideDAO annaToimenpideDAO() { return new ToimenpideLokaaliDAO(); }
     public static IGeneerinenDAO<T> annaGeneerinenDAO<T>() where T : Tietotyyppi, new() { return new GeneerinenLokaaliDAO<T>(); }
+
+    // ---------------------------------------------------------------- server connection
+
+    /// <summary>Closes the server connection, for example before its settings change.</summary>
+    public static void CloseConnection()
+    {
+        verkossa = false;
+    }
+
+    /// <summary>Opens the server connection again, with the current settings, where the licence allows it.</summary>
+    public static void OpenConnection()
+    {
+        verkossa = LicenseForm.AllowOnline;
+    }
 }
