@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Diagnostics;
+using System.Linq;
 using System.Windows.Forms;
 using Utils.MessageBoxExLib;
 using log4net;
@@ -28,6 +29,7 @@ public partial class MainForm : Form
     public TabsForm DebugWindow;
 
     private Painikelomake painikkeet;
+    private bool suljetaan;
 
     public MainForm()
     {
@@ -68,6 +70,26 @@ public partial class MainForm : Form
         Text = Translator.Translate("MainForm", "form_otsikko") + " " + AppConstants.Version;
         if (!lisensoitu)
             Text += " - " + Translator.Translate("MainForm", "demo");
+    }
+
+    /// <summary>
+    /// Pääikkunan sulkeminen lopettaa ohjelman. Jos sen päällä on auki dialogi (kirjautuminen),
+    /// dialogi suljetaan ensin ja pääikkuna sen jälkeen, kun dialogi on palannut.
+    /// </summary>
+    public new void Close()
+    {
+        suljetaan = true;
+        bool dialogi = false;
+        foreach (Form lomake in new List<Form>(Application.OpenForms.Cast<Form>()))
+        {
+            if (lomake.Modal)
+            {
+                lomake.Close();
+                dialogi = true;
+            }
+        }
+        if (!dialogi)
+            base.Close();
     }
 
     /// <summary>Näyttää valitun asiakkaan nimen tilarivillä.</summary>
@@ -228,8 +250,24 @@ public partial class MainForm : Form
         }
     }
 
+    /// <summary>
+    /// Kirjautuminen, kun suojaustaso sitä vaatii: pääkäyttäjän tasolla 2 (ei demossa),
+    /// työntekijän, kun sitä vaaditaan tason ollessa alempi. Sen jälkeen päivitysten tarkistus.
+    /// </summary>
     private void MainFormShown(object sender, EventArgs e)
     {
+        if (Settings.SecurityLevel == Settings.LicenseSeats.KORKEA && !LicenseForm.IsDemo
+            || Settings.SecurityLevel < Settings.LicenseSeats.KORKEA && Settings.Turv_tyontekijan_kirjautuminen)
+        {
+            LoginForm kirjautuminen = new LoginForm();
+            kirjautuminen.ParentForm = this;
+            kirjautuminen.ShowDialog(this);
+            if (suljetaan)
+            {
+                base.Close();
+                return;
+            }
+        }
         if (Settings.CheckUpdates)
             tarkistaPaivitykset(false);
     }

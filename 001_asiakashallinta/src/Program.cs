@@ -3,8 +3,8 @@ using System.Windows.Forms;
 using asiakashallinta;
 
 /// <summary>
-/// Ohjelman käynnistys: lisenssi, asetukset (ensimmäisellä kerralla aloitusvelho), pääikkuna ja
-/// kirjautuminen, kun suojaustaso sitä vaatii.
+/// Ohjelman käynnistys: lisenssi, asetukset (ensimmäisellä kerralla aloitusvelho) ja pääikkuna,
+/// joka kysyy kirjautumisen, kun suojaustaso sitä vaatii.
 /// </summary>
 public static class Program
 {
@@ -27,17 +27,6 @@ public static class Program
                 return;
         }
 
-        MainForm paaikkuna = new MainForm();
-        if (Settings.SecurityLevel == Settings.LicenseSeats.KORKEA && !LicenseForm.IsDemo
-            || Settings.SecurityLevel < Settings.LicenseSeats.KORKEA && Settings.Turv_tyontekijan_kirjautuminen)
-        {
-            paaikkuna.Shown += delegate
-            {
-                LoginForm kirjautuminen = new LoginForm();
-                kirjautuminen.ParentForm = paaikkuna;
-                kirjautuminen.ShowDialog(paaikkuna);
-            };
-        }
-        Application.Run(paaikkuna);
+        Application.Run(new MainForm());
     }
 }

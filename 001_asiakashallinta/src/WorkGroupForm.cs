@@ -692,6 +692,11 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
             this.v_combo_ryhmat.Items.Remove(ryhma);
             this.paivitaVaihtoehto();
         }
+        else
+        {
+            // An unsaved group is only in the group list.
+            this.r_list_ryhmat.Items.Remove(ryhma);
+        }
     }
 
     private void R_button_tallennaClick(object sender, EventArgs e)
@@ -1585,8 +1590,9 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
 
     private void V_button_lisaaClick(object sender, EventArgs e)
     {
-        // The group filter goes back to "all" first, so the blank option, put first in vehdot, is
-        // not filtered out by group. Selecting index 0 then opens it in the editor.
+        // The name and group filters are cleared first, so the blank option, put first in vehdot,
+        // is not filtered out. Selecting index 0 then opens it in the editor.
+        v_text_haku.Text = "";
         v_combo_ryhmat.SelectedIndex = 0;
         this.vehdot.Insert(0, new asiakashallinta.Tyovuorovaihtoehto());
         this.suodata_v_ryhmat();
