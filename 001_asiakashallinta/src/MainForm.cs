@@ -284,6 +284,9 @@ public partial class MainForm : Form
         }
         if (DatabaseInitialized)
             TableGateway.CloseConnection();
+        // Salattu varmuuskopio tietokannasta: data1.var, vanhemmat siirtyvät data2-4.var.
+        if (Settings.SecurityEncryptDatabase)
+            new BackupManager(Settings.AltUserId + Settings.AltPassword).CreateBackup("database.db");
         ServiceFactory.CloseConnection();
     }
 

@@ -14,6 +14,11 @@ public static class Program
         log4net.Config.BasicConfigurator.Configure();
         Application.EnableVisualStyles();
         Application.SetCompatibleTextRenderingDefault(false);
+        // Käsittelemätön virhe näytetään virhelomakkeella, josta raportin voi lähettää.
+        Application.ThreadException += delegate(object lahettaja, System.Threading.ThreadExceptionEventArgs e)
+        {
+            new ErrorDialog(e.Exception).ShowDialog();
+        };
 
         Translator.Load();
         LicenseForm.CheckLicense();
