@@ -1,63 +1,565 @@
-// Draft (helper D): the start, licence, backup, login and opening-hours jobs, through the program's
-// own classes. The test project itself comes once 001 compiles as a whole.
 using System;
+using System.Collections.Generic;
 using System.IO;
 using System.Linq;
+using System.Net.Sockets;
+using System.Text;
+using System.Windows.Forms;
 using asiakashallinta;
 using Xunit;
 
-public class StartAreaTests
+// Start, licence, login, settings, backup, error report, remote listener, update check and the
+// staff forms (jobs S1-S9, T1-T4), driven as a user drives them. The windows share the program's
+// static state and the working folder (database.db, asetukset.cxml), so these tests run one by one.
+[assembly: CollectionBehavior(DisableTestParallelization = true)]
+
+/// <summary>What a user does: fills controls, presses buttons and answers the dialogs.</summary>
+static class Kayttaja
 {
+    public static T Ohjain<T>(Form lomake, string nimi) where T : Control
+    {
+        return (T)lomake.Controls.Find(nimi, true).Single();
+    }
+
+    public static void Kirjoita(Form lomake, string nimi, string teksti)
+    {
+        Ohjain<Control>(lomake, nimi).Text = teksti;
+    }
+
+    public static void Paina(Form lomake, string nappi)
+    {
+        Ohjain<Button>(lomake, nappi).PerformClick();
+    }
+
+    public static Form Auki(string tyyppi)
+    {
+        return Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.GetType().Name == tyyppi && !f.IsDisposed);
+    }
+
+    /// <summary>
+    /// Runs the action; every message box it shows is answered with the button of the given value
+    /// ("ok", "kylla", "ei"), and any other modal window is handed to kunAuki. Returns the texts of
+    /// the message boxes. A window left open after 30 s is closed, so nothing hangs.
+    /// </summary>
+    public static List<string> Vastaa(string arvo, Action toiminto, Action<Form> kunAuki = null)
+    {
+        List<string> tekstit = new List<string>();
+        DateTime raja = DateTime.Now.AddSeconds(30);
+        Timer ajastin = new Timer();
+        ajastin.Interval = 100;
+        ajastin.Tick += delegate
+        {
+            foreach (Form f in Application.OpenForms.Cast<Form>().ToList())
+            {
+                if (!f.Modal || f.IsDisposed)
+                    continue;
+                if (f.Name == "MessageBoxEx")
+                {
+                    tekstit.Add(string.Join(" ", f.Controls.Cast<Control>().Select(c => c.Text)));
+                    Control nappi = f.Controls.Find(arvo, true).FirstOrDefault() ?? f.Controls.Find("ok", true).First();
+                    ((Button)nappi).PerformClick();
+                }
+                else if (DateTime.Now > raja)
+                {
+                    f.Close();
+                }
+                else if (kunAuki != null)
+                {
+                    kunAuki(f);
+                }
+                return;
+            }
+        };
+        ajastin.Start();
+        try
+        {
+            toiminto();
+        }
+        finally
+        {
+            ajastin.Dispose();
+        }
+        return tekstit;
+    }
+
+    /// <summary>Lets the window loop run until the condition holds (at most 20 s).</summary>
+    public static bool Odota(Func<bool> ehto)
+    {
+        DateTime raja = DateTime.Now.AddSeconds(20);
+        while (!ehto() && DateTime.Now < raja)
+        {
+            Application.DoEvents();
+            System.Threading.Thread.Sleep(20);
+        }
+        return ehto();
+    }
+
+    /// <summary>A site put into the local database as input (no screen creates sites).</summary>
+    public static Toimipiste UusiToimipiste()
+    {
+        Toimipiste t = new Toimipiste();
+        t.Nimi = "T" + Guid.NewGuid().ToString("N").Substring(0, 8);
+        t.Osoite = ""; t.Puhelin = ""; t.Sahkoposti = ""; t.Lisatiedot = "";
+        ServiceFactory.GetToimipisteDAO().tallenna(t);
+        return t;
+    }
+
+    /// <summary>Runs the program's Main; naytto drives each window it opens until Main returns.</summary>
+    public static void KaynnistaOhjelma(Func<Form, bool> naytto)
+    {
+        DateTime raja = DateTime.Now.AddSeconds(60);
+        Timer ajastin = new Timer();
+        ajastin.Interval = 150;
+        ajastin.Tick += delegate
+        {
+            Form paalla = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Visible && !f.IsDisposed && !f.IsMdiChild);
+            if (paalla == null)
+                return;
+            if (paalla.Name == "MessageBoxEx")
+                ((Button)paalla.Controls.Find("ok", true).First()).PerformClick();
+            else if (DateTime.Now > raja || !naytto(paalla))
+                paalla.Close();
+        };
+        ajastin.Start();
+        try
+        {
+            Program.Main();
+        }
+        finally
+        {
+            ajastin.Dispose();
+        }
+    }
+}
+
+public class StartTests
+{
+    public StartTests()
+    {
+        Translator.Load();
+        Settings.CheckUpdates = false;
+    }
+
+    [Fact]
+    public void FirstStartRunsTheWizardAndTheNextStartLoadsWhatItSaved()
+    {
+        File.Delete("asetukset.cxml");
+        List<string> avatut = new List<string>();
+        string yritys = "Klinikka " + Guid.NewGuid().ToString("N").Substring(0, 6);
+        Kayttaja.KaynnistaOhjelma(delegate(Form f)
+        {
+            if (!avatut.Contains(f.GetType().Name))
+                avatut.Add(f.GetType().Name);
+            if (f is StartupWizard)
+            {
+                Label otsikko = Kayttaja.Ohjain<Label>(f, "label_otsikko");
+                if (otsikko.Text == Translator.Translate("Aloituswizard", "lisenssi_otsikko"))
+                    Kayttaja.Kirjoita(f, "textBox1", "");
+                Kayttaja.Paina(f, "button_seuraava");
+                return true;
+            }
+            if (f is MainForm)
+            {
+                Assert.Contains(f.MdiChildren, c => c is Painikelomake);
+                Assert.Contains(f.MdiChildren, c => c is TabsForm);
+                Settings.CompanyName = yritys;
+                Settings.Save();
+                return false;
+            }
+            return !(f is MainForm);
+        });
+        Assert.Equal(new[] { "StartupWizard", "MainForm" }, avatut.Where(n => n == "StartupWizard" || n == "MainForm"));
+        Assert.True(File.Exists("asetukset.cxml"));
+        Assert.True(LicenseForm.IsDemo);
+
+        // The next start finds the settings and goes straight to the main window.
+        avatut.Clear();
+        Settings.CompanyName = "";
+        Kayttaja.KaynnistaOhjelma(delegate(Form f)
+        {
+            avatut.Add(f.GetType().Name);
+            return !(f is MainForm);
+        });
+        Assert.DoesNotContain("StartupWizard", avatut);
+        Assert.Contains("MainForm", avatut);
+        Assert.Equal(yritys, Settings.CompanyName);
+    }
+
     [Fact]
     public void AnInvalidLicenceCodeIsRefusedAndTheDemoLimitsStay()
     {
-        string koodi = "11311111111-ABCD1EFGH-0000-1234";
-        Assert.False(LicenseForm.ValidateLicense(koodi, true));
+        using (LicenseForm lomake = new LicenseForm())
+        {
+            lomake.Show();
+            Kayttaja.Kirjoita(lomake, "textBox_lisenssikoodi", "11311111111-ABCD1EFGH-1234-5678");
+            List<string> ilmoitukset = Kayttaja.Vastaa("ok", () => Kayttaja.Paina(lomake, "button_lisenssilomake_vaihda"));
+            Assert.Contains(ilmoitukset, t => t.Contains(Translator.Translate("Lisenssinhallinta", "vaara_uusi_lisenssi")));
+        }
         Assert.True(LicenseForm.IsDemo);
         Assert.False(LicenseForm.Brivavik2011);
         Assert.Equal(1, LicenseForm.BranchCount);
-        Assert.False(LicenseForm.AllowOnline);
+        Assert.Equal(50, LicenseForm.DemoCustomerLimit);
     }
 
     [Fact]
-    public void AnEncryptedBackupDecryptsBackToTheSameBytes()
+    public void TheMainUserLogsInWithTheSettingsCredentialsOnly()
     {
-        string lahde = Path.GetTempFileName(), salattu = lahde + ".dat", purettu = lahde + ".db";
-        byte[] data = Enumerable.Range(0, 5000).Select(i => (byte)(i * 7)).ToArray();
-        File.WriteAllBytes(lahde, data);
-        new BackupManager("brivavik1234").EncryptFile(lahde, salattu);
-        Assert.NotEqual(data, File.ReadAllBytes(salattu));
-        new BackupManager("brivavik1234").DecryptFile(salattu, purettu);
-        Assert.Equal(data, File.ReadAllBytes(purettu));
+        int taso = Settings.SecurityLevel;
+        try
+        {
+            Settings.SecurityLevel = Settings.LicenseSeats.RAJOITETTU;
+            Settings.Turv_tyontekijan_kirjautuminen = false;
+            ServiceFactory.KirjautunutTyontekija = null;
+            ServiceFactory.asetaTyontekijaKirjautuneeksi();
+            using (LoginForm lomake = new LoginForm())
+            {
+                lomake.Show();
+                Kayttaja.Kirjoita(lomake, "boxi_kayttajatunnus", Settings.AltUserId);
+                Kayttaja.Kirjoita(lomake, "boxi_salasana", Settings.AltPassword + "x");
+                List<string> vaarin = Kayttaja.Vastaa("ok", () => Kayttaja.Paina(lomake, "nappula_kirjaudu"));
+                Assert.Contains(vaarin, t => t.Contains(Translator.Translate("Kirjautumislomake", "eitasmaa")));
+                Assert.False(ServiceFactory.AllowExtras);
+                Assert.False(lomake.IsDisposed);
+
+                Kayttaja.Kirjoita(lomake, "boxi_kayttajatunnus", Settings.AltUserId);
+                Kayttaja.Kirjoita(lomake, "boxi_salasana", Settings.AltPassword);
+                Kayttaja.Vastaa("ok", () => Kayttaja.Paina(lomake, "nappula_kirjaudu"));
+                Assert.True(ServiceFactory.AllowExtras);
+                Assert.True(lomake.IsDisposed);
+            }
+        }
+        finally
+        {
+            Settings.SecurityLevel = taso;
+        }
+    }
+}
+
+public class StaffTests
+{
+    public StaffTests()
+    {
+        Translator.Load();
     }
 
     [Fact]
-    public void AnEmployeeLogsInWithTheHashedPasswordOnly()
+    public void AGroupAShiftOptionAndAShiftListAreSavedAndAttached()
     {
-        EmployeeRepository dao = ServiceFactory.GetEmployeeRepository();
-        Tyontekija t = new Tyontekija();
-        t.Etunimi = "Testi"; t.Sukunimi = "Tekija"; t.Kayttajatunnus = "ttekija";
-        t.Salasana = AppUtilities.kryptaaSalasana("salainen");
-        t.Tyosuhde_alku = DateTime.Today; t.Tyosuhde_loppu = DateTime.Today.AddYears(1);
-        dao.tallenna(t);
-        Assert.NotNull(dao.kirjauduSisaan("ttekija", AppUtilities.kryptaaSalasana("salainen")));
-        Assert.Null(dao.kirjauduSisaan("ttekija", AppUtilities.kryptaaSalasana("vaara")));
-        Assert.Null(dao.kirjauduSisaan("ttekija", "salainen"));
+        string nimi = Guid.NewGuid().ToString("N").Substring(0, 8);
+        using (WorkGroupForm lomake = new WorkGroupForm())
+        {
+            lomake.Show();
+            Kayttaja.Paina(lomake, "r_button_lisaa");
+            Kayttaja.Kirjoita(lomake, "r_text_nimi", "Ryhma " + nimi);
+            Kayttaja.Paina(lomake, "r_button_tallenna");
+
+            TabControl valilehdet = Kayttaja.Ohjain<TabControl>(lomake, "tabControl1");
+            valilehdet.SelectedIndex = 2;
+            Kayttaja.Kirjoita(lomake, "v_text_haku", "ei osu mihinkaan");
+            Kayttaja.Paina(lomake, "v_button_lisaa");
+            Kayttaja.Kirjoita(lomake, "v_text_nimi", "Vuoro " + nimi);
+            foreach (string paiva in new[] { "ma", "ti", "ke", "to", "pe" })
+            {
+                ComboBox alkaa = Kayttaja.Ohjain<ComboBox>(lomake, "v_combo_" + paiva + "_alkaa");
+                ComboBox loppuu = Kayttaja.Ohjain<ComboBox>(lomake, "v_combo_" + paiva + "_loppuu");
+                alkaa.SelectedIndex = alkaa.Items.Cast<object>().ToList().FindIndex(i => i.ToString().StartsWith("08"));
+                loppuu.SelectedIndex = loppuu.Items.Cast<object>().ToList().FindIndex(i => i.ToString().StartsWith("16"));
+            }
+            Kayttaja.Paina(lomake, "v_button_tallenna");
+
+            valilehdet.SelectedIndex = 1;
+            Kayttaja.Paina(lomake, "l_button_lisaa");
+            Kayttaja.Kirjoita(lomake, "l_text_nimi", "Lista " + nimi);
+            ListBox ryhmat = Kayttaja.Ohjain<ListBox>(lomake, "l_list_ryhmat");
+            ryhmat.SelectedIndex = ryhmat.Items.Cast<object>().ToList().FindIndex(i => i.ToString().Contains(nimi));
+            ListBox vaihtoehdot = Kayttaja.Ohjain<ListBox>(lomake, "l_list_vaihtoehdot");
+            vaihtoehdot.SelectedIndex = vaihtoehdot.Items.Cast<object>().ToList().FindIndex(i => i.ToString().Contains(nimi));
+            Kayttaja.Paina(lomake, "l_button_tallenna");
+        }
+        Tyoryhma ryhma = ServiceFactory.GetTyoryhmaDAO().annaKaikki().Single(r => r.Ryhma_nimi == "Ryhma " + nimi);
+        Tyovuorovaihtoehto vaihtoehto = ServiceFactory.GetTyovuorovaihtoehtoDAO().annaKaikki().Single(v => v.Nimi == "Vuoro " + nimi);
+        Tyovuorolista lista = ServiceFactory.GetTyovuorolistaDAO().annaKaikki().Single(l => l.Nimi == "Lista " + nimi);
+        Assert.Equal(ryhma.Ryhma_id, lista.Ryhma_id);
+        Assert.Equal(vaihtoehto.Vaihtoehto_id, lista.Vaihtoehto_id);
+        Assert.Equal(new TimeSpan(8, 0, 0), vaihtoehto.Ma_alkaa.TimeOfDay);
+        Assert.Equal(new TimeSpan(16, 0, 0), vaihtoehto.Pe_loppuu.TimeOfDay);
     }
 
     [Fact]
-    public void SavingASitesFirstOpeningHoursLeavesThemInForce()
+    public void AnEmployeeIsAddedGivenAPasswordAndLogsIn()
     {
-        IOpeningHoursService dao = ServiceFactory.Aukiolot();
-        Aukiolo a = new Aukiolo();
-        a.Toimipiste_id = 4711;
-        dao.tallenna(a);
-        Assert.Single(dao.annaKaikki().Where(x => x.Toimipiste_id == 4711 && x.Poistettu == 0));
-        Aukiolo b = new Aukiolo();
-        b.Toimipiste_id = 4711;
-        int uusi = dao.tallenna(b);
-        var voimassa = dao.annaKaikki().Where(x => x.Toimipiste_id == 4711 && x.Poistettu == 0).ToList();
-        Assert.Single(voimassa);
-        Assert.Equal(uusi, voimassa[0].Aukiolo_id);
+        Toimipiste paikka = Kayttaja.UusiToimipiste();
+        string tunnus = "t" + Guid.NewGuid().ToString("N").Substring(0, 8);
+        using (Tyontekijalomake lomake = new Tyontekijalomake())
+        {
+            lomake.Show();
+            Kayttaja.Paina(lomake, "button_uusi");
+            Kayttaja.Kirjoita(lomake, "text_etunimi", "Tiina");
+            Kayttaja.Kirjoita(lomake, "text_sukunimi", "Testaaja");
+            ComboBox toimipisteet = Kayttaja.Ohjain<ComboBox>(lomake, "combo_toimipiste");
+            toimipisteet.SelectedIndex = toimipisteet.Items.IndexOf(toimipisteet.Items.Cast<Toimipiste>().Single(t => t.Nimi == paikka.Nimi));
+            Kayttaja.Kirjoita(lomake, "text_kayttajatunnus", tunnus);
+            Kayttaja.Kirjoita(lomake, "text_salasana", "kissa123");
+            Kayttaja.Paina(lomake, "button_tallenna");
+            Assert.Contains(Kayttaja.Ohjain<ListBox>(lomake, "list_tyontekijat").Items.Cast<Tyontekija>(), t => t.Kayttajatunnus == tunnus);
+        }
+        Tyontekija tallennettu = ServiceFactory.GetEmployeeRepository().annaKaikki().Single(t => t.Kayttajatunnus == tunnus);
+        Assert.Equal(AppUtilities.kryptaaSalasana("kissa123"), tallennettu.Salasana);
+
+        int taso = Settings.SecurityLevel;
+        bool vaaditaan = Settings.Turv_tyontekijan_kirjautuminen;
+        try
+        {
+            Settings.SecurityLevel = 0;
+            Settings.Turv_tyontekijan_kirjautuminen = true;
+            ServiceFactory.KirjautunutTyontekija = null;
+            using (LoginForm kirjautuminen = new LoginForm())
+            {
+                kirjautuminen.Show();
+                Kayttaja.Kirjoita(kirjautuminen, "boxi_kayttajatunnus", tunnus);
+                Kayttaja.Kirjoita(kirjautuminen, "boxi_salasana", "vaara");
+                Kayttaja.Vastaa("ok", () => Kayttaja.Paina(kirjautuminen, "nappula_kirjaudu"));
+                Assert.Null(ServiceFactory.KirjautunutTyontekija);
+
+                Kayttaja.Kirjoita(kirjautuminen, "boxi_kayttajatunnus", tunnus);
+                Kayttaja.Kirjoita(kirjautuminen, "boxi_salasana", "kissa123");
+                Kayttaja.Vastaa("ok", () => Kayttaja.Paina(kirjautuminen, "nappula_kirjaudu"));
+                Assert.Equal(tallennettu.Tyontekija_id, ServiceFactory.KirjautunutTyontekija.Tyontekija_id);
+            }
+        }
+        finally
+        {
+            Settings.SecurityLevel = taso;
+            Settings.Turv_tyontekijan_kirjautuminen = vaaditaan;
+            ServiceFactory.KirjautunutTyontekija = null;
+        }
+    }
+
+    [Fact]
+    public void AnAbsenceIsSavedAndTheBookingItClashesWithIsReported()
+    {
+        Toimipiste paikka = Kayttaja.UusiToimipiste();
+        Tyontekija tekija = new Tyontekija();
+        tekija.Etunimi = "Pekka"; tekija.Sukunimi = "P" + Guid.NewGuid().ToString("N").Substring(0, 6);
+        tekija.Toimipiste_id = paikka.Toimipiste_id; tekija.Kayttajatunnus = ""; tekija.Salasana = "";
+        tekija.Tyosuhde_alku = DateTime.Today; tekija.Tyosuhde_loppu = DateTime.Today.AddYears(1);
+        ServiceFactory.GetEmployeeRepository().tallenna(tekija);
+        Varaus varaus = new Varaus();
+        varaus.Tyontekija_id = tekija.Tyontekija_id; varaus.Toimipiste_id = paikka.Toimipiste_id;
+        varaus.Aika_alkaa = DateTime.Today.AddDays(2).AddHours(10); varaus.Aika_paattyy = varaus.Aika_alkaa.AddHours(1);
+        ServiceFactory.GetReservationRepository().tallenna(varaus);
+
+        using (AbsenceForm lomake = new AbsenceForm(tekija))
+        {
+            lomake.Show();
+            Kayttaja.Ohjain<DateTimePicker>(lomake, "date_alkaa").Value = DateTime.Today.AddDays(1);
+            Kayttaja.Ohjain<DateTimePicker>(lomake, "date_paattyy").Value = DateTime.Today.AddDays(3);
+            Kayttaja.Kirjoita(lomake, "text_lisatietoja", "Koulutus");
+            List<string> ilmoitukset = Kayttaja.Vastaa("ok", () => Kayttaja.Paina(lomake, "button_lisaa"));
+            Assert.Equal(3, Kayttaja.Ohjain<ListBox>(lomake, "list_poissaolot").Items.Count);
+            Assert.Contains(ilmoitukset, t => t.Contains(varaus.Aika_alkaa.ToString("d.M.yyyy HH:mm")));
+        }
+        List<Poissaolo> poissaolot = ServiceFactory.annaPoissaoloDAO().haeTekijalla(tekija.Tyontekija_id);
+        Assert.Equal(new[] { 1, 2, 3 }, poissaolot.Select(p => (p.Alkaa - DateTime.Today).Days).OrderBy(d => d));
+    }
+
+    [Fact]
+    public void OpeningHoursAreSavedForASiteWithAClosedDayAndShownAgain()
+    {
+        Toimipiste paikka = Kayttaja.UusiToimipiste();
+        using (Aukiolotlomake lomake = new Aukiolotlomake())
+        {
+            lomake.Show();
+            TabControl valilehdet = Kayttaja.Ohjain<TabControl>(lomake, "tabControl1");
+            TabPage sivu = valilehdet.TabPages.Cast<TabPage>().Single(p => p.Text == paikka.Nimi);
+            Kayttaja.Paina(lomake, "button_muokkaa");
+            // Every site's hours must be valid for the save; the new site is open Mon-Sat.
+            foreach (TabPage valilehti in valilehdet.TabPages)
+            {
+                valilehdet.SelectedTab = valilehti;
+                foreach (string paiva in new[] { "ma", "ti", "ke", "to", "pe", "la" })
+                {
+                    ComboBox alkaa = (ComboBox)valilehti.Controls.Find("boxi_" + paiva + "_alkaa", true).Single();
+                    ComboBox loppuu = (ComboBox)valilehti.Controls.Find("boxi_" + paiva + "_loppuu", true).Single();
+                    if (valilehti == sivu || alkaa.SelectedIndex < 0 && alkaa.Enabled)
+                    {
+                        alkaa.SelectedIndex = alkaa.Items.Cast<object>().ToList().FindIndex(i => i.ToString().StartsWith("08"));
+                        loppuu.SelectedIndex = loppuu.Items.Cast<object>().ToList().FindIndex(i => i.ToString().StartsWith("16"));
+                    }
+                }
+                ((CheckBox)valilehti.Controls.Find("check_su", true).Single()).Checked = true;
+            }
+            valilehdet.SelectedTab = sivu;
+            List<string> ilmoitukset = Kayttaja.Vastaa("kylla", () => Kayttaja.Paina(lomake, "button_tallenna"));
+            Assert.Contains(ilmoitukset, t => t.Contains(Translator.Translate("Aukiolotlomake", "ok_teksti")));
+
+            // The tab is read again from what was saved.
+            ComboBox ma = (ComboBox)sivu.Controls.Find("boxi_ma_alkaa", true).Single();
+            Assert.StartsWith("08", ma.Text);
+            Assert.Equal(ma.Items.Cast<object>().Distinct().Count(), ma.Items.Count);
+            Assert.True(((CheckBox)sivu.Controls.Find("check_su", true).Single()).Checked);
+        }
+        Aukiolo aukiolo = ServiceFactory.Aukiolot().annaKaikki().Single(a => a.Toimipiste_id == paikka.Toimipiste_id && a.Poistettu == 0);
+        Assert.Equal(new TimeSpan(8, 0, 0), aukiolo.Ma_alkaa.TimeOfDay);
+        Assert.Equal(new TimeSpan(16, 0, 0), aukiolo.La_loppuu.TimeOfDay);
+        Assert.Equal(AppConstants.FarFutureStartDate, aukiolo.Su_alkaa.Date);
+    }
+}
+
+public class SettingsAndServiceTests
+{
+    public SettingsAndServiceTests()
+    {
+        Translator.Load();
+    }
+
+    [Fact]
+    public void SettingsChangedOnTheTabsAreSavedAndReadBackAfterAReload()
+    {
+        using (MainForm paaikkuna = new MainForm())
+        using (SettingsForm lomake = new SettingsForm(paaikkuna))
+        {
+            lomake.Show();
+            Kayttaja.Ohjain<CheckBox>(lomake, "checkBox1").Checked = true;
+            Kayttaja.Kirjoita(lomake, "text_ynimi", "Asetusklinikka");
+            Kayttaja.Kirjoita(lomake, "text_tili1_numero", "FI21 1234 5600 0007 85");
+            Kayttaja.Ohjain<TextBox>(lomake, "text_varaus").BackColor = System.Drawing.Color.FromArgb(255, 10, 20, 30);
+            Kayttaja.Ohjain<RadioButton>(lomake, "radiobutton_viikko").Checked = true;
+            Kayttaja.Ohjain<NumericUpDown>(lomake, "numericMaksuaika").Value = 21;
+            Kayttaja.Kirjoita(lomake, "text_mail_palvelin", "smtp.localhost");
+            Kayttaja.Kirjoita(lomake, "text_etayhteys_portti", "4141");
+            Kayttaja.Ohjain<NumericUpDown>(lomake, "numericUpDown_voimassaolo").Value = 6;
+            Kayttaja.Vastaa("kylla", () => Kayttaja.Paina(lomake, "nappula_tallenna"));
+        }
+        Settings.CompanyName = "";
+        Settings.Laskun_maksuaika = 0;
+        Assert.True(Settings.Load());
+        Assert.Equal("Asetusklinikka", Settings.CompanyName);
+        Assert.Equal("FI21 1234 5600 0007 85", Settings.Account1Number);
+        Assert.Equal(System.Drawing.Color.FromArgb(255, 10, 20, 30).ToArgb(), Settings.BookingBackColor.ToArgb());
+        Assert.Equal(21, Settings.Laskun_maksuaika);
+        Assert.Equal("smtp.localhost", Settings.Mail_palvelin);
+        Assert.Equal(4141, Settings.Etahallinta_portti);
+        Assert.Equal(6, Settings.Voimassaolo);
+    }
+
+    [Fact]
+    public void ABackupIsWrittenPlainAndEncryptedAndTheEncryptedOneDecryptsToTheSameBytes()
+    {
+        ServiceFactory.GetToimipisteDAO().annaKaikki();
+        int taso = Settings.SecurityLevel;
+        string kansio = Path.Combine(Path.GetTempPath(), "varmistus_" + Guid.NewGuid().ToString("N"));
+        Directory.CreateDirectory(kansio);
+        try
+        {
+            foreach (int suojaus in new[] { 0, 1 })
+            {
+                Settings.SecurityLevel = suojaus;
+                using (DatabaseBackupForm lomake = new DatabaseBackupForm())
+                {
+                    lomake.Show();
+                    Kayttaja.Kirjoita(lomake, "boxi_tiedostonimi_talletettava", Path.Combine(kansio, "kopio" + suojaus));
+                    Kayttaja.Vastaa("ok", () => Kayttaja.Paina(lomake, "nappula_talleta"));
+                }
+            }
+            File.Copy("database.db", Path.Combine(kansio, "nyt.db"));
+            Assert.Equal(File.ReadAllBytes(Path.Combine(kansio, "nyt.db")), File.ReadAllBytes(Path.Combine(kansio, "kopio0")));
+            Assert.NotEqual(File.ReadAllBytes(Path.Combine(kansio, "nyt.db")), File.ReadAllBytes(Path.Combine(kansio, "kopio1")));
+            new BackupManager(Settings.AltUserId + Settings.AltPassword).DecryptFile(Path.Combine(kansio, "kopio1"), Path.Combine(kansio, "purettu.db"));
+            Assert.Equal(File.ReadAllBytes(Path.Combine(kansio, "nyt.db")), File.ReadAllBytes(Path.Combine(kansio, "purettu.db")));
+        }
+        finally
+        {
+            Settings.SecurityLevel = taso;
+            Directory.Delete(kansio, true);
+        }
+    }
+
+    [Fact]
+    public void AMessageOnTheRemotePortOpensTheCustomerByPersonalIdOrSavesANewOne()
+    {
+        Settings.CheckUpdates = false;
+        string htunnus = "0101" + new Random().Next(10, 99) + "-" + new Random().Next(100, 999) + "A";
+        using (MainForm paaikkuna = new MainForm())
+        {
+            paaikkuna.Show();
+            try
+            {
+                Assert.True(Kayttaja.Odota(() => { try { new TcpClient("127.0.0.1", Settings.Etahallinta_portti).Close(); return true; } catch (SocketException) { return false; } }));
+                foreach (string etunimi in new[] { "Eka", "Toka" })
+                {
+                    using (TcpClient yhteys = new TcpClient("127.0.0.1", Settings.Etahallinta_portti))
+                    {
+                        byte[] viesti = Encoding.UTF8.GetBytes("<Viesti><Komento>0</Komento><Henkilotunnus>" + htunnus
+                            + "</Henkilotunnus><Etunimi>" + etunimi + "</Etunimi><Sukunimi>Etäinen</Sukunimi></Viesti>");
+                        yhteys.GetStream().Write(viesti, 0, viesti.Length);
+                    }
+                    Assert.True(Kayttaja.Odota(() => paaikkuna.MdiChildren.OfType<CustomerForm>().Count() == (etunimi == "Eka" ? 1 : 2)));
+                }
+                // The second message found the customer the first one saved: one customer, "Eka".
+                List<Asiakas> loydetyt = ServiceFactory.GetCustomerRepository().haeHenkilotunnuksella(htunnus, 0, 7);
+                Assert.Equal("Eka", loydetyt.Single().Etunimi);
+            }
+            finally
+            {
+                paaikkuna.Close();
+            }
+        }
+    }
+
+    [Fact]
+    public void TheUpdateListIsReadAndOnlyNewerFilesAreChosen()
+    {
+        string palvelin = Path.Combine(Path.GetTempPath(), "paivitys_" + Guid.NewGuid().ToString("N"));
+        Directory.CreateDirectory(palvelin);
+        File.WriteAllText(Path.Combine(palvelin, "files.txt"), string.Join("\n", new[] {
+            "3",
+            "2000-01-01 12:00:00", "asiakashallinta.exe", "100",
+            "2030-01-01 12:00:00", "uusi.dll", "10",
+            "2030-01-01 12:00:00", "fi.xml", "10",
+            "2", "2030-01-01 12:00:00", "Uusi toiminto", "2030-01-02 12:00:00", "Korjaus", "" }));
+        string juuri = AppDomain.CurrentDomain.BaseDirectory;
+        while (!Directory.Exists(Path.Combine(juuri, "stubs")))
+            juuri = Path.GetDirectoryName(juuri.TrimEnd('/'));
+        var palvelu = System.Diagnostics.Process.Start(new System.Diagnostics.ProcessStartInfo("/usr/bin/python3",
+            "\"" + Path.Combine(juuri, "stubs", "ftp_update_server.py") + "\" \"" + palvelin + "\"") { UseShellExecute = false });
+        try
+        {
+            Assert.True(Kayttaja.Odota(() => { try { new TcpClient("127.0.0.1", 21).Close(); return true; } catch (SocketException) { return false; } }));
+            Directory.CreateDirectory("lang");
+            File.WriteAllText(Path.Combine("lang", "noupdate"), "");
+            UpdateChecker tarkistaja = new UpdateChecker();
+            Assert.True(tarkistaja.CheckForUpdates());
+            tarkistaja.Quit();
+            Assert.Equal(1, tarkistaja.GetFileCount());
+            Assert.Equal("uusi.dll", tarkistaja.GetCurrentFileName());
+            Assert.Contains("Uusi toiminto", tarkistaja.BuildUpdateNotes());
+        }
+        finally
+        {
+            File.Delete(Path.Combine("lang", "noupdate"));
+            palvelu.Kill();
+            palvelu.WaitForExit();
+        }
+    }
+
+    [Fact]
+    public void AnErrorReportIsStoredInTheErrorReportDatabase()
+    {
+        string virhe = "Testivirhe " + Guid.NewGuid().ToString("N");
+        using (ErrorDialog lomake = new ErrorDialog(new InvalidOperationException(virhe)))
+        {
+            lomake.Show();
+            List<string> ilmoitukset = Kayttaja.Vastaa("ok", () => Kayttaja.Paina(lomake, "button_laheta"));
+            Assert.Contains(ilmoitukset, t => t.Contains(Translator.Translate("Virhelomake", "lahetetty")));
+        }
+        using (var yhteys = new MySql.Data.MySqlClient.MySqlConnection("SERVER=errors.reports.example;DATABASE=nettivar_bugs;UID=nettivar_bugs;PASSWORD=DB_PASSWORD_PLACEHOLDER;"))
+        {
+            yhteys.Open();
+            var kysely = yhteys.CreateCommand();
+            kysely.CommandText = "SELECT versio FROM reports WHERE lyhyt_virhe = @virhe";
+            kysely.Parameters.AddWithValue("@virhe", virhe);
+            Assert.Contains("1.0.19.10", (string)kysely.ExecuteScalar());
+        }
     }
 }
