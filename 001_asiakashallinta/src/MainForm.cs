@@ -184,7 +184,8 @@ public partial class MainForm : Form
             Worker.Start();
         }
 
-        if (LicenseForm.SalliEtayhteys)
+        // Etäyhteys (muiden ohjelmien viestit), kun lisenssi sallii ja asetuksissa se on sallittu.
+        if (LicenseForm.SalliEtayhteys && Settings.Etahallinta_yhteys)
             Etayhteys.KaynnistaEtayhteys();
 
         Application.AddMessageFilter(new BrivavikMessageFilter());

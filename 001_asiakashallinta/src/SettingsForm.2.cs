@@ -163,7 +163,7 @@ public partial class SettingsForm : Form
         // as a number.
         int viiveaika = 30;
         int varausyksikko = LIST_NAYTA_TAUKOJEN_LISATIEDOT;
-        int pikavarausviive = LIST_NAYTA_TAUKOJEN_LISATIEDOT;
+        int pikavarausviive = 1;
 
         if (combo_viive.SelectedIndex >= 0)
         {

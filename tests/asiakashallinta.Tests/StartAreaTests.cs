@@ -479,6 +479,7 @@ public class SettingsAndServiceTests
     public void AMessageOnTheRemotePortOpensTheCustomerByPersonalIdOrSavesANewOne()
     {
         Settings.CheckUpdates = false;
+        Settings.Etahallinta_yhteys = true;
         string htunnus = "0101" + new Random().Next(10, 99) + "-" + new Random().Next(100, 999) + "A";
         using (MainForm paaikkuna = new MainForm())
         {
