@@ -429,7 +429,14 @@ public class SettingsAndServiceTests
             Kayttaja.Kirjoita(lomake, "text_mail_palvelin", "smtp.localhost");
             Kayttaja.Kirjoita(lomake, "text_etayhteys_portti", "4141");
             Kayttaja.Ohjain<NumericUpDown>(lomake, "numericUpDown_voimassaolo").Value = 6;
-            Kayttaja.Vastaa("kylla", () => Kayttaja.Paina(lomake, "nappula_tallenna"));
+            Kayttaja.Ohjain<RadioButton>(lomake, "checkbox_ei_kirjautumista").Checked = true;
+            Kayttaja.Kirjoita(lomake, "boxi_vanha_kayttajatunnus", Settings.AltUserId);
+            Kayttaja.Kirjoita(lomake, "boxi_vanha_salasana", Settings.AltPassword);
+            Kayttaja.Kirjoita(lomake, "boxi_uusi_kayttajatunnus", "paakayttaja");
+            Kayttaja.Kirjoita(lomake, "boxi_uusi_salasana", "uusi1234");
+            Kayttaja.Kirjoita(lomake, "boxi_uusi_salasana_uudelleen", "uusi1234");
+            List<string> kysymykset = Kayttaja.Vastaa("kylla", () => Kayttaja.Paina(lomake, "nappula_tallenna"));
+            Assert.Contains(kysymykset, t => t.Contains(Translator.Translate("Asetuksetlomake", "varmistus_suojaustaso")));
         }
         Settings.CompanyName = "";
         Settings.Laskun_maksuaika = 0;
@@ -441,6 +448,11 @@ public class SettingsAndServiceTests
         Assert.Equal("smtp.localhost", Settings.Mail_palvelin);
         Assert.Equal(4141, Settings.Etahallinta_portti);
         Assert.Equal(6, Settings.Voimassaolo);
+        Assert.Equal(Settings.LicenseSeats.RAJOITETTU, Settings.SecurityLevel);
+        Assert.Equal("paakayttaja", Settings.AltUserId);
+        Assert.Equal("uusi1234", Settings.AltPassword);
+        Settings.SecurityLevel = 0;
+        Settings.Save();
     }
 
     [Fact]
