@@ -11,6 +11,9 @@ partial class MainForm
     private ToolStripMenuItem menu_kirjaudu;
     private ToolStripMenuItem menu_paivitykset;
     private ToolStripMenuItem menu_lopeta;
+    private ToolStripMenuItem menu_nakyma;
+    private ToolStripMenuItem menu_varausnakyma;
+    private ToolStripMenuItem menu_painikkeet;
     private ToolStripMenuItem menu_henkilosto;
     private ToolStripMenuItem menu_tyontekijat;
     private ToolStripMenuItem menu_poissaolot;
@@ -46,6 +49,9 @@ partial class MainForm
         this.menu_kirjaudu = new ToolStripMenuItem();
         this.menu_paivitykset = new ToolStripMenuItem();
         this.menu_lopeta = new ToolStripMenuItem();
+        this.menu_nakyma = new ToolStripMenuItem();
+        this.menu_varausnakyma = new ToolStripMenuItem();
+        this.menu_painikkeet = new ToolStripMenuItem();
         this.menu_henkilosto = new ToolStripMenuItem();
         this.menu_tyontekijat = new ToolStripMenuItem();
         this.menu_poissaolot = new ToolStripMenuItem();
@@ -66,7 +72,7 @@ partial class MainForm
         // 
         // menuStrip1
         // 
-        this.menuStrip1.Items.AddRange(new ToolStripItem[] { this.menu_tiedosto, this.menu_henkilosto, this.menu_rekisterit });
+        this.menuStrip1.Items.AddRange(new ToolStripItem[] { this.menu_tiedosto, this.menu_nakyma, this.menu_henkilosto, this.menu_rekisterit });
         this.menuStrip1.Location = new System.Drawing.Point(0, 0);
         this.menuStrip1.Name = "menuStrip1";
         this.menuStrip1.Size = new System.Drawing.Size(1024, 24);
@@ -95,6 +101,18 @@ partial class MainForm
         this.menu_lopeta.Name = "menu_lopeta";
         this.menu_lopeta.Text = "Lopeta";
         this.menu_lopeta.Click += new System.EventHandler(this.Menu_lopetaClick);
+        // 
+        // menu_nakyma
+        // 
+        this.menu_nakyma.DropDownItems.AddRange(new ToolStripItem[] { this.menu_varausnakyma, this.menu_painikkeet });
+        this.menu_nakyma.Name = "menu_nakyma";
+        this.menu_nakyma.Text = "Näkymä";
+        this.menu_varausnakyma.Name = "menu_varausnakyma";
+        this.menu_varausnakyma.Text = "Varausnäkymä";
+        this.menu_varausnakyma.Click += new System.EventHandler(this.Menu_varausnakymaClick);
+        this.menu_painikkeet.Name = "menu_painikkeet";
+        this.menu_painikkeet.Text = "Painikkeet";
+        this.menu_painikkeet.Click += new System.EventHandler(this.Menu_painikkeetClick);
         // 
         // menu_henkilosto
         // 

@@ -29,6 +29,7 @@ public partial class MainForm : Form
     public TabsForm DebugWindow;
 
     private Painikelomake painikkeet;
+    private BrivavikMessageFilter ctrlD = new BrivavikMessageFilter();
     private bool suljetaan;
 
     public MainForm()
@@ -48,6 +49,9 @@ public partial class MainForm : Form
         menu_kirjaudu.Text = Translator.Translate("MainForm", "menu_kirjaudu");
         menu_paivitykset.Text = Translator.Translate("MainForm", "menu_paivitykset");
         menu_lopeta.Text = Translator.Translate("MainForm", "menu_lopeta");
+        menu_nakyma.Text = Translator.Translate("MainForm", "menu_nakyma");
+        menu_varausnakyma.Text = Translator.Translate("MainForm", "menu_varausnakyma");
+        menu_painikkeet.Text = Translator.Translate("MainForm", "menu_painikkeet");
         menu_henkilosto.Text = Translator.Translate("MainForm", "menu_henkilosto");
         menu_tyontekijat.Text = Translator.Translate("MainForm", "menu_tyontekijat");
         menu_poissaolot.Text = Translator.Translate("MainForm", "menu_poissaolot");
@@ -171,12 +175,12 @@ public partial class MainForm : Form
     /// </summary>
     private void MainFormLoad(object sender, EventArgs e)
     {
-        Valilehdetlomake_avaa();
-
         painikkeet = new Painikelomake(this);
         BaseForm.Painikelomakeavattu = true;
         painikkeet.MdiParent = this;
         painikkeet.Show();
+
+        Valilehdetlomake_avaa();
 
         if (ServiceFactory.IsOnline && Settings.DatabaseThread)
         {
@@ -188,7 +192,7 @@ public partial class MainForm : Form
         if (LicenseForm.SalliEtayhteys && Settings.Etahallinta_yhteys)
             Etayhteys.KaynnistaEtayhteys();
 
-        Application.AddMessageFilter(new BrivavikMessageFilter());
+        Application.AddMessageFilter(ctrlD);
     }
 
     private void Valilehdetlomake_avaa()
@@ -276,6 +280,7 @@ public partial class MainForm : Form
     /// <summary>Suljetaan etäyhteys, synkronointi ja tietokantayhteydet.</summary>
     private void MainFormFormClosed(object sender, FormClosedEventArgs e)
     {
+        Application.RemoveMessageFilter(ctrlD);
         Etayhteys.SuljeEtayhteys();
         if (Worker != null)
         {
@@ -305,6 +310,19 @@ public partial class MainForm : Form
         ilmo.Caption = Translator.Translate("Yleiset", "ei_oikeuksia_otsikko");
         ilmo.Text = Translator.Translate("Yleiset", "ei_oikeuksia");
         ilmo.Show();
+    }
+
+    /// <summary>Varausnäkymän välilehdet eteen.</summary>
+    private void Menu_varausnakymaClick(object sender, EventArgs e)
+    {
+        DebugWindow.WindowState = FormWindowState.Normal;
+        DebugWindow.BringToFront();
+    }
+
+    /// <summary>Painikelomake eteen.</summary>
+    private void Menu_painikkeetClick(object sender, EventArgs e)
+    {
+        painikkeet.BringToFront();
     }
 
     private void Menu_asetuksetClick(object sender, EventArgs e)
