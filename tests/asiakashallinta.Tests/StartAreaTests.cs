@@ -495,7 +495,9 @@ public class SettingsAndServiceTests
         string htunnus = "0101" + new Random().Next(10, 99) + "-" + new Random().Next(100, 999) + "A";
         using (MainForm paaikkuna = new MainForm())
         {
-            paaikkuna.Show();
+            // The demo licence shows one site; with more sites in the database the main window
+            // says so when it opens.
+            Kayttaja.Vastaa("ok", () => paaikkuna.Show());
             try
             {
                 Assert.True(Kayttaja.Odota(() => { try { new TcpClient("127.0.0.1", Settings.Etahallinta_portti).Close(); return true; } catch (SocketException) { return false; } }));
