@@ -144,45 +144,43 @@ public class StartTests
     public void FirstStartRunsTheWizardAndTheNextStartLoadsWhatItSaved()
     {
         File.Delete("asetukset.cxml");
-        List<string> avatut = new List<string>();
+        // A code of the right form whose check part is zeros: the wizard takes it without a
+        // check, asks the company's details, and the program stays a demo.
+        string koodi = "01111111111-AAAA1BBBB-0000-0000";
         string yritys = "Klinikka " + Guid.NewGuid().ToString("N").Substring(0, 6);
+        List<string> avatut = new List<string>();
         Kayttaja.KaynnistaOhjelma(delegate(Form f)
         {
-            if (!avatut.Contains(f.GetType().Name))
-                avatut.Add(f.GetType().Name);
+            avatut.Add(f.GetType().Name);
             if (f is StartupWizard)
             {
-                Label otsikko = Kayttaja.Ohjain<Label>(f, "label_otsikko");
-                if (otsikko.Text == Translator.Translate("Aloituswizard", "lisenssi_otsikko"))
-                    Kayttaja.Kirjoita(f, "textBox1", "");
+                string otsikko = Kayttaja.Ohjain<Label>(f, "label_otsikko").Text;
+                if (otsikko == Translator.Translate("Aloituswizard", "lisenssi_otsikko"))
+                    Kayttaja.Kirjoita(f, "textBox1", koodi);
+                if (otsikko == Translator.Translate("Aloituswizard", "ynimi_otsikko"))
+                    Kayttaja.Kirjoita(f, "textBox1", yritys);
                 Kayttaja.Paina(f, "button_seuraava");
                 return true;
             }
-            if (f is MainForm)
-            {
-                Assert.Contains(f.MdiChildren, c => c is Painikelomake);
-                Assert.Contains(f.MdiChildren, c => c is TabsForm);
-                Settings.CompanyName = yritys;
-                Settings.Save();
-                return false;
-            }
-            return !(f is MainForm);
+            Assert.Contains(f.MdiChildren, c => c is Painikelomake);
+            Assert.Contains(f.MdiChildren, c => c is TabsForm);
+            return false;
         });
-        Assert.Equal(new[] { "StartupWizard", "MainForm" }, avatut.Where(n => n == "StartupWizard" || n == "MainForm"));
-        Assert.True(File.Exists("asetukset.cxml"));
-        Assert.True(LicenseForm.IsDemo);
+        Assert.Contains("StartupWizard", avatut);
+        Assert.Equal("MainForm", avatut.Last());
+        Assert.Equal(koodi, File.ReadAllLines("code.lf")[0]);
 
-        // The next start finds the settings and goes straight to the main window.
+        // The next start finds what the wizard saved and goes straight to the main window.
         avatut.Clear();
         Settings.CompanyName = "";
         Kayttaja.KaynnistaOhjelma(delegate(Form f)
         {
             avatut.Add(f.GetType().Name);
-            return !(f is MainForm);
+            return false;
         });
-        Assert.DoesNotContain("StartupWizard", avatut);
-        Assert.Contains("MainForm", avatut);
+        Assert.Equal(new[] { "MainForm" }, avatut.Distinct());
         Assert.Equal(yritys, Settings.CompanyName);
+        Assert.True(LicenseForm.IsDemo);
     }
 
     [Fact]
