@@ -17,6 +17,7 @@ public class LoginForm
 
 
 	public new MainForm ParentForm;
+	private bool kirjauduttu = false;
 
 	private System.ComponentModel.IContainer components;
 	private Button nappula_sulje;
@@ -62,13 +63,13 @@ public class LoginForm
     /// </summary>
     private void KirjautumislomakeFormClosing(object sender, System.Windows.Forms.FormClosingEventArgs e)
     {
-        if (Settings.SecurityLevel == Settings.LicenseSeats.KORKEA &&
+        if (!kirjauduttu && (Settings.SecurityLevel == Settings.LicenseSeats.KORKEA &&
                 !LicenseForm.IsDemo || 
 
             Settings.SecurityLevel < Settings.LicenseSeats.KORKEA &&
                 Settings.Turv_tyontekijan_kirjautuminen && 
                 ServiceFactory.KirjautunutTyontekija == null && 
-                !LicenseForm.IsDemo)
+                !LicenseForm.IsDemo))
         {
             e.Cancel = true;
         }
@@ -97,6 +98,7 @@ public class LoginForm
 			popOna.Show();
 
             ServiceFactory.AloitaKirjanpito();
+            kirjauduttu = true;
             this.Close();
         }
         else
@@ -140,6 +142,7 @@ public class LoginForm
 						{
 							ServiceFactory.asetaTyontekijaKirjautuneeksi();
 						}
+						kirjauduttu = true;
 						this.Close();
 					}
 				}
