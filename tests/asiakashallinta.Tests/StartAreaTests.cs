@@ -486,6 +486,34 @@ public class SettingsAndServiceTests
     }
 
     [Fact]
+    public void ClosingTheMainWindowRotatesTheEncryptedBackupsWhenTheSettingsAskForIt()
+    {
+        Settings.CheckUpdates = false;
+        Settings.SecurityEncryptDatabase = true;
+        try
+        {
+            foreach (string vanha in Directory.GetFiles(".", "data?.var"))
+                File.Delete(vanha);
+            for (int kerta = 1; kerta <= 2; kerta++)
+            {
+                using (MainForm paaikkuna = new MainForm())
+                {
+                    Kayttaja.Vastaa("ok", () => paaikkuna.Show());
+                    paaikkuna.Close();
+                }
+            }
+            Assert.True(File.Exists("data2.var"));
+            new BackupManager(Settings.AltUserId + Settings.AltPassword).DecryptFile("data1.var", "data1_purettu.db");
+            Assert.Equal(File.ReadAllBytes("database.db"), File.ReadAllBytes("data1_purettu.db"));
+        }
+        finally
+        {
+            Settings.SecurityEncryptDatabase = false;
+            File.Delete("data1_purettu.db");
+        }
+    }
+
+    [Fact]
     public void AMessageOnTheRemotePortOpensTheCustomerByPersonalIdOrSavesANewOne()
     {
         Settings.CheckUpdates = false;
