@@ -141,7 +141,7 @@ public partial class MainForm : Form
         }
     }
 
-    /// <summary>Muistutukset (pikaviestit) luetaan uudelleen asetusten muututtua.</summary>
+    /// <summary>Asetukset muuttuivat: varausnäkymät muistutuksineen piirretään uusin asetuksin.</summary>
     public void RefreshReminders()
     {
         paivitaTyovuoromaaritteet();
