@@ -105,7 +105,7 @@ public class AukioloTab : UserControl
         // below never ends. With a 30-minute step the list is "00:00", "00:30", ..., "23:30",
         // "24:00", which is 49 entries. With a 25-minute step the last entry is "23:45" and
         // "24:00" never appears.
-        TimeSpan kolmekytviisi = BranchHours.NaytaAikaValilla();
+        TimeSpan kolmekytviisi = BranchHours.GetSlotLength();
         DateTime alkupPvmMouheli = new DateTime(1, 1, 1, 0, 0, 0);
         DateTime loppuPvmMouheli = new DateTime(1, 1, 2, 0, 0, 0);
         List<string> aikalista = new List<string>();
@@ -127,7 +127,7 @@ public class AukioloTab : UserControl
         }
 
         
-        BranchHours.NaytaKelloa(true);
+        BranchHours.muodostaTiedot(true);
         Aukiolo vanha_uusi = BranchHours.NaytaKelloaToimipaikkaan(toimipiste_id);
 
         // The loaded record is kept so haeArvot can reuse its id.

@@ -582,7 +582,7 @@ public partial class SettingsForm : Form
             // colours when they are created.
             if (AppContext.Instance != null)
             {
-                List<ReservationViewController> valitutTyontekijat = AppContext.Instance.SelectedStaffColumns;
+                List<ReservationViewController> valitutTyontekijat = AppContext.Instance.Views;
                 foreach (ReservationViewController tyontekijaSarake in valitutTyontekijat)
                 {
                     if (tyontekijaSarake.Form != null)
@@ -603,7 +603,7 @@ public partial class SettingsForm : Form
                 {
                     // A full view refresh follows the per-column styling, so booking cells that
                     // depend on other settings are redrawn too.
-                    AppContext.Instance.UpdateView();
+                    AppContext.Instance.Refresh();
                 }
 
             }

@@ -2049,7 +2049,7 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
             }
             if (AppContext.Instance != null)
             {
-                AppContext.Instance.RefreshAll();
+                AppContext.Instance.Refresh();
             }
         }
 
