@@ -151,7 +151,7 @@ public partial class MainForm : Form
     public void paivitaTyovuoromaaritteet()
     {
         if (AppContext.Instance != null)
-            AppContext.Instance.RefreshAll();
+            AppContext.Instance.Refresh();
     }
 
     /// <summary>Varastotilanne: varastoon vienti toimipisteittäin.</summary>
