@@ -9,9 +9,7 @@ using asiakashallinta;
 using Xunit;
 
 // Start, licence, login, settings, backup, error report, remote listener, update check and the
-// staff forms (jobs S1-S9, T1-T4), driven as a user drives them. The windows share the program's
-// static state and the working folder (database.db, asetukset.cxml), so these tests run one by one.
-[assembly: CollectionBehavior(DisableTestParallelization = true)]
+// staff forms (jobs S1-S9, T1-T4), driven as a user drives them.
 
 /// <summary>What a user does: fills controls, presses buttons and answers the dialogs.</summary>
 static class Kayttaja
@@ -136,6 +134,7 @@ public class StartTests
 {
     public StartTests()
     {
+        Testiymparisto.Alusta();
         Translator.Load();
         Settings.CheckUpdates = false;
     }
@@ -237,6 +236,7 @@ public class StaffTests
 {
     public StaffTests()
     {
+        Testiymparisto.Alusta();
         Translator.Load();
     }
 
@@ -408,6 +408,7 @@ public class SettingsAndServiceTests
 {
     public SettingsAndServiceTests()
     {
+        Testiymparisto.Alusta();
         Translator.Load();
     }
 
