@@ -175,6 +175,11 @@ public partial class MainForm : Form
     /// </summary>
     private void MainFormLoad(object sender, EventArgs e)
     {
+        // Verkkolisenssillä tiedot ovat palvelimella: yhteys avataan, ja jos palvelin ei vastaa,
+        // jatketaan paikallisella tietokannalla.
+        if (LicenseForm.AllowOnline)
+            ServiceFactory.OpenConnection();
+
         painikkeet = new Painikelomake(this);
         BaseForm.Painikelomakeavattu = true;
         painikkeet.MdiParent = this;
