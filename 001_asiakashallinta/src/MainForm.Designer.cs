@@ -35,6 +35,9 @@ partial class MainForm
         {
             components.Dispose();
         }
+        // A closed main window is no longer the parent of new windows.
+        if (Instance == this)
+            Instance = null;
         base.Dispose(disposing);
     }
 
