@@ -39,9 +39,9 @@ public partial class CustomerForm : BrivavikForm
     {
         Asiakas uusi = lueKentatAsiakkaaksi();
 
-        if (boxi_etunimi.Text == "" || boxi_sukunimi.Text == "")
+        if (liittyy != null && (boxi_etunimi.Text == "" || boxi_sukunimi.Text == ""))
         {
-            liittyy.liitaAsiakas(null);
+            liittyy.SetCustomer(null);
             Close();
             return true;
         }
@@ -88,13 +88,13 @@ public partial class CustomerForm : BrivavikForm
             }
             else
             {
-                kontrolleri.lisaaAsiakas(uusi);
+                kontrolleri.CreateCustomer(uusi);
             }
         }
         else
         {
             uusi.Asiakas_id = asiakas.Asiakas_id;
-            kontrolleri.paivitaAsiakas(uusi, false);
+            kontrolleri.SaveCustomer(uusi, false);
         }
 
         return true;

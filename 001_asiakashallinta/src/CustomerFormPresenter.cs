@@ -242,7 +242,7 @@ public class CustomerFormPresenter {
 
                 lomake.Close();
             } else if (myyntilomake != null) {
-                myyntilomake.SetCustomer(asiakas);
+                myyntilomake.paivitaAsiakas(asiakas);
 
                 lomake.Close();
             } else if (laskulomake != null) {
@@ -306,8 +306,8 @@ public class CustomerFormPresenter {
 
             // The search form may not be open, so its list is updated only when an instance
             // exists.
-            if (CustomerSearchForm.Instance != null) {
-                CustomerSearchForm.Instance.RemoveCustomer(asiakas);
+            if (CustomerSearchForm.OpenInstance != null) {
+                CustomerSearchForm.OpenInstance.RemoveCustomerFromGrid(asiakas);
             }
 
             lomake.Close();
@@ -353,7 +353,7 @@ public class CustomerFormPresenter {
                 liittyy.SetCustomer(asiakas);
                 lomake.Close();
             } else if (myyntilomake != null) {
-                myyntilomake.SetCustomer(asiakas);
+                myyntilomake.paivitaAsiakas(asiakas);
 
                 lomake.Close();
             } else if (laskulomake != null) {

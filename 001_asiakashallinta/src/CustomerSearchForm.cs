@@ -850,10 +850,19 @@ public class CustomerSearchForm : BrivavikForm
     /// <param name="poistettu">Poistettu asiakas.</param>
     public void RemoveCustomerFromGrid(Asiakas poistettu)
     {
-        // Rows.Find works only when the bound table has a primary key on the customer id.
-        DataRow rivi = dataGridiin.Rows.Find(poistettu.Asiakas_id);
-        
-        dataGridiin.Rows.Remove(rivi);
+        // The bound table has no primary key, so the row is looked up by its customer id.
+        if (dataGridiin == null)
+        {
+            return;
+        }
+        foreach (DataRow rivi in dataGridiin.Rows)
+        {
+            if (Convert.ToInt32(rivi["asiakas_id"]) == poistettu.Asiakas_id)
+            {
+                dataGridiin.Rows.Remove(rivi);
+                break;
+            }
+        }
         nappula_valitse.Enabled = false;
     }
     #endregion                

@@ -17,7 +17,7 @@ public class CustomerSearchPresenter
     // hakee ja näyttää asiakkaat 
     public void SearchCustomers(String hakuteksti, bool naytaNormaalit, bool naytaVahvistamattomat, bool naytaPoistetut, bool vainLaskuttamattomat, int aryhma_id)
     {
-        liittyy.odotusKuva();
+        liittyy.SetSearchingState();
 
 
         String[] apu_taulu;
@@ -73,7 +73,7 @@ public class CustomerSearchPresenter
             log.Error(exi.ToString());
             Huomiolomake hu = new Huomiolomake(exi);
             hu.ShowDialog();
-            liittyy.odotusKuvaPois();
+            liittyy.ClearSearchingState();
             return;
         }
 
@@ -133,9 +133,9 @@ public class CustomerSearchPresenter
         DataTable asiakastaulu = AppUtilities.ToDataTable(tulokset);
         // näytä haetut asiakkaat
 
-        liittyy.näytaTiedot(asiakastaulu, lvaraukset, lkaynnit, laskuttamattomat);
+        liittyy.FillCustomerGrid(asiakastaulu, lvaraukset, lkaynnit, laskuttamattomat);
 
-        liittyy.odotusKuvaPois();
+        liittyy.ClearSearchingState();
     }
 
     // tyhjennä tämä kontrolleri

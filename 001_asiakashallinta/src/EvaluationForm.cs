@@ -494,13 +494,13 @@ public class EvaluationForm : BrivavikForm {
         }
         else {
             tiedotKentistaOlioon();
-            // Tila rules on save. With lahde.oliot set, the evaluation is written (tallenna for
+            // Tila rules on save. With lahde.asiakas set, the evaluation is written (tallenna for
             // Tila 2, paivita otherwise) and Tila becomes 0. Without it, nothing is written: Tila
             // 0 becomes 1, and 1 and 2 stay as they are.
-            if( lahde.oliot != null ) {
+            if( lahde.asiakas != null ) {
                 // The evaluation is tied to the customer shown in the source form before it is
                 // written.
-                arvio.Asiakas_id = lahde.oliot.Asiakas_id;
+                arvio.Asiakas_id = lahde.asiakas.Asiakas_id;
                 EvaluationDao asrh = ServiceFactory.CreateEvaluationDao();
                 if( arvio.Tila == 2 )
                     asrh.tallenna( arvio );
@@ -512,8 +512,8 @@ public class EvaluationForm : BrivavikForm {
                 arvio.Tila = 1;
             // The check stops an evaluation that is already in the list from being added again.
             // IndexOf compares with Equals.
-            if( lahde.olioLista.IndexOf( arvio ) == -1 )
-                lahde.olioLista.Add( arvio );
+            if( lahde.asiakasarviot.IndexOf( arvio ) == -1 )
+                lahde.asiakasarviot.Add( arvio );
             // The customer form's lists are rebuilt from olioLista, so they run after the list has
             // changed.
             lahde.FillEvaluationLists();
@@ -537,8 +537,8 @@ public class EvaluationForm : BrivavikForm {
             EvaluationDao asrh = ServiceFactory.CreateEvaluationDao();
             asrh.paivita( arvio );
         }
-        if( lahde.olioLista.IndexOf( arvio ) >= 0 )
-            lahde.olioLista.Remove( arvio );
+        if( lahde.asiakasarviot.IndexOf( arvio ) >= 0 )
+            lahde.asiakasarviot.Remove( arvio );
         lahde.FillEvaluationLists();
         Close();
     }

@@ -648,8 +648,8 @@ public partial class InvoiceForm : BrivavikForm {
 		//Tässä välissä täytyy vielä esivalita asiakkuus, jos tultiin asiakkaan ikkunasta.
 		if (SelectedCustomer != null) {
 			SetCustomer(SelectedCustomer);
-		} else if (CustomerForm.GetActiveCustomer() != null) {
-			SetCustomer(CustomerForm.GetActiveCustomer());
+		} else if (CustomerForm.ValittuAsiakas() != null) {
+			SetCustomer(CustomerForm.ValittuAsiakas());
 		}
 
 		if (SelectedWorker != null) {

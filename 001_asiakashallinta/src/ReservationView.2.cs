@@ -369,11 +369,11 @@ public partial class ReservationView : UserControl
             varausvalikko_varaa_ruokatauko.Enabled = true;
             valikko_muokattava1.Enabled = true;
             valikko_muokattava2.Enabled = true;
-            if (CustomerForm.annaAsiakas() != null)
+            if (CustomerForm.ValittuAsiakas() != null)
             {
                 // The label names the customer open in the customer form. The item is shown only
                 // when the translation flag for it is set.
-                varaaValitulleToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_varaa_valitulle_asiakas") + " " + CustomerForm.annaAsiakas().Etunimi + " " + CustomerForm.annaAsiakas().Sukunimi;
+                varaaValitulleToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_varaa_valitulle_asiakas") + " " + CustomerForm.ValittuAsiakas().Etunimi + " " + CustomerForm.ValittuAsiakas().Sukunimi;
                 if (Translator.haeBooli("Varausnakyma", "valikko_varaa_valitulle"))
                 {
                     varaaValitulleToolStripMenuItem.Visible = true;

@@ -852,7 +852,7 @@ public partial class ReservationView : UserControl
 
     private void VaraaValitulleToolStripMenuItemClick(object sender, EventArgs e)
     {
-        varaaValittuihin(CustomerForm.annaValittuAsiakasId());
+        varaaValittuihin(CustomerForm.ValittuAsiakas());
     }
 
     // VUOROT

@@ -350,7 +350,7 @@ public class StatementForm : BrivavikForm
 			Huomiolomake huomiolomake = new Huomiolomake(ex);
 			huomiolomake.ShowDialog();
 		}				
-		asiakaslomake.PoistaLausuntoListalta(lausunto);
+		asiakaslomake.LoadStatements();
 		Close();
 	}
 	void Button_tallennaClick(object sender, EventArgs e)
@@ -387,7 +387,7 @@ public class StatementForm : BrivavikForm
 				lausuntoDao.tallenna(lausunto);
 
 				//asiakaslomake näytölle tieto uudesta lausunnosta
-				asiakaslomake.PaivitaLausuntoLista(lausunto);
+				asiakaslomake.LoadStatements();
 			}
 			else
 			{

@@ -125,9 +125,9 @@ public class VisitPresenter
 
             // The form is closed only when the search form's visit log exists; otherwise it stays
             // open after the deletion.
-            if (VisitSearchForm.kayntiLoki != null)
+            if (VisitSearchForm.Instance != null)
             {
-                VisitSearchForm.kayntiLoki.poistaKaynti(kaynti);
+                VisitSearchForm.Instance.poistaKaynti(kaynti);
                 this.lomake.Close();
             }
         }
@@ -155,7 +155,7 @@ public class VisitPresenter
             VisitForm kirjauslomake = new VisitForm();
             kirjauslomake.MdiParent = (System.Windows.Forms.Form)ServiceFactory.GetMainForm();
             this.lomake.Close();
-            kirjauslomake.tyhjennyslomake();
+            kirjauslomake.OpenNew();
             kirjauslomake.Select();
         }
         if (vastaus == "tarkastele")
@@ -164,7 +164,7 @@ public class VisitPresenter
             kirjauslomake.MdiParent = (System.Windows.Forms.Form)ServiceFactory.GetMainForm();
             // The new form is filled before this one closes, so the visit object is handed over
             // while it is still in use here.
-            kirjauslomake.kayntimuokkauslomake(kaynti);
+            kirjauslomake.alustaVanha(kaynti);
             this.lomake.Close();
             kirjauslomake.Select();
         }

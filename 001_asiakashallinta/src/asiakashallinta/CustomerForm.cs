@@ -18,12 +18,12 @@ using asiakashallinta;
         private DispatchForm lahetelomake;
         private DataTable ennustelista;
         private CustomerFormPresenter kontrolleri;
-        private Asiakas asiakas;
+        internal Asiakas asiakas;
         private Boolean FormShown;
         private int edellinen_korkeus;
         private int edellinen_leveys;
 
-        private List<Arvio> asiakasarviot;
+        internal List<Arvio> asiakasarviot;
         private List<Lausunto> asiakaslausunnot;
         private List<Lahete> asiakaslahetteet;
         private List<Tyontekija> tyontekijalista;
@@ -161,16 +161,14 @@ using asiakashallinta;
 
             if (Settings.Sulje_asiakaskortit_uutta_avattaessa)
             {
-                // Only the first open form is ever targeted, and the count is read again on every
-                // pass. Closing a form is expected to remove it from OpenForms, so each pass
-                // closes whichever form is now first. If closing does not shrink the list, the
-                // same form is closed repeatedly and the others stay open.
-                for (int i = 0; i < OpenForms.Count; i++)
+                // Closing a form removes it from OpenForms, so the loop runs over a copy and
+                // every open form is closed.
+                foreach (CustomerForm avoin in OpenForms.ToArray())
                 {
                     // Show comes before Close on every pass, so a form that was hidden is made
                     // visible before it is closed.
-                    OpenForms[0].Show();
-                    OpenForms[0].Close();
+                    avoin.Show();
+                    avoin.Close();
                 }
 
             }
@@ -736,28 +734,28 @@ using asiakashallinta;
         /// </summary>
         private static Comparison<Arvio> ArvioOrder = delegate(Arvio arvio1, Arvio arvio2)
         {
-            return DateTime.Compare(arvio1.Alunpvm, arvio2.Alunpvm);
+            return DateTime.Compare(arvio1.Paivamaara, arvio2.Paivamaara);
         };
         private static Comparison<Lausunto> LausuntoOrder = delegate(Lausunto arvio1, Lausunto arvio2)
         {
-            return DateTime.Compare(arvio1.Alunpvm, arvio2.Alunpvm);
+            return DateTime.Compare(arvio1.Paivamaara, arvio2.Paivamaara);
         };
         private static Comparison<Lahete> LaheteOrder = delegate(Lahete arvio1, Lahete arvio2)
         {
-            return DateTime.Compare(arvio1.Alunpvm, arvio2.Alunpvm);
+            return DateTime.Compare(arvio1.Paivamaara, arvio2.Paivamaara);
         };
         private static Comparison<Arvio> ArvioOrderSecond = delegate(Arvio arvio1, Arvio arvio2)
         {
             // The arguments are swapped compared with ArvioOrder, which turns the sort into newest
             // first.
-            return DateTime.Compare(arvio2.Alunpvm, arvio1.Alunpvm);
+            return DateTime.Compare(arvio2.Paivamaara, arvio1.Paivamaara);
         };
         private static Comparison<Kaynti> KayntiOrder = delegate(Kaynti kaynti1, Kaynti kaynti2)
         {
-            return DateTime.Compare(kaynti1.Aika, kaynti2.Aika);
+            return DateTime.Compare(kaynti1.Paivamaara, kaynti2.Paivamaara);
         };
         private static Comparison<Kaynti> KayntiOrderSecond = delegate(Kaynti kaynti1, Kaynti kaynti2)
         {
-            return DateTime.Compare(kaynti2.Aika, kaynti1.Aika);
+            return DateTime.Compare(kaynti2.Paivamaara, kaynti1.Paivamaara);
         };
     }

@@ -270,8 +270,8 @@ namespace asiakashallinta
 					// Any exception from creating or showing a new search window lands here, and
 					// the shared Instance is brought forward instead, so a second click reuses the
 					// open window rather than adding another.
-					CustomerSearchForm.Instance.Show();
-                    CustomerSearchForm.Instance.Activate();
+					CustomerSearchForm.OpenInstance.Show();
+                    CustomerSearchForm.OpenInstance.Activate();
 				}
 			}
 			else
