@@ -201,4 +201,5 @@ public static class ServiceFactory
     public static IPalvelutyyppiDAO GetPalvelutyyppiDAO() { return new PalvelutyyppiLokaaliDAO(); }
     public static IToimenpideDAO annaToimenpideDAO() { return new ToimenpideLokaaliDAO(); }
     public static IGeneerinenDAO<T> annaGeneerinenDAO<T>() where T : Tietotyyppi, new() { return new GeneerinenLokaaliDAO<T>(); }
+    public static IMuistioDAO annaMuistioDAO() { return new MuistioLokaaliDAO(); }
 }

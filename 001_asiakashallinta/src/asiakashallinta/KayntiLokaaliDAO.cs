@@ -36,7 +36,7 @@ namespace asiakashallinta
         public List<Kaynti> haeSanalla( string[] sanat )
         {
             TableGateway lh = new TableGateway( "kaynnit" );
-            DataTable rivit = lh.Query( muodostaHakustring( sanat ) + " and (kaynti.poistettu=0)" );
+            DataTable rivit = lh.Query( "select * " + muodostaHakustring( sanat ) + " and (kaynti.poistettu=0)" );
 
             return AppUtilities.DataTableToKayntiList( rivit );
         }
