@@ -382,6 +382,13 @@ public partial class CustomerForm : BrivavikForm
 			}
 		}
 
+		// lähetteiden koodit näytetään tiedostoista luetuilla nimillä
+		if (LicenseForm.Option2Enabled && Diagnoosi.Diagnoosit.Count == 0)
+		{
+			Diagnoosi.lueDiagnoosit();
+			Toimenpide.lueToimenpiteet();
+		}
+
 		FormShown = true;
 
 		if (asiakas != null)

@@ -229,7 +229,7 @@ public class ReferralService : IReferralService
                     ////////////////////////////////////////
                     // Valitsi yksittäisen lisäpalvelun   ///
                     ////////////////////////////////////////
-                    if (ptpide.Lisapalvelu_id != 0)
+                    if (ptpide.Lisapalvelu_id != 0 && !oliLaskutettu)
                     {
                         foreach (Lisapalvelu lisa in lisatiedotLaskutetut)
                         {

@@ -135,8 +135,17 @@ namespace asiakashallinta
 			string lahete_date = lahete.Paivamaara.ToShortDateString();
 			tulostin.DrawString(lahete_date, font, brush, 149, 71);
 			
-			//asiakkaan tarkastusikä
-			string ika = "10";
+			//asiakkaan tarkastusikä lähetteen päivänä henkilötunnuksesta (ppkkvv-, +, A)
+			string ika = "";
+			DateTime syntynyt;
+			string hetu = (asiakas.Teksti5 == null ? "" : asiakas.Teksti5.Trim());
+			if(hetu.Length == 11 && "+-A".IndexOf(hetu[6]) >= 0 && DateTime.TryParseExact(hetu.Substring(0, 4)
+				+ (hetu[6] == '+' ? "18" : hetu[6] == '-' ? "19" : "20") + hetu.Substring(4, 2), "ddMMyyyy", null, System.Globalization.DateTimeStyles.None, out syntynyt))
+			{
+				int vuodet = lahete.Paivamaara.Year - syntynyt.Year;
+				if(lahete.Paivamaara.Date < syntynyt.AddYears(vuodet).Date) vuodet--;
+				ika = vuodet.ToString();
+			}
 			tulostin.DrawString(ika, font, brush, 172, 71);
 						
 			//toimenpidetaulukon täyttäminen
@@ -320,7 +329,7 @@ namespace asiakashallinta
 			IReferralService lt = ServiceFactory.GetReferralService();
 			asiakkaanLahetteet = lt.haeAsiakkaanLahetteet(asiakas.Asiakas_id);
 			
-			if(asiakkaanLahetteet != null)
+			if(asiakkaanLahetteet.Count > 0)
 			{
 				comboBox_lahetteet.DataSource = asiakkaanLahetteet;
 			}
@@ -501,13 +510,9 @@ namespace asiakashallinta
 			
 			//Lasketaan omavastuumäärä ja korvausten määrä lähetteellä
 			IReferralService al = ServiceFactory.GetReferralService();
-			double omavastuu = (comboBox_lahetteet.SelectedItem as Lahete).Omavastuu;
-			// Remaining deductible = referral deductible − the amount returned here. For example,
-			// 50 − 20 leaves 30.
-			double maksettuOmavastuu = (double)al.annaMaksamatonOmavastuu((comboBox_lahetteet.SelectedItem as Lahete).Lahete_id);
-			
-			//Paljonko omavastuuta on maksettu?
-			double jaljellaOlevaOmavastuu = omavastuu - maksettuOmavastuu;
+			// The referral service returns the deductible still unpaid (deductible less the
+			// reimbursements already billed, at least 0). For example, 50 − 20 leaves 30.
+			double jaljellaOlevaOmavastuu = (double)al.annaMaksamatonOmavastuu((comboBox_lahetteet.SelectedItem as Lahete).Lahete_id);
 			
 			//laskutetun määrä toimenpiteiden hinnasta (korvausYht) = 100% ja omavastuun määrä = 0%
 			double korvausminus = (korvausYht - jaljellaOlevaOmavastuu)*(double)Settings.Korvausprosentti;

@@ -14,8 +14,9 @@ namespace asiakashallinta {
 			// texts that this replaces.
 			paivitaTekstit();
 			
+			textKuvaus.Text = ex.ToString();
 			// ToString includes inner exceptions, so a SocketException nested anywhere in the
-			// chain is detected by its type name.
+			// chain is detected by its type name; the connection hint then replaces the text.
 			if(ex.ToString().Contains("System.Net.Sockets.SocketException")) {
 				textKuvaus.Text = Translator.Translate("Huomiolomake", "tod_nak_yhteysvirhe");
 			}

@@ -54,10 +54,11 @@ namespace asiakashallinta
             {
                 foreach (Lahete lahete in lahetteet)
                 {
-                    // The time of day is dropped, so the test compares whole days against now.
+                    // The time of day is dropped, so the test compares whole days against now: a
+                    // referral is valid until its date plus Settings.Voimassaolo months.
                     DateTime voimassa = new DateTime(lahete.Paivamaara.Year, lahete.Paivamaara.Month, lahete.Paivamaara.Day);
-                    voimassa.AddMonths(Settings.Voimassaolo);
-                    if (voimassa.CompareTo(DateTime.Now) <= 0 && ltp.Lahete_id == lahete.Lahete_id
+                    voimassa = voimassa.AddMonths(Settings.Voimassaolo);
+                    if (voimassa.CompareTo(DateTime.Now) >= 0 && ltp.Lahete_id == lahete.Lahete_id
                         && ltp.Poistettu == 0 && lahete.Poistettu == 0)
                     {
                         tulos.Add(ltp);

@@ -55,9 +55,9 @@ namespace asiakashallinta
                 {
                     // tarkistetaan onko voimassa
                     DateTime loppu = new DateTime(lahete.Paivamaara.Year, lahete.Paivamaara.Month, lahete.Paivamaara.Day);
-                    loppu.AddMonths(Settings.Voimassaolo);
+                    loppu = loppu.AddMonths(Settings.Voimassaolo);
 
-                    if (loppu.CompareTo(DateTime.Now) <= 0)
+                    if (loppu.CompareTo(DateTime.Now) >= 0)
                     {
 
                         // Both the procedure and its referral must have Poistettu 0 for the
