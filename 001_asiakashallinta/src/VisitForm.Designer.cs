@@ -41,6 +41,8 @@ partial class VisitForm
 		this.text_teksti1 = new System.Windows.Forms.TextBox();
 		this.label_teksti2 = new System.Windows.Forms.Label();
 		this.text_teksti2 = new System.Windows.Forms.TextBox();
+		this.label_toimenpiteet = new System.Windows.Forms.Label();
+		this.checkedList_toimenpiteet = new System.Windows.Forms.CheckedListBox();
 		this.button_myy_tuotteita = new System.Windows.Forms.Button();
 		this.button_poista = new System.Windows.Forms.Button();
 		this.button_tallenna = new System.Windows.Forms.Button();
@@ -161,7 +163,7 @@ partial class VisitForm
 		this.text_teksti1.ScrollBars = System.Windows.Forms.ScrollBars.Vertical;
 		this.text_teksti1.Location = new System.Drawing.Point(12, 215);
 		this.text_teksti1.Name = "text_teksti1";
-		this.text_teksti1.Size = new System.Drawing.Size(484, 80);
+		this.text_teksti1.Size = new System.Drawing.Size(736, 80);
 		this.text_teksti1.TabIndex = 7;
 		// 
 		// label_teksti2
@@ -178,8 +180,24 @@ partial class VisitForm
 		this.text_teksti2.ScrollBars = System.Windows.Forms.ScrollBars.Vertical;
 		this.text_teksti2.Location = new System.Drawing.Point(12, 325);
 		this.text_teksti2.Name = "text_teksti2";
-		this.text_teksti2.Size = new System.Drawing.Size(484, 80);
+		this.text_teksti2.Size = new System.Drawing.Size(736, 80);
 		this.text_teksti2.TabIndex = 8;
+		// 
+		// label_toimenpiteet
+		// 
+		this.label_toimenpiteet.Location = new System.Drawing.Point(512, 15);
+		this.label_toimenpiteet.Name = "label_toimenpiteet";
+		this.label_toimenpiteet.Size = new System.Drawing.Size(230, 20);
+		this.label_toimenpiteet.Text = "label_toimenpiteet";
+		// 
+		// checkedList_toimenpiteet
+		// 
+		this.checkedList_toimenpiteet.Anchor = ((System.Windows.Forms.AnchorStyles)((System.Windows.Forms.AnchorStyles.Top | System.Windows.Forms.AnchorStyles.Right)));
+		this.checkedList_toimenpiteet.CheckOnClick = true;
+		this.checkedList_toimenpiteet.Location = new System.Drawing.Point(512, 35);
+		this.checkedList_toimenpiteet.Name = "checkedList_toimenpiteet";
+		this.checkedList_toimenpiteet.Size = new System.Drawing.Size(236, 150);
+		this.checkedList_toimenpiteet.TabIndex = 9;
 		// 
 		// button_myy_tuotteita
 		// 
@@ -187,7 +205,7 @@ partial class VisitForm
 		this.button_myy_tuotteita.Location = new System.Drawing.Point(12, 420);
 		this.button_myy_tuotteita.Name = "button_myy_tuotteita";
 		this.button_myy_tuotteita.Size = new System.Drawing.Size(120, 33);
-		this.button_myy_tuotteita.TabIndex = 9;
+		this.button_myy_tuotteita.TabIndex = 10;
 		this.button_myy_tuotteita.Text = "button_myy_tuotteita";
 		this.button_myy_tuotteita.Click += new System.EventHandler(this.Button_myy_tuotteitaClick);
 		// 
@@ -195,10 +213,10 @@ partial class VisitForm
 		// 
 		this.button_poista.Anchor = ((System.Windows.Forms.AnchorStyles)((System.Windows.Forms.AnchorStyles.Bottom | System.Windows.Forms.AnchorStyles.Right)));
 		this.button_poista.Visible = false;
-		this.button_poista.Location = new System.Drawing.Point(150, 420);
+		this.button_poista.Location = new System.Drawing.Point(402, 420);
 		this.button_poista.Name = "button_poista";
 		this.button_poista.Size = new System.Drawing.Size(107, 33);
-		this.button_poista.TabIndex = 10;
+		this.button_poista.TabIndex = 11;
 		this.button_poista.Text = "button_poista";
 		this.button_poista.Click += new System.EventHandler(this.Button_poistaClick);
 		// 
@@ -208,10 +226,10 @@ partial class VisitForm
 		this.button_tallenna.BackColor = System.Drawing.Color.Lime;
 		this.button_tallenna.Font = new System.Drawing.Font("Tahoma", 9.75F, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
 		this.button_tallenna.UseVisualStyleBackColor = false;
-		this.button_tallenna.Location = new System.Drawing.Point(270, 420);
+		this.button_tallenna.Location = new System.Drawing.Point(522, 420);
 		this.button_tallenna.Name = "button_tallenna";
 		this.button_tallenna.Size = new System.Drawing.Size(107, 33);
-		this.button_tallenna.TabIndex = 11;
+		this.button_tallenna.TabIndex = 12;
 		this.button_tallenna.Text = "button_tallenna";
 		this.button_tallenna.Click += new System.EventHandler(this.Button_tallennaClick);
 		// 
@@ -221,20 +239,22 @@ partial class VisitForm
 		this.button_sulje.BackColor = System.Drawing.Color.RoyalBlue;
 		this.button_sulje.Font = new System.Drawing.Font("Tahoma", 9.75F, System.Drawing.FontStyle.Bold, System.Drawing.GraphicsUnit.Point, ((byte)(0)));
 		this.button_sulje.UseVisualStyleBackColor = false;
-		this.button_sulje.Location = new System.Drawing.Point(389, 420);
+		this.button_sulje.Location = new System.Drawing.Point(641, 420);
 		this.button_sulje.Name = "button_sulje";
 		this.button_sulje.Size = new System.Drawing.Size(107, 33);
-		this.button_sulje.TabIndex = 12;
+		this.button_sulje.TabIndex = 13;
 		this.button_sulje.Text = "button_sulje";
 		this.button_sulje.Click += new System.EventHandler(this.Button_suljeClick);
 		// 
 		// VisitForm
 		// 
-		this.ClientSize = new System.Drawing.Size(508, 465);
+		this.ClientSize = new System.Drawing.Size(760, 465);
 		this.Controls.Add(this.button_sulje);
 		this.Controls.Add(this.button_tallenna);
 		this.Controls.Add(this.button_poista);
 		this.Controls.Add(this.button_myy_tuotteita);
+		this.Controls.Add(this.checkedList_toimenpiteet);
+		this.Controls.Add(this.label_toimenpiteet);
 		this.Controls.Add(this.text_teksti2);
 		this.Controls.Add(this.label_teksti2);
 		this.Controls.Add(this.text_teksti1);
@@ -253,7 +273,7 @@ partial class VisitForm
 		this.Controls.Add(this.text_asiakas);
 		this.Controls.Add(this.label_asiakas);
 		this.Icon = ((System.Drawing.Icon)(resources.GetObject("$this.Icon")));
-		this.MinimumSize = new System.Drawing.Size(524, 504);
+		this.MinimumSize = new System.Drawing.Size(776, 504);
 		this.Name = "VisitForm";
 		this.Text = "Käynti";
 		this.FormClosed += new System.Windows.Forms.FormClosedEventHandler(this.KayntilomakeFormClosed);
@@ -277,6 +297,8 @@ partial class VisitForm
 	private System.Windows.Forms.TextBox text_teksti1;
 	private System.Windows.Forms.Label label_teksti2;
 	private System.Windows.Forms.TextBox text_teksti2;
+	private System.Windows.Forms.Label label_toimenpiteet;
+	private System.Windows.Forms.CheckedListBox checkedList_toimenpiteet;
 	private System.Windows.Forms.Button button_myy_tuotteita;
 	private System.Windows.Forms.Button button_poista;
 	private System.Windows.Forms.Button button_tallenna;

@@ -27,6 +27,8 @@ public partial class VisitForm : BrivavikForm
 	private List<Tyontekija> tyontekijat = new List<Tyontekija>();
 	private List<Toimipiste> toimipisteet = new List<Toimipiste>();
 	private List<Palvelu> palvelut = new List<Palvelu>();
+	// asiakkaan voimassa olevien lähetteiden toimenpiteet, joista käynnillä tehdyt rastitetaan
+	private List<LahetteenToimenpide> lahetteenToimenpiteet = new List<LahetteenToimenpide>();
 
 	public VisitForm()
 	{
@@ -72,6 +74,7 @@ public partial class VisitForm : BrivavikForm
 		label_hinta.Text = Translator.Translate("Kayntilomake", "label_hinta");
 		label_teksti1.Text = Translator.Translate("Kayntilomake", "label_teksti1");
 		label_teksti2.Text = Translator.Translate("Kayntilomake", "label_teksti2");
+		label_toimenpiteet.Text = Translator.Translate("Kayntilomake", "label_toimenpiteet");
 		button_myy_tuotteita.Text = Translator.Translate("Kayntilomake", "button_myy_tuotteita");
 		button_poista.Text = Translator.Translate("Kayntilomake", "button_poista");
 		button_tallenna.Text = Translator.Translate("Kayntilomake", "button_tallenna");
@@ -140,6 +143,20 @@ public partial class VisitForm : BrivavikForm
 		text_teksti1.Text = vanha.Teksti1;
 		text_teksti2.Text = vanha.Teksti2;
 		button_poista.Visible = true;
+
+		// tallennetun käynnin toimenpiteet näytetään, mutta niitä ei muuteta
+		try
+		{
+			foreach (PalvelunToimenpide pt in ServiceFactory.annaPalvelunToimenpideDAO().annaKaynninPalvelunToimenpiteet(vanha.Kaynti_id))
+			{
+				checkedList_toimenpiteet.Items.Add(pt.Koodi + " " + pt.Nimi, true);
+			}
+		}
+		catch (Exception ex)
+		{
+			log.Error(ex.ToString());
+		}
+		checkedList_toimenpiteet.Enabled = false;
 	}
 
 	/// <summary>
@@ -149,6 +166,27 @@ public partial class VisitForm : BrivavikForm
 	{
 		asiakas = valittu;
 		text_asiakas.Text = (asiakas == null ? "" : asiakas.ToString());
+
+		// uudelle käynnille tarjotaan asiakkaan voimassa olevien lähetteiden toimenpiteet
+		checkedList_toimenpiteet.Items.Clear();
+		lahetteenToimenpiteet.Clear();
+		if (asiakas != null && kaynti == null)
+		{
+			try
+			{
+				lahetteenToimenpiteet = ServiceFactory.annaLahetteenToimenpideDAO().annaAsiakkaanLahetteenToimenpiteet(asiakas.Asiakas_id);
+			}
+			catch (Exception ex)
+			{
+				log.Error(ex.ToString());
+				Huomiolomake hl = new Huomiolomake(ex);
+				hl.ShowDialog();
+			}
+			foreach (LahetteenToimenpide lt in lahetteenToimenpiteet)
+			{
+				checkedList_toimenpiteet.Items.Add(lt.Koodi + " " + lt.Nimi);
+			}
+		}
 	}
 
 	/// <summary>
@@ -277,7 +315,28 @@ public partial class VisitForm : BrivavikForm
 			lt.Selite = "";
 			lt.Hinta = kaynti.Kokonaishinta;
 			lt.Alv = palvelu.Alv;
-			ServiceFactory.GetBillingTransactionService().tallenna(lt);
+			IBillingTransactionService laskutapahtumat = ServiceFactory.GetBillingTransactionService();
+			laskutapahtumat.tallenna(lt);
+
+			// käynnillä tehdyt lähetteen toimenpiteet: palvelun toimenpide ja sen laskutapahtuma
+			// (tyyppi 7) käynnin laskutapahtuman alle
+			IPalvelunToimenpideDAO palvelunToimenpiteet = ServiceFactory.annaPalvelunToimenpideDAO();
+			foreach (int i in checkedList_toimenpiteet.CheckedIndices)
+			{
+				PalvelunToimenpide pt = new PalvelunToimenpide(lahetteenToimenpiteet[i]);
+				pt.Kaynti_id = kaynti.Kaynti_id;
+				palvelunToimenpiteet.tallenna(pt);
+
+				Laskutapahtuma toimenpiteenTapahtuma = new Laskutapahtuma();
+				toimenpiteenTapahtuma.Tyyppi = 7;
+				toimenpiteenTapahtuma.Lasku_id = 0;
+				toimenpiteenTapahtuma.Tapahtuma_id = pt.Id;
+				toimenpiteenTapahtuma.Isanta_id = lt.Laskutapahtuma_id;
+				toimenpiteenTapahtuma.Asiakas_id = kaynti.Asiakas_id;
+				toimenpiteenTapahtuma.MaaraYht = 1.0;
+				toimenpiteenTapahtuma.Selite = pt.Koodi + " " + pt.Nimi;
+				laskutapahtumat.tallenna(toimenpiteenTapahtuma);
+			}
 
 			Toimipiste toimipiste = toimipisteet[combo_toimipiste.SelectedIndex];
 			Tyontekija tyontekija = tyontekijat[combo_tyontekija.SelectedIndex];
