@@ -242,7 +242,7 @@ public class CustomerFormPresenter {
 
                 lomake.Close();
             } else if (myyntilomake != null) {
-                myyntilomake.paivitaAsiakas(asiakas);
+                myyntilomake.SetCustomer(asiakas);
 
                 lomake.Close();
             } else if (laskulomake != null) {
@@ -353,7 +353,7 @@ public class CustomerFormPresenter {
                 liittyy.SetCustomer(asiakas);
                 lomake.Close();
             } else if (myyntilomake != null) {
-                myyntilomake.paivitaAsiakas(asiakas);
+                myyntilomake.SetCustomer(asiakas);
 
                 lomake.Close();
             } else if (laskulomake != null) {
