@@ -44,7 +44,8 @@ namespace asiakashallinta
 			this.dataGrid_muistio.Name = "dataGrid_muistio";
 			this.dataGrid_muistio.Size = new System.Drawing.Size(660, 360);
 			this.dataGrid_muistio.TabIndex = 0;
-			this.dataGrid_muistio.CellParsing += new System.Windows.Forms.DataGridViewCellParsingEventHandler(this.DataGrid_muistioCellParsing);
+			this.dataGrid_muistio.CellBeginEdit += new System.Windows.Forms.DataGridViewCellCancelEventHandler(this.DataGrid_muistioCellBeginEdit);
+			this.dataGrid_muistio.CellValueChanged += new System.Windows.Forms.DataGridViewCellEventHandler(this.DataGrid_muistioCellValueChanged);
 			this.dataGrid_muistio.DataBindingComplete += new System.Windows.Forms.DataGridViewBindingCompleteEventHandler(this.DataGrid_muistioDataBindingComplete);
 			// 
 			// button_lisaa_rivi

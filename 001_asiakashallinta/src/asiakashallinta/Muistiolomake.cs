@@ -65,24 +65,34 @@ namespace asiakashallinta
 		}
 
 		/// <summary>
-		/// Muokattu teksti kirjoitetaan rivin omaan soluun, jotta solu säilyttää sarake- ja
-		/// rivitunnuksensa ja tallentuu päivityksenä.
+		/// Muokattavan solun alkuperäinen olio: sillä on sarake- ja rivitunnuksensa.
 		/// </summary>
-		void DataGrid_muistioCellParsing(object sender, DataGridViewCellParsingEventArgs e)
+		private MuistionSolu muokattava;
+
+		void DataGrid_muistioCellBeginEdit(object sender, DataGridViewCellCancelEventArgs e)
 		{
-			if (e.ColumnIndex < 2)
+			muokattava = dataGrid_muistio.Rows[e.RowIndex].Cells[e.ColumnIndex].Value as MuistionSolu;
+		}
+
+		/// <summary>
+		/// Tekstistä muunnettu uusi solu korvataan alkuperäisellä, johon muokattu teksti
+		/// kirjoitetaan, jotta solu tallentuu päivityksenä oikeaan sarakkeeseen ja riviin.
+		/// </summary>
+		void DataGrid_muistioCellValueChanged(object sender, DataGridViewCellEventArgs e)
+		{
+			if (e.RowIndex < 0 || e.ColumnIndex < 2 || muokattava == null)
 			{
 				return;
 			}
-			MuistionSolu solu = muistio.DefaultView[e.RowIndex].Row[e.ColumnIndex] as MuistionSolu;
-			if (solu == null)
+			MuistionSolu uusi = dataGrid_muistio.Rows[e.RowIndex].Cells[e.ColumnIndex].Value as MuistionSolu;
+			if (uusi != null && uusi != muokattava)
 			{
-				return;
+				MuistionSolu solu = muokattava;
+				muokattava = null;
+				solu.Arvo = uusi.Arvo;
+				solu.muokattu = true;
+				dataGrid_muistio.Rows[e.RowIndex].Cells[e.ColumnIndex].Value = solu;
 			}
-			solu.Arvo = (e.Value == null ? "" : e.Value.ToString());
-			solu.muokattu = true;
-			e.Value = solu;
-			e.ParsingApplied = true;
 		}
 
 		void Button_lisaa_riviClick(object sender, EventArgs e)
