@@ -1,0 +1,506 @@
+using System;
+using System.Collections.Generic;
+using System.Data;
+using System.Drawing;
+using System.Drawing.Printing;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using asiakashallinta;
+using Xunit;
+
+/// <summary>
+/// Customers, visits and clinical records (jobs C1-C12) on the local database: the forms are
+/// driven through their own handlers with their controls filled in, and every MessageBoxEx
+/// dialog is answered by a timer that presses the named button.
+/// </summary>
+public class CustomersVisitsTests : IDisposable
+{
+    static Tyontekija terapeutti;
+    static Palvelu palvelu;
+
+    readonly Form paaikkuna;
+
+    public CustomersVisitsTests()
+    {
+        Testiymparisto.Alusta();
+        if (MainForm.Instance == null)
+            new MainForm();
+        if (terapeutti == null)
+        {
+            terapeutti = new Tyontekija { Etunimi = "Tuula", Sukunimi = "Asiakastesti" };
+            ServiceFactory.GetEmployeeRepository().tallenna(terapeutti);
+            ServiceFactory.GetToimipisteDAO().tallenna(new Toimipiste { Nimi = "Asiakastestin toimipiste" });
+            palvelu = new Palvelu { Nimi = "Fysioterapia 45 min", Hinta = 55 };
+            ServiceFactory.annaPalveluDAO().tallenna(palvelu);
+        }
+        paaikkuna = new Form();
+        paaikkuna.IsMdiContainer = true;
+        paaikkuna.Show();
+    }
+
+    public void Dispose()
+    {
+        foreach (Form f in new List<Form>(paaikkuna.MdiChildren))
+            f.Close();
+        paaikkuna.Close();
+        paaikkuna.Dispose();
+    }
+
+    static object Kentta(object o, string nimi)
+    {
+        return o.GetType().GetField(nimi, BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.Public).GetValue(o);
+    }
+
+    static void Paina(object o, string kasittelija)
+    {
+        o.GetType().GetMethod(kasittelija, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(o, new object[] { null, EventArgs.Empty });
+    }
+
+    static void Odota()
+    {
+        for (int i = 0; i < 10; i++) { Application.DoEvents(); System.Threading.Thread.Sleep(5); }
+    }
+
+    static T Avoin<T>() where T : Form
+    {
+        foreach (Form f in Application.OpenForms) if (f is T) return (T)f;
+        return null;
+    }
+
+    /// <summary>Prints a document's pages into bitmaps and returns how many pages there were.</summary>
+    static int Tulosta(object lomake, string kasittelija)
+    {
+        MethodInfo m = lomake.GetType().GetMethod(kasittelija, BindingFlags.NonPublic | BindingFlags.Instance);
+        int sivut = 0;
+        bool lisaa = true;
+        while (lisaa && sivut < 50)
+        {
+            using (Bitmap kuva = new Bitmap(850, 1100))
+            using (Graphics g = Graphics.FromImage(kuva))
+            {
+                PrintPageEventArgs e = new PrintPageEventArgs(g, new Rectangle(100, 100, 650, 900), new Rectangle(0, 0, 850, 1100), new PageSettings());
+                m.Invoke(lomake, new object[] { null, e });
+                lisaa = e.HasMorePages;
+                sivut++;
+            }
+        }
+        return sivut;
+    }
+
+    CustomerForm UusiKortti()
+    {
+        CustomerForm kortti = new CustomerForm();
+        kortti.MdiParent = paaikkuna;
+        kortti.OpenNew();
+        Odota();
+        return kortti;
+    }
+
+    Asiakas TallennaAsiakas(string etunimi, string sukunimi, string hetu)
+    {
+        Asiakas a = new Asiakas();
+        a.Etunimi = etunimi; a.Sukunimi = sukunimi; a.Teksti5 = hetu;
+        new CustomerDao().tallenna(a);
+        return a;
+    }
+
+    static List<Asiakas> Hae(string nimi)
+    {
+        return new CustomerDao().haeSanalla(new string[] { nimi }, 0, new List<int>());
+    }
+
+    [Fact]
+    public void NewCustomerIsSavedAndFoundAgainInTheSearch()
+    {
+        CustomerForm kortti = UusiKortti();
+        ((TextBox)Kentta(kortti, "boxi_etunimi")).Text = "Aino";
+        ((TextBox)Kentta(kortti, "boxi_sukunimi")).Text = "Hakulainen";
+        ((TextBox)Kentta(kortti, "boxi_puhelinnumero")).Text = "040 123 4567";
+        Dialogit.Vastaa("sulje");
+        Paina(kortti, "Nappula_talletaClick");
+        Odota();
+
+        Assert.True(kortti.IsDisposed);
+        CustomerSearchForm haku = CustomerSearchForm.OpenInstance ?? new CustomerSearchForm();
+        haku.MdiParent = paaikkuna;
+        haku.Show();
+        ((TextBox)Kentta(haku, "boxi_hakuteksti")).Text = "Hakulainen";
+        Paina(haku, "Nappula_haeClick");
+        Odota();
+        DataGridView taulukko = (DataGridView)Kentta(haku, "dataGrid_asiakas");
+        Assert.Equal(1, taulukko.Rows.Count);
+        Assert.Equal("040 123 4567", Hae("Hakulainen")[0].Puhelinnumero);
+        haku.Close();
+    }
+
+    [Fact]
+    public void MissingNamesAndAUsedPersonalIdAreRefused()
+    {
+        TallennaAsiakas("Ville", "Vanha", "121270-111H");
+        CustomerForm kortti = UusiKortti();
+        ((TextBox)Kentta(kortti, "boxi_sukunimi")).Text = "Nimeton";
+        Dialogit.Vastaa("ok");
+        Paina(kortti, "Nappula_talletaClick");
+        Odota();
+        Assert.Empty(Hae("Nimeton"));
+
+        ((TextBox)Kentta(kortti, "boxi_etunimi")).Text = "Toinen";
+        ((TextBox)Kentta(kortti, "boxi_syntymavuosi")).Text = "121270-111H";
+        List<string> tekstit = Dialogit.Vastaa("ok");
+        Paina(kortti, "Nappula_talletaClick");
+        Odota();
+        Assert.Empty(Hae("Nimeton"));
+        Assert.Equal(Translator.Translate("Asiakaslomake", "vanha_henkilotunnus"), tekstit.Single());
+        kortti.Close();
+    }
+
+    [Fact]
+    public void SuggestionsWhileTypingListSimilarCustomers()
+    {
+        TallennaAsiakas("Ennustettava", "Esimerkki", "");
+        CustomerForm kortti = UusiKortti();
+        ((TextBox)Kentta(kortti, "boxi_etunimi")).Text = "Ennust";
+        Odota();
+        ListBox ehdotukset = (ListBox)Kentta(kortti, "boxi_asiakaslista");
+        Assert.Equal(1, ehdotukset.Items.Count);
+        Assert.Contains("Ennustettava Esimerkki", ehdotukset.GetItemText(ehdotukset.Items[0]));
+
+        // A double-click opens the suggested customer in the card.
+        ehdotukset.SelectedIndex = 0;
+        Paina(kortti, "asiakasListaTuplaClick");
+        Odota();
+        Assert.Equal("Esimerkki", ((TextBox)Kentta(kortti, "boxi_sukunimi")).Text);
+        kortti.Close();
+    }
+
+    [Fact]
+    public void CustomerIsDeletedAndRestoredFromTheCard()
+    {
+        Asiakas a = TallennaAsiakas("Poistuva", "Poistola", "");
+        CustomerForm kortti = new CustomerForm();
+        kortti.MdiParent = paaikkuna;
+        kortti.OpenExistingCustomer(a);
+        Odota();
+        Dialogit.Vastaa("kylla");
+        Paina(kortti, "Nappula_poistaClick");
+        Odota();
+        Assert.Equal(1, new CustomerDao().annaAsiakas(a.Asiakas_id).Poistettu);
+
+        kortti = new CustomerForm();
+        kortti.MdiParent = paaikkuna;
+        kortti.OpenExistingCustomer(new CustomerDao().annaAsiakas(a.Asiakas_id));
+        Odota();
+        Assert.Equal(Translator.Translate("Asiakaslomake", "button_palauta"), ((Button)Kentta(kortti, "nappula_tallenna")).Text);
+        Dialogit.Vastaa("sulje");
+        Paina(kortti, "Nappula_talletaClick");
+        Odota();
+        Assert.Equal(0, new CustomerDao().annaAsiakas(a.Asiakas_id).Poistettu);
+    }
+
+    [Fact]
+    public void DemoInstallRefusesCustomersPastItsLimit()
+    {
+        TableGateway asiakkaat = new TableGateway("asiakkaat");
+        while (asiakkaat.CountRows() < LicenseForm.DemoCustomerLimit)
+            TallennaAsiakas("Demo", "Rajatesti", "");
+        try
+        {
+            CustomerForm kortti = UusiKortti();
+            ((TextBox)Kentta(kortti, "boxi_etunimi")).Text = "Yksi";
+            ((TextBox)Kentta(kortti, "boxi_sukunimi")).Text = "Liikaa";
+            // The limit is told in a plain MessageBox, which is closed once it shows.
+            System.Threading.Thread sulkija = new System.Threading.Thread(delegate ()
+            {
+                for (int i = 0; i < 500; i++)
+                {
+                    Form ilmoitus = Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.GetType().Name == "MessageBoxForm" && f.Visible);
+                    if (ilmoitus != null) { ilmoitus.Invoke((MethodInvoker)ilmoitus.Close); return; }
+                    System.Threading.Thread.Sleep(20);
+                }
+            });
+            sulkija.IsBackground = true;
+            sulkija.Start();
+            Paina(kortti, "Nappula_talletaClick");
+            Odota();
+            Assert.Empty(Hae("Liikaa"));
+        }
+        finally
+        {
+            asiakkaat.Delete("sukunimi = 'Rajatesti'");
+        }
+    }
+
+    [Fact]
+    public void VisitMadeFromABookingCarriesItsDataAndIsEditedAndDeleted()
+    {
+        Asiakas a = TallennaAsiakas("Kalle", "Kavija", "");
+        DateTime alkaa = new DateTime(2026, 3, 5, 10, 30, 0);
+        VisitForm lomake = new VisitForm();
+        lomake.MdiParent = paaikkuna;
+        lomake.OpenNew();
+        lomake.ladataTiedot(a.Asiakas_id, terapeutti.Tyontekija_id, ServiceFactory.GetBranches(true)[0].Toimipiste_id, palvelu.Palvelu_id, 77, alkaa, 49.5);
+        Odota();
+        Dialogit.Vastaa("sulje");
+        Paina(lomake, "Button_tallennaClick");
+        Odota();
+
+        List<Kaynti> kaynnit = ServiceFactory.annaKayntiDAO().haeAsiakkaalla(a.Asiakas_id);
+        Assert.Single(kaynnit);
+        Kaynti k = kaynnit[0];
+        Assert.Equal(terapeutti.Tyontekija_id, k.Tyontekija_id);
+        Assert.Equal(palvelu.Palvelu_id, k.Palvelu_id);
+        Assert.Equal(alkaa, k.Paivamaara);
+        Assert.Equal(49.5, k.Kokonaishinta);
+        Assert.Equal(77, k.Luku2);
+        // The visit gets its unbilled invoice line.
+        Assert.Single(new BillingTransactionService2().haeKaynnilla(k.Kaynti_id));
+
+        // A price that does not parse is refused, then a good one is saved over the old.
+        VisitForm muokkaus = new VisitForm();
+        muokkaus.MdiParent = paaikkuna;
+        muokkaus.alustaVanha(k);
+        Odota();
+        ((TextBox)Kentta(muokkaus, "text_hinta")).Text = "kymppi";
+        List<string> virhe = Dialogit.Vastaa("ok");
+        Paina(muokkaus, "Button_tallennaClick");
+        Odota();
+        Assert.Equal(49.5, ServiceFactory.annaKayntiDAO().annaKaynti(k.Kaynti_id).Kokonaishinta);
+        Assert.Contains(Translator.Translate("Kaynti", "virheellinen_hinta"), virhe.Single());
+        ((TextBox)Kentta(muokkaus, "text_hinta")).Text = "60,25";
+        Dialogit.Vastaa("tarkastele");
+        Paina(muokkaus, "Button_tallennaClick");
+        Odota();
+        Assert.Equal(60.25, ServiceFactory.annaKayntiDAO().annaKaynti(k.Kaynti_id).Kokonaishinta);
+
+        // "tarkastele" opened the saved visit in a new window of the main window; delete it from there.
+        VisitForm avattu = MainForm.Instance.MdiChildren.OfType<VisitForm>().FirstOrDefault();
+        Assert.NotNull(avattu);
+        Dialogit.Vastaa("kylla");
+        Paina(avattu, "Button_poistaClick");
+        Odota();
+        Assert.Empty(ServiceFactory.annaKayntiDAO().haeAsiakkaalla(a.Asiakas_id));
+        avattu.Close();
+    }
+
+    [Fact]
+    public void VisitSearchFindsByCustomerAndByTherapistWithinTheDates()
+    {
+        Asiakas a = TallennaAsiakas("Hilda", "Hakutesti", "");
+        Kaynti k = new Kaynti();
+        k.Asiakas_id = a.Asiakas_id; k.Tyontekija_id = terapeutti.Tyontekija_id; k.Palvelu_id = palvelu.Palvelu_id;
+        k.Paivamaara = DateTime.Now.Date.AddHours(9);
+        ServiceFactory.annaKayntiDAO().tallenna(k);
+
+        VisitSearchForm haku = VisitSearchForm.Instance ?? new VisitSearchForm();
+        haku.MdiParent = paaikkuna;
+        haku.Show();
+        DataGridView tulokset = (DataGridView)Kentta(haku, "dataGrid_kaynnit");
+        ((TextBox)Kentta(haku, "text_hakusanat")).Text = "Hakutesti";
+        Paina(haku, "Button_haeClick");
+        Odota();
+        Assert.Equal(1, tulokset.Rows.Count);
+        Assert.Contains("Asiakastesti", tulokset.Rows[0].Cells["hierojan_nimi"].Value.ToString());
+
+        ((TextBox)Kentta(haku, "text_hakusanat")).Text = "Asiakastesti";
+        Paina(haku, "Button_haeClick");
+        Odota();
+        Assert.True(tulokset.Rows.Count >= 1);
+
+        ((DateTimePicker)Kentta(haku, "date_loppu")).Value = DateTime.Now.AddDays(-2);
+        ((DateTimePicker)Kentta(haku, "date_alku")).Value = DateTime.Now.AddDays(-9);
+        ((TextBox)Kentta(haku, "text_hakusanat")).Text = "Hakutesti";
+        Paina(haku, "Button_haeClick");
+        Odota();
+        Assert.Equal(0, tulokset.Rows.Count);
+        haku.Close();
+    }
+
+    [Fact]
+    public void EvaluationAndStatementAreSavedFromTheCardAndTheStatementPrints()
+    {
+        Asiakas a = TallennaAsiakas("Arvo", "Arvioitava", "");
+        CustomerForm kortti = new CustomerForm();
+        kortti.MdiParent = paaikkuna;
+        kortti.OpenExistingCustomer(a);
+        Odota();
+
+        Paina(kortti, "Button_lisaa_arvioClick");
+        Odota();
+        EvaluationForm arvio = Avoin<EvaluationForm>();
+        ((TextBox)Kentta(arvio, LicenseForm.BusinessGroup == 2 ? "text_tab_teksti1" : "text_teksti1")).Text = "Alaselkäkipu";
+        Paina(arvio, "Button_tallennaClick");
+        Odota();
+        Assert.Equal("Alaselkäkipu", ServiceFactory.CreateEvaluationDao().haeAsiakkaanArviot(a.Asiakas_id)[0].Teksti1);
+        Assert.Equal("Alaselkäkipu", ((TextBox)Kentta(kortti, "boxi_arvioteksti1")).Text);
+
+        Paina(kortti, "Button_lausunto_uusiClick");
+        Odota();
+        StatementForm lausunto = Avoin<StatementForm>();
+        PrintableRichTextBox teksti = (PrintableRichTextBox)Kentta(lausunto, "richTextBox1");
+        teksti.Text = string.Join(" ", new string[3000]).Replace(" ", "sana ");
+        typeof(StatementForm).GetField("tyontekija", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(lausunto, terapeutti);
+        Assert.True(Tulosta(lausunto, "tulostaLausunto") > 1);
+        Paina(lausunto, "Button_tallennaClick");
+        Odota();
+        Assert.Single(ServiceFactory.GetLausuntoDao().haeAsiakkaanLausunnot(a.Asiakas_id));
+        kortti.Close();
+    }
+
+    [Fact]
+    public void ReferralWithItsDoctorFeedsTheVisitAndTheClaimForm()
+    {
+        Asiakas a = TallennaAsiakas("Leena", "Lahetetty", "");
+        Toimenpide t = new Toimenpide(); t.Koodi = "FT02"; t.Nimi = "Fysioterapia 45 min"; t.Korvaus = 14;
+        ServiceFactory.annaToimenpideDAO().tallenna(t);
+        CustomerForm kortti = new CustomerForm();
+        kortti.MdiParent = paaikkuna;
+        kortti.OpenExistingCustomer(a);
+        Odota();
+
+        DispatchForm lahete = new DispatchForm(kortti, a, null);
+        lahete.MdiParent = paaikkuna;
+        lahete.Show();
+        Paina(lahete, "Button_uusi_laakariClick");
+        Odota();
+        LaakariForm laakari = Avoin<LaakariForm>();
+        ((TextBox)Kentta(laakari, "text_nimi")).Text = "Lääkäri Lauri";
+        Paina(laakari, "Button_tallennaClick");
+        Odota();
+        ComboBox diagnoosit = (ComboBox)Kentta(lahete, "combo_diagnoosi");
+        diagnoosit.SelectedIndex = diagnoosit.FindString("M54.5");
+        Paina(lahete, "Button_lisaa_diagnoosiClick");
+        ComboBox toimenpiteet = (ComboBox)Kentta(lahete, "combo_toimenpide");
+        toimenpiteet.SelectedIndex = toimenpiteet.FindString("FT02");
+        Paina(lahete, "Button_lisaa_toimenpideClick");
+        ((TextBox)Kentta(lahete, "text_omavastuu")).Text = "5";
+        Paina(lahete, "Button_tallennaClick");
+        Odota();
+
+        Lahete tallennettu = ServiceFactory.GetReferralService().haeAsiakkaanLahetteet(a.Asiakas_id)[0];
+        Assert.Equal("M54.5", tallennettu.Diagnoosit);
+        Assert.Equal("Lääkäri Lauri", ServiceFactory.GetDoctorService().annaLaakari(tallennettu.Laakari_id).Nimi);
+        Assert.Equal(1, ((ListBox)Kentta(kortti, "list_lahetteet")).Items.Count);
+
+        // The visit offers the referral's procedure; the one done is billed under the visit.
+        VisitForm kaynti = new VisitForm();
+        kaynti.MdiParent = paaikkuna;
+        kaynti.OpenNew();
+        kaynti.SetCustomer(a);
+        ComboBox tekijat = (ComboBox)Kentta(kaynti, "combo_tyontekija");
+        tekijat.SelectedIndex = tekijat.FindStringExact(terapeutti.ToString());
+        ComboBox palvelut = (ComboBox)Kentta(kaynti, "combo_palvelu");
+        palvelut.SelectedIndex = palvelut.FindStringExact(palvelu.ToString());
+        CheckedListBox tehdyt = (CheckedListBox)Kentta(kaynti, "checkedList_toimenpiteet");
+        Assert.Equal(1, tehdyt.Items.Count);
+        tehdyt.SetItemChecked(0, true);
+        Dialogit.Vastaa("sulje");
+        Paina(kaynti, "Button_tallennaClick");
+        Odota();
+
+        // The claim form lists it with the visit's cost; the deductible not yet paid (5) is
+        // taken off the reimbursement basis (14) before the rate.
+        Fysioselvityslomake selvitys = new Fysioselvityslomake();
+        selvitys.MdiParent = paaikkuna;
+        selvitys.Show();
+        selvitys.liitaAsiakas(a);
+        Paina(selvitys, "Button_listaaClick");
+        Odota();
+        Assert.Equal(1, ((DataGridView)Kentta(selvitys, "dataGridView1")).Rows.Count);
+        Assert.Equal("55,00", ((Label)Kentta(selvitys, "label_kustannusYhtMaara")).Text);
+        Assert.Equal(((14 - 5) * (double)Settings.Korvausprosentti).ToString("f2"), ((Label)Kentta(selvitys, "label_korvausMaara")).Text);
+        // The print button starts from page 1; the claim is always two pages.
+        typeof(Fysioselvityslomake).GetField("tulostusSivu", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(selvitys, 1);
+        Assert.Equal(2, Tulosta(selvitys, "TulostaFysioselvitys"));
+        selvitys.Close();
+        kortti.Close();
+    }
+
+    [Fact]
+    public void CustomerGroupIsAddedAndRenamed()
+    {
+        AsiakasryhmaForm ryhmat = new AsiakasryhmaForm();
+        ryhmat.MdiParent = paaikkuna;
+        ryhmat.Show();
+        Odota();
+        ((TextBox)Kentta(ryhmat, "text_nimi")).Text = "Urheilijat";
+        Paina(ryhmat, "Button_lisaaClick");
+        ListBox lista = (ListBox)Kentta(ryhmat, "listBox1");
+        lista.SelectedIndex = lista.FindStringExact("Urheilijat");
+        ((TextBox)Kentta(ryhmat, "text_nimi")).Text = "Kilpaurheilijat";
+        Paina(ryhmat, "Button_tallennaClick");
+        Odota();
+        Assert.Contains(ServiceFactory.GetCustomerGroupService().annaKaikki(), r => r.Nimi == "Kilpaurheilijat");
+        Assert.DoesNotContain(ServiceFactory.GetCustomerGroupService().annaKaikki(), r => r.Nimi == "Urheilijat");
+        ryhmat.Close();
+    }
+
+    [Fact]
+    public void StandardProceduresAreImportedAndSaved()
+    {
+        Toimenpiteetlomake lomake = new Toimenpiteetlomake();
+        lomake.MdiParent = paaikkuna;
+        lomake.Show();
+        Odota();
+        Dialogit.Vastaa("ok");
+        Paina(lomake, "Button_tuoVakiotClick");
+        Paina(lomake, "Button_tallennaClick");
+        Odota();
+        Assert.Contains(ServiceFactory.annaToimenpideDAO().annaKaikki(), t => t.Koodi == "FT05" && t.Korvaus == 8);
+        lomake.Close();
+    }
+
+    [Fact]
+    public void NotesCellIsSavedAndReadBack()
+    {
+        MuistionSarake sarake = new MuistionSarake();
+        sarake.Nimi = "Tehtävä";
+        ServiceFactory.annaGeneerinenDAO<MuistionSarake>().tallenna(sarake);
+        Muistiolomake muistio = new Muistiolomake();
+        muistio.MdiParent = paaikkuna;
+        muistio.Show();
+        muistio.paivitaData();
+        Paina(muistio, "Button_lisaa_riviClick");
+        DataGridView taulukko = (DataGridView)Kentta(muistio, "dataGrid_muistio");
+        int rivi = taulukko.Rows.Count - 1;
+        taulukko.CurrentCell = taulukko.Rows[rivi].Cells["Tehtävä"];
+        taulukko.BeginEdit(true);
+        taulukko.EditingControl.Text = "Soita asiakkaalle";
+        taulukko.EndEdit();
+        Paina(muistio, "Button_tallennaClick");
+        Odota();
+
+        DataTable luettu = ServiceFactory.annaMuistioDAO().lueMuistio();
+        Assert.Contains(luettu.Rows.Cast<DataRow>(), r => ((MuistionSolu)r["Tehtävä"]).Arvo == "Soita asiakkaalle");
+        muistio.Close();
+    }
+
+    [Fact]
+    public void CardPrintsItsVisitsOverSeveralPages()
+    {
+        Asiakas a = TallennaAsiakas("Tuomas", "Tulostettava", "");
+        for (int i = 0; i < 60; i++)
+        {
+            Kaynti k = new Kaynti();
+            k.Asiakas_id = a.Asiakas_id; k.Tyontekija_id = terapeutti.Tyontekija_id; k.Palvelu_id = palvelu.Palvelu_id;
+            k.Paivamaara = DateTime.Now.AddDays(-i); k.Teksti1 = "Hoito " + i;
+            ServiceFactory.annaKayntiDAO().tallenna(k);
+        }
+        CustomerForm kortti = new CustomerForm();
+        kortti.MdiParent = paaikkuna;
+        kortti.OpenExistingCustomer(a);
+        Odota();
+        ((CheckBox)Kentta(kortti, "check_tulosta_kaynnit")).Checked = true;
+        ((CheckBox)Kentta(kortti, "check_kaynti_lisatiedot1")).Checked = true;
+        Assert.True(Tulosta(kortti, "tulostaKorttiSivu") > 1);
+
+        // Only the visits of the chosen date range are printed: one page.
+        ((CheckBox)Kentta(kortti, "check_aikavali")).Checked = true;
+        ((DateTimePicker)Kentta(kortti, "date_tulostus_alku")).Value = DateTime.Now.AddDays(-3);
+        typeof(CustomerForm).GetField("alkuTulostettu", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(kortti, false);
+        typeof(CustomerForm).GetField("kayntejaTulostettu", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(kortti, 0);
+        Assert.Equal(1, Tulosta(kortti, "tulostaKorttiSivu"));
+        kortti.Close();
+    }
+}
