@@ -443,7 +443,7 @@ public class CustomersVisitsTests : IDisposable
         lomake.MdiParent = paaikkuna;
         lomake.Show();
         Odota();
-        Dialogit.Vastaa("ok");
+        Dialogit.Vastaa("kylla");
         Paina(lomake, "Button_tuoVakiotClick");
         Paina(lomake, "Button_tallennaClick");
         Odota();
