@@ -281,7 +281,7 @@ public partial class VisitForm : BrivavikForm
 				return;
 			}
 			kaynti = tallennettava;
-			kirjaaLaskutapahtumaJaMyynnit(palvelu);
+			kirjaaLaskutapahtuma(palvelu);
 		}
 		else
 		{
@@ -292,6 +292,8 @@ public partial class VisitForm : BrivavikForm
 			}
 		}
 
+		kirjaaMyynnit();
+
 		MessageBoxEx tallennettu = ServiceFactory.CreateSavedNoticeBox();
 		tallennettu.Caption = Translator.Translate("Kayntilomake", "tallennettu_otsikko");
 		tallennettu.Text = Translator.Translate("Kayntilomake", "tallennettu");
@@ -299,10 +301,9 @@ public partial class VisitForm : BrivavikForm
 	}
 
 	/// <summary>
-	/// Uudelle käynnille kirjataan laskuttamaton laskutapahtuma ja myyntilomakkeelta annetut
-	/// myynnit.
+	/// Uudelle käynnille kirjataan laskuttamaton laskutapahtuma ja tehdyt lähetteen toimenpiteet.
 	/// </summary>
-	private void kirjaaLaskutapahtumaJaMyynnit(Palvelu palvelu)
+	private void kirjaaLaskutapahtuma(Palvelu palvelu)
 	{
 		try
 		{
@@ -337,15 +338,6 @@ public partial class VisitForm : BrivavikForm
 				toimenpiteenTapahtuma.Selite = pt.Koodi + " " + pt.Nimi;
 				laskutapahtumat.tallenna(toimenpiteenTapahtuma);
 			}
-
-			Toimipiste toimipiste = toimipisteet[combo_toimipiste.SelectedIndex];
-			Tyontekija tyontekija = tyontekijat[combo_tyontekija.SelectedIndex];
-			foreach (Sale myynti in myynnit)
-			{
-				// määrä negatiivisena, jotta tuote vähennetään varastosta
-				SaleService.RegisterSale(myynti.M_tuote, toimipiste, asiakas, kaynti, tyontekija, -myynti.Maara, myynti.Selite, myynti.Hinta);
-			}
-			myynnit.Clear();
 		}
 		catch (Exception ex)
 		{
@@ -353,6 +345,28 @@ public partial class VisitForm : BrivavikForm
 			Huomiolomake hl = new Huomiolomake(ex);
 			hl.ShowDialog();
 		}
+	}
+
+	/// <summary>
+	/// Myyntilomakkeelta annetut myynnit kirjataan tallennetulle käynnille.
+	/// </summary>
+	private void kirjaaMyynnit()
+	{
+		Toimipiste toimipiste = toimipisteet[combo_toimipiste.SelectedIndex];
+		Tyontekija tyontekija = tyontekijat[combo_tyontekija.SelectedIndex];
+		foreach (Sale myynti in myynnit)
+		{
+			try
+			{
+				// määrä negatiivisena, jotta tuote vähennetään varastosta
+				SaleService.RegisterSale(myynti.M_tuote, toimipiste, asiakas, kaynti, tyontekija, -myynti.Maara, myynti.Selite, myynti.Hinta);
+			}
+			catch (Exception ex)
+			{
+				SaleService.ShowError(ex);
+			}
+		}
+		myynnit.Clear();
 	}
 
 	void Button_poistaClick(object sender, EventArgs e)
