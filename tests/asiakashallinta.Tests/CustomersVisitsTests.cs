@@ -503,4 +503,72 @@ public class CustomersVisitsTests : IDisposable
         Assert.Equal(1, Tulosta(kortti, "tulostaKorttiSivu"));
         kortti.Close();
     }
+
+    [Fact]
+    public void SearchFiltersBulkDeleteRestoreInvoicingAndAddressLabels()
+    {
+        Asiakas a1 = TallennaAsiakas("Eka", "Massatesti", "");
+        Asiakas a2 = TallennaAsiakas("Toka", "Massatesti", "");
+        a1.Osoite = "Katu 1, 00100 Helsinki";
+        new CustomerDao().paivita(a1);
+        Laskutapahtuma avoin = new Laskutapahtuma { Tyyppi = 0, Asiakas_id = a1.Asiakas_id, Hinta = 30, MaaraYht = 1, Selite = "Hoito" };
+        ServiceFactory.GetBillingTransactionService().tallenna(avoin);
+
+        CustomerSearchForm haku = CustomerSearchForm.OpenInstance ?? new CustomerSearchForm();
+        haku.MdiParent = paaikkuna;
+        haku.Show();
+        DataGridView taulukko = (DataGridView)Kentta(haku, "dataGrid_asiakas");
+        Action hae = delegate
+        {
+            ((TextBox)Kentta(haku, "boxi_hakuteksti")).Text = "Massatesti";
+            Paina(haku, "Nappula_haeClick");
+            Odota();
+        };
+        hae();
+        Assert.Equal(2, taulukko.Rows.Count);
+        ((CheckBox)Kentta(haku, "check_laskuttamattomat")).Checked = true;
+        hae();
+        Assert.Equal(1, taulukko.Rows.Count);
+        ((CheckBox)Kentta(haku, "check_laskuttamattomat")).Checked = false;
+
+        // Address labels of the ticked customers: one page of 24 labels.
+        hae();
+        Paina(haku, "Button_valitse_kaikkiClick");
+        List<Asiakas> tarroille = (List<Asiakas>)Kentta(haku, "tulostettavat");
+        tarroille.Clear();
+        tarroille.Add(a1);
+        tarroille.Add(a2);
+        typeof(CustomerSearchForm).GetField("tulostettuYhteensa", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(haku, 0);
+        using (Bitmap kuva = new Bitmap(850, 1100))
+        using (Graphics g = Graphics.FromImage(kuva))
+        {
+            PrintPageEventArgs sivu = new PrintPageEventArgs(g, new Rectangle(50, 50, 750, 1000), new Rectangle(0, 0, 850, 1100), new PageSettings());
+            haku.PrintLabelPage(null, sivu);
+            Assert.False(sivu.HasMorePages);
+        }
+
+        // Invoicing the ticked customers makes one invoice of the unbilled line.
+        Dialogit.Vastaa("ei");
+        Paina(haku, "Button_laskutaClick");
+        Odota();
+        Assert.NotEqual(0, ServiceFactory.GetBillingTransactionService().haeAsiakkaalla(a1.Asiakas_id).Single().Lasku_id);
+
+        // Bulk delete and restore of the ticked customers.
+        hae();
+        Paina(haku, "Button_valitse_kaikkiClick");
+        Dialogit.Vastaa("kylla");
+        Paina(haku, "Button_poista_asiakkaatClick");
+        Odota();
+        Assert.Equal(1, new CustomerDao().annaAsiakas(a2.Asiakas_id).Poistettu);
+        ((CheckBox)Kentta(haku, "check_normaalit")).Checked = false;
+        ((CheckBox)Kentta(haku, "check_poistetut")).Checked = true;
+        hae();
+        Assert.Equal(2, taulukko.Rows.Count);
+        Paina(haku, "Button_valitse_kaikkiClick");
+        Dialogit.Vastaa("kylla");
+        Paina(haku, "ButtonPalautaClick");
+        Odota();
+        Assert.Equal(0, new CustomerDao().annaAsiakas(a2.Asiakas_id).Poistettu);
+        haku.Close();
+    }
 }
