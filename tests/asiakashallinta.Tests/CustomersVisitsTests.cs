@@ -437,7 +437,7 @@ public class CustomersVisitsTests : IDisposable
     }
 
     [Fact]
-    public void StandardProceduresAreImportedAndSaved()
+    public void StandardProceduresAreImportedAndEdited()
     {
         Toimenpiteetlomake lomake = new Toimenpiteetlomake();
         lomake.MdiParent = paaikkuna;
@@ -445,9 +445,14 @@ public class CustomersVisitsTests : IDisposable
         Odota();
         Dialogit.Vastaa("kylla");
         Paina(lomake, "Button_tuoVakiotClick");
-        Paina(lomake, "Button_tallennaClick");
         Odota();
         Assert.Contains(ServiceFactory.annaToimenpideDAO().annaKaikki(), t => t.Koodi == "FT05" && t.Korvaus == 8);
+
+        ListBox lista = (ListBox)Kentta(lomake, "listBox1");
+        lista.SelectedIndex = lista.FindString("FT05");
+        ((TextBox)Kentta(lomake, "textBox_korvaus")).Text = "9,5";
+        Paina(lomake, "Button_tallennaClick");
+        Assert.Contains(ServiceFactory.annaToimenpideDAO().annaKaikki(), t => t.Koodi == "FT05" && t.Korvaus == 9.5);
         lomake.Close();
     }
 
