@@ -306,8 +306,8 @@ public class CustomerFormPresenter {
 
             // The search form may not be open, so its list is updated only when an instance
             // exists.
-            if (CustomerSearchForm.Instance != null) {
-                CustomerSearchForm.Instance.RemoveCustomer(asiakas);
+            if (CustomerSearchForm.OpenInstance != null) {
+                CustomerSearchForm.OpenInstance.RemoveCustomerFromGrid(asiakas);
             }
 
             lomake.Close();

@@ -325,4 +325,5 @@ public static class ServiceFactory
     public static IPalvelutyyppiDAO GetPalvelutyyppiDAO() { return palvelimelle ? (IPalvelutyyppiDAO)new PalvelutyyppiDao() : new PalvelutyyppiLokaaliDAO(); }
     public static IToimenpideDAO annaToimenpideDAO() { return palvelimelle ? (IToimenpideDAO)new ToimenpideDAO() : new ToimenpideLokaaliDAO(); }
     public static IGeneerinenDAO<T> annaGeneerinenDAO<T>() where T : Tietotyyppi, new() { return palvelimelle ? (IGeneerinenDAO<T>)new GeneerinenDAO<T>() : new GeneerinenLokaaliDAO<T>(); }
+    public static IMuistioDAO annaMuistioDAO() { return palvelimelle ? (IMuistioDAO)new MuistioDAO() : new MuistioLokaaliDAO(); }
 }
