@@ -187,7 +187,8 @@ public partial class MainForm : Form
 
         Valilehdetlomake_avaa();
 
-        if (ServiceFactory.IsOnline && Settings.DatabaseThread)
+        // Online the worker sends the buffered rows, and the rows a failed save left behind.
+        if (ServiceFactory.IsOnline)
         {
             Worker = new BufferFlushWorker();
             Worker.Start();

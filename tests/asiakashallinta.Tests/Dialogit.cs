@@ -10,6 +10,15 @@ using System.Windows.Forms;
 /// </summary>
 static class Dialogit
 {
+    // Raised for every new test: a helper thread that is still waiting for its dialog gives up,
+    // so that it can't answer a dialog of the next test.
+    private static int kierros;
+
+    public static void Peru()
+    {
+        Interlocked.Increment(ref kierros);
+    }
+
     /// <summary>
     /// Presses, in order, the MessageBoxEx buttons whose values are given ("kylla", "ei", "ok",
     /// ...). Returns the texts that the dialogs showed; read it once the dialogs have been answered.
@@ -17,11 +26,12 @@ static class Dialogit
     public static List<string> Vastaa(params string[] vastaukset)
     {
         List<string> tekstit = new List<string>();
+        int oma = kierros;
         Thread saie = new Thread(delegate ()
         {
             foreach (string vastaus in vastaukset)
             {
-                Form dialogi = Odota(f => f.Name == "MessageBoxEx" && f.Visible && !f.Disposing && f.Controls.Find(vastaus, true).Length > 0);
+                Form dialogi = Odota(oma, f => f.Name == "MessageBoxEx" && f.Visible && !f.Disposing && f.Controls.Find(vastaus, true).Length > 0);
                 if (dialogi == null)
                     return;
                 dialogi.Invoke((MethodInvoker)delegate
@@ -43,9 +53,10 @@ static class Dialogit
     /// <summary>Runs toiminto on the first open form of type T, once it is shown.</summary>
     public static void Kasittele<T>(Action<T> toiminto) where T : Form
     {
+        int oma = kierros;
         Thread saie = new Thread(delegate ()
         {
-            T lomake = (T)Odota(f => f is T && f.Visible);
+            T lomake = (T)Odota(oma, f => f is T && f.Visible);
             if (lomake != null)
                 lomake.Invoke((MethodInvoker)delegate { toiminto(lomake); });
         });
@@ -53,10 +64,10 @@ static class Dialogit
         saie.Start();
     }
 
-    private static Form Odota(Func<Form, bool> ehto)
+    private static Form Odota(int oma, Func<Form, bool> ehto)
     {
         DateTime raja = DateTime.Now.AddSeconds(30);
-        while (DateTime.Now < raja)
+        while (DateTime.Now < raja && oma == kierros)
         {
             Form loydetty = null;
             try

@@ -16,13 +16,13 @@ sealed class LomakeApu : IDisposable
 
     public LomakeApu()
     {
+        Testiymparisto.Alusta();
         if (!ladattu)
         {
-            Testiymparisto.Alusta();
             Translator.Load();
             ladattu = true;
         }
-        Settings.Account1Number = "FI21 1234 5600 0007 85";
+        Settings.Account1Number = "FI2112345600000785";
         ajastin.Interval = 50;
         ajastin.Tick += vastaa;
         ajastin.Start();

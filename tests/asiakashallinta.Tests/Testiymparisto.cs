@@ -1,5 +1,7 @@
 using System;
+using System.Diagnostics;
 using System.IO;
+using asiakashallinta;
 using Xunit;
 
 // The program keeps static state (the local database, settings, the main window), so its
@@ -7,20 +9,53 @@ using Xunit;
 [assembly: CollectionBehavior(DisableTestParallelization = true)]
 
 /// <summary>
-/// The tests run in the test folder as the program runs in its run folder: lang/ is there, and
-/// the local database database.db and asetukset.cxml are made anew for each test run.
+/// The tests run in the test folder as the program runs in its run folder (lang/ is there).
+/// Each test starts from the defaults of a fresh start, and each test class from an empty local
+/// database (database.db) and no asetukset.cxml.
 /// </summary>
 static class Testiymparisto
 {
     private static bool alustettu;
+    private static Type edellinenLuokka;
 
     public static void Alusta()
     {
-        if (alustettu)
-            return;
-        Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory);
-        File.Delete("database.db");
-        File.Delete("asetukset.cxml");
-        alustettu = true;
+        Dialogit.Peru();
+        if (!alustettu)
+        {
+            Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory);
+            alustettu = true;
+        }
+
+        Type luokka = testiluokka();
+        if (luokka != edellinenLuokka)
+        {
+            edellinenLuokka = luokka;
+            TableGateway.CloseConnection();
+            File.Delete("database.db");
+            File.Delete("asetukset.cxml");
+            typeof(TableGateway).TypeInitializer.Invoke(null, null);
+            typeof(Valimuisti).GetField("palvelutyypit", System.Reflection.BindingFlags.NonPublic | System.Reflection.BindingFlags.Static).SetValue(null, null);
+        }
+
+        typeof(Settings).TypeInitializer.Invoke(null, null);
+        ServiceFactory.CloseConnection();
+        ServiceFactory.KirjautunutTyontekija = null;
+        ServiceFactory.asetaTyontekijaKirjautuneeksi();
+        Translator.CurrentLanguage = 0;
+        if (MainForm.Instance != null && MainForm.Instance.IsDisposed)
+            MainForm.Instance = null;
+    }
+
+    /// <summary>The test class whose test is starting.</summary>
+    private static Type testiluokka()
+    {
+        foreach (StackFrame kehys in new StackTrace().GetFrames())
+        {
+            Type tyyppi = kehys.GetMethod().DeclaringType;
+            if (tyyppi != null && tyyppi.Name.EndsWith("Tests"))
+                return tyyppi;
+        }
+        return null;
     }
 }
