@@ -48,7 +48,7 @@ public class DatabaseBackupForm : BrivavikForm
         String tiedostonimi = alkuosa + System.DateTime.Now.ToShortDateString();
 
         /* Sqlite varmistustiedoston oletusnimeksi asetetaan .db */
-        if (Settings.LicenseSeats == 0)
+        if (Settings.SecurityLevel == 0)
         {
             tiedostonimi += ".db";
         }
@@ -144,7 +144,8 @@ public class DatabaseBackupForm : BrivavikForm
         palauta_kaynnit.Visible = false;
         palauta_tyontekijat.Visible = false;
 
-        string lahde = System.Windows.Forms.Application.StartupPath + "\\database.db";
+        // The local database the program uses, in the working directory (as TableGateway opens it).
+        string lahde = "database.db";
         string kohde = boxi_tiedostonimi_talletettava.Text;
         try
         {
@@ -165,15 +166,15 @@ public class DatabaseBackupForm : BrivavikForm
             {
             }
 
-            // This must match the choice in the constructor: zero seats gives a plain .db copy,
-            // and any other value gives an encrypted .dat file.
-            if (Settings.LicenseSeats == 0)
+            // This must match the choice in the constructor: security level 0 gives a plain .db copy,
+            // and any other level gives an encrypted .dat file.
+            if (Settings.SecurityLevel == 0)
             {
                 File.Copy(lahde, kohde);
             }
             else
             {
-                // A relative name resolves against the current working directory, not StartupPath.
+                // A relative name resolves against the current working directory.
                 // A leftover file with this name makes the copy throw.
                 string temp = "database_temp.db";
                 System.IO.File.Copy(lahde, temp);
@@ -702,17 +703,17 @@ public class DatabaseBackupForm : BrivavikForm
         }
 
         //pysäytetään taustasäie.
-        if (MainForm.WaitCursor2.Worker != null)
+        if (MainForm.Instance.Worker != null)
         {
             // Running = false asks the loop to stop, Interrupt wakes the thread from Sleep, Wait
             // or Join, and Join waits until it ends, so the thread is no longer running while the
             // files are renamed.
-            MainForm.WaitCursor2.Worker.Running = false;
-            MainForm.WaitCursor2.Worker.WorkerThread.Interrupt();
-            MainForm.WaitCursor2.Worker.WorkerThread.Join();
+            MainForm.Instance.Worker.IsRunning = false;
+            MainForm.Instance.Worker.WorkerThread.Interrupt();
+            MainForm.Instance.Worker.WorkerThread.Join();
         }
 
-        if (MainForm.ConnectionOpen)
+        if (MainForm.DatabaseInitialized)
         {
             // The connection is closed before renaming, because moving a file that is still held
             // open fails.
@@ -723,8 +724,7 @@ public class DatabaseBackupForm : BrivavikForm
         // Nimetään olemassaolevat tietokannat uudelleen
         try
         {
-            // These relative names resolve against the working directory, while the save reads
-            // StartupPath\database.db.
+            // These relative names resolve against the working directory, as the save's do.
             if (System.IO.File.Exists("database.db"))
             {
                 string vanha = "database.db";

@@ -46,7 +46,7 @@ public partial class ProductForm : BrivavikForm {
 		tekstin_vari = textHinta.ForeColor;
 
 		try {
-			ITuoteDAO dao = ServiceFactory.getTuoteDao();
+			ITuoteDAO dao = ServiceFactory.GetTuoteDAO();
 			tuote_lista = dao.annaKaikki();
 		}
 		catch(Exception ex)
@@ -84,37 +84,38 @@ public partial class ProductForm : BrivavikForm {
 	}
 	
 	void paivitaTekstit() {
-		this.Text = Translator.data("Tuotteidenhallintalomake", "form_otsikko");
+		this.Text = Translator.Translate("Tuotteidenhallintalomake", "form_otsikko");
 		
-		labelNimi.Text = Translator.data("Tuotteidenhallintalomake", "label_nimi");
-		labelHinta.Text = Translator.data("Tuotteidenhallintalomake", "label_hinta");
-		label_veroton_hinta.Text = Translator.data("Tuotteidenhallintalomake", "label_veroton_hinta");
-		labelLisatiedot.Text = Translator.data("Tuotteidenhallintalomake", "label_lisatiedot");
-		labelAlv.Text = Translator.data("Tuotteidenhallintalomake", "label_alv");
+		labelNimi.Text = Translator.Translate("Tuotteidenhallintalomake", "label_nimi");
+		labelHinta.Text = Translator.Translate("Tuotteidenhallintalomake", "label_hinta");
+		label_veroton_hinta.Text = Translator.Translate("Tuotteidenhallintalomake", "label_veroton_hinta");
+		labelLisatiedot.Text = Translator.Translate("Tuotteidenhallintalomake", "label_lisatiedot");
+		labelAlv.Text = Translator.Translate("Tuotteidenhallintalomake", "label_alv");
 		
-		buttonEdellinen.Text = Translator.data("Tuotteidenhallintalomake", "button_edellinen");
-		buttonSeuraava.Text = Translator.data("Tuotteidenhallintalomake", "button_seuraava");
-		buttonPoista.Text = Translator.data("Tuotteidenhallintalomake", "button_poista");
-		buttonTallenna.Text = Translator.data("Tuotteidenhallintalomake", "button_tallenna");
-		buttonLisaa.Text = Translator.data("Tuotteidenhallintalomake", "button_lisaa");
-		buttonSulje.Text = Translator.data("Tuotteidenhallintalomake", "button_sulje");
+		buttonEdellinen.Text = Translator.Translate("Tuotteidenhallintalomake", "button_edellinen");
+		buttonSeuraava.Text = Translator.Translate("Tuotteidenhallintalomake", "button_seuraava");
+		buttonPoista.Text = Translator.Translate("Tuotteidenhallintalomake", "button_poista");
+		buttonTallenna.Text = Translator.Translate("Tuotteidenhallintalomake", "button_tallenna");
+		buttonLisaa.Text = Translator.Translate("Tuotteidenhallintalomake", "button_lisaa");
+		buttonSulje.Text = Translator.Translate("Tuotteidenhallintalomake", "button_sulje");
 
-		groupTiedot.Text = Translator.data("Tuotteidenhallintalomake", "group_tiedot");
+		groupTiedot.Text = Translator.Translate("Tuotteidenhallintalomake", "group_tiedot");
 		
-		radio_aineellinen_0.Text = Translator.data("Tuotteidenhallintalomake", "radio_aineellinen_0");
-		radio_aineellinen_1.Text = Translator.data("Tuotteidenhallintalomake", "radio_aineellinen_1");
-		radio_aineellinen_2.Text = Translator.data("Tuotteidenhallintalomake", "radio_aineellinen_2");
+		radio_aineellinen_0.Text = Translator.Translate("Tuotteidenhallintalomake", "radio_aineellinen_0");
+		radio_aineellinen_1.Text = Translator.Translate("Tuotteidenhallintalomake", "radio_aineellinen_1");
+		radio_aineellinen_2.Text = Translator.Translate("Tuotteidenhallintalomake", "radio_aineellinen_2");
 	}
 
 	void paivitaSisalto()
 	{
 		// The label shows a 1-based position, for example index 0 of 5 shows "1 / 5".
-		labelTuote.Text = Translator.data("Tuotteidenhallintalomake", "label_tuote") + (comboTuote.SelectedIndex + 1) + " / "
+		labelTuote.Text = Translator.Translate("Tuotteidenhallintalomake", "label_tuote") + (comboTuote.SelectedIndex + 1) + " / "
 			+ tuote_lista.Count;
 		textNimi.Text = tuote_lista[comboTuote.SelectedIndex].Nimi;
+		// VAT first, so the net price shown for the price is worked out at this product's VAT.
+		numericAlv.Value = tuote_lista[comboTuote.SelectedIndex].Alv;
 		textHinta.Text = tuote_lista[comboTuote.SelectedIndex].A_hinta.ToString("f2");
 		textLisatiedot.Text = tuote_lista[comboTuote.SelectedIndex].Lisatiedot;
-		numericAlv.Value = tuote_lista[comboTuote.SelectedIndex].Alv;
 
 		// Any value other than 0 or 1 is shown as type 2.
 		if (tuote_lista[comboTuote.SelectedIndex].Aineellinen == 0)
@@ -143,7 +144,7 @@ public partial class ProductForm : BrivavikForm {
 		buttonPoista.Enabled=arvo;
 		buttonTallenna.Enabled=arvo;
 		// Restricted users outside trial keep navigation but lose delete, save and add.
-		if (Settings.SecurityLevel>0 && !ServiceFactory.IsTrial) { 
+		if (Settings.SecurityLevel>0 && !LicenseForm.IsDemo) { 
 			buttonPoista.Enabled=false;
 			buttonTallenna.Enabled=false;
 			buttonLisaa.Enabled=false;
@@ -176,8 +177,8 @@ public partial class ProductForm : BrivavikForm {
 		int id = comboTuote.SelectedIndex;
 		Tuote tuote = tuote_lista[id];
 		
-		Utils.MessageBoxExLib.MessageBoxEx varmistus_poistosta = ServiceFactory.CreateConfirmBox();
-		varmistus_poistosta.Text= Translator.data("Tuotteidenhallintalomake", "poiston_varmistus") + tuote.Nimi + "?";
+		Utils.MessageBoxExLib.MessageBoxEx varmistus_poistosta = ServiceFactory.CreateConfirmMessageBox();
+		varmistus_poistosta.Text= Translator.Translate("Tuotteidenhallintalomake", "poiston_varmistus") + tuote.Nimi + "?";
 		if (varmistus_poistosta.Show() == "ei") {return;}
 		
 		tuote_lista.Remove(tuote);
@@ -199,10 +200,10 @@ public partial class ProductForm : BrivavikForm {
 		// rows, are marked with Poistettu = 1 instead of being deleted.
 		if (tuote.Uusi_tuote!=true) {
 			try {
-				ITuoteDAO tdao = ServiceFactory.getTuoteDao();
+				ITuoteDAO tdao = ServiceFactory.GetTuoteDAO();
 				tuote.Poistettu=1;
 				tdao.paivita(tuote);
-				IVarastoDAO varasto_dao = ServiceFactory.getVarastoDao();
+				IVarastoDAO varasto_dao = ServiceFactory.GetVarastoDAO();
 				List<Varasto> varasto_lista = varasto_dao.annaKaikki();
 				foreach (Varasto v in varasto_lista) {
 					if (v.Tuote_id==tuote.Tuote_id) {
@@ -239,7 +240,7 @@ public partial class ProductForm : BrivavikForm {
 		textHinta.ForeColor = tekstin_vari;
 
 		try {
-			ITuoteDAO dao = ServiceFactory.getTuoteDao();
+			ITuoteDAO dao = ServiceFactory.GetTuoteDAO();
 
 			// Tallenna tieto
 			if (tuote.Uusi_tuote==true)
@@ -263,16 +264,16 @@ public partial class ProductForm : BrivavikForm {
 	void ButtonLisaaPainettu(object sender, EventArgs e)
 	{
 		// The demo limit counts list entries, including new products that are not yet saved.
-		if (LicenseForm.IsDemo && !Settings.HasLicense() && tuote_lista.Count >= LicenseForm.DemoStockLimit) {
-			MessageBox.Show(Translator.data("Lisenssinhallinta", "demoraja_alku") + LicenseForm.DemoStockLimit
-				+ Translator.data("Lisenssinhallinta", "demoraja_tuotteet"));
+		if (LicenseForm.IsDemo && !Settings.IsWebBookingDatabase() && tuote_lista.Count >= LicenseForm.DemoStockLimit) {
+			MessageBox.Show(Translator.Translate("Lisenssinhallinta", "demoraja_alku") + LicenseForm.DemoStockLimit
+				+ Translator.Translate("Lisenssinhallinta", "demoraja_tuotteet"));
 			return;
 		}
 		
 		Tuote tuote = new Tuote();
 		tuote.Uusi_tuote=true;
 		
-		tuote.Nimi=Translator.data("Tuotteidenhallintalomake", "uuden_tuotteen_nimi");
+		tuote.Nimi=Translator.Translate("Tuotteidenhallintalomake", "uuden_tuotteen_nimi");
 		
 		tuote_lista.Add(tuote);
 		comboTuote.Items.Add(tuote.Nimi);
@@ -292,8 +293,16 @@ public partial class ProductForm : BrivavikForm {
 		Help.ShowHelp(this,"Asiakashallinta.chm",HelpNavigator.Topic, "tuoteHallinta.htm");
 	}
 
+	/// <summary>
+	/// Set while one price box writes the other, so the other box's handler does not write back
+	/// a rounded value (10.00 at 24 % would become 9.99).
+	/// </summary>
+	private bool hintaPaivittyy = false;
+
 	void TextHintaTextChanged(object sender, EventArgs e)
 	{
+		if (hintaPaivittyy) return;
+		hintaPaivittyy = true;
 		try
 		{
 			decimal hinta = Convert.ToDecimal(textHinta.Text);
@@ -303,17 +312,21 @@ public partial class ProductForm : BrivavikForm {
 			textVerotonHinta.Text=veroton_hinta.ToString("f2");
 		}
 		catch (Exception) { }
+		hintaPaivittyy = false;
 	}
 	void TextVerotonHintaTextChanged(object sender, EventArgs e)
 	{
+		if (hintaPaivittyy) return;
+		hintaPaivittyy = true;
 		try
 		{
 			decimal veroton_hinta = Convert.ToDecimal(textVerotonHinta.Text);
 			// This is the reverse of the gross-to-net step: 100.00 at 24 % gives 124.00. Each
-			// handler writes the other box, and unparseable text leaves the other box unchanged.
+			// handler writes only the other box, and unparseable text leaves the other box unchanged.
 			decimal hinta = veroton_hinta + (veroton_hinta * ( numericAlv.Value / 100 ) );
 			textHinta.Text = hinta.ToString("f2");
 		}
 		catch (Exception ) { }
+		hintaPaivittyy = false;
 	}
 }

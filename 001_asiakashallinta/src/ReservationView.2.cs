@@ -112,7 +112,7 @@ public partial class ReservationView : UserControl
         // the click is on empty cells.
         toolStripTextBox_varauksen_lisatiedot.Text = "";
 
-        varaaValitulleToolStripMenuItem.Text = Translator.hae("Varausnakyma", "valikko_varaa_valitulle");
+        varaaValitulleToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_varaa_valitulle");
 
         if (!LicenseForm.AllowExtendedAccess || !Settings.ShowEditable1)
         {
@@ -163,7 +163,7 @@ public partial class ReservationView : UserControl
         // open to admins, or to security level 1 when the shift right is set.
         if (LicenseForm.AllowFeatureAccess && Settings.AllowQuickShifts)
         {
-            if (ServiceFactory.Admin || (Settings.SecurityLevel == 1 && Settings.Turv_tyovuorot))
+            if (ServiceFactory.AllowExtras || (Settings.SecurityLevel == 1 && Settings.Turv_tyovuorot))
             {
 
                 poistaRyhmanListatToolStripMenuItem.Enabled = true;
@@ -293,7 +293,7 @@ public partial class ReservationView : UserControl
                     // date.
                     listalistat_list.Sort(delegate(Tyovuorolista t1, Tyovuorolista t2)
                         {
-                            return t1.Lista.CompareTo(t2.Lista);
+                            return t1.Tyovuoro_id.CompareTo(t2.Tyovuoro_id);
                         }
                     );
 
@@ -369,11 +369,11 @@ public partial class ReservationView : UserControl
             varausvalikko_varaa_ruokatauko.Enabled = true;
             valikko_muokattava1.Enabled = true;
             valikko_muokattava2.Enabled = true;
-            if (CustomerForm.annaAsiakas() != null)
+            if (CustomerForm.ValittuAsiakas() != null)
             {
                 // The label names the customer open in the customer form. The item is shown only
                 // when the translation flag for it is set.
-                varaaValitulleToolStripMenuItem.Text = Translator.hae("Varausnakyma", "valikko_varaa_valitulle_asiakas") + " " + CustomerForm.annaAsiakas().Etunimi + " " + CustomerForm.annaAsiakas().Sukunimi;
+                varaaValitulleToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_varaa_valitulle_asiakas") + " " + CustomerForm.ValittuAsiakas().Etunimi + " " + CustomerForm.ValittuAsiakas().Sukunimi;
                 if (Translator.haeBooli("Varausnakyma", "valikko_varaa_valitulle"))
                 {
                     varaaValitulleToolStripMenuItem.Visible = true;
@@ -463,7 +463,7 @@ public partial class ReservationView : UserControl
                 }
                 laskutaVarausToolStripMenuItem.Enabled = true;
                 merkitseMaksetuksiToolStripMenuItem.Enabled = true;
-                laskutaVarausToolStripMenuItem.Text = Translator.hae("Varausnakyma", "valikko_laskuta_varaus");
+                laskutaVarausToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_laskuta_varaus");
                 // Invoice becomes "show invoice" when any live billing event of the booking is on
                 // a live invoice. Mark paid is disabled once such an invoice is fully paid. A
                 // lookup error is logged and shown to the user but does not stop the menu from
@@ -481,7 +481,7 @@ public partial class ReservationView : UserControl
                             Lasku lasku = lasku_dao.annaLasku(tapahtuma.Lasku_id);
                             if (lasku != null && lasku.Poistettu != 1)
                             {
-                                laskutaVarausToolStripMenuItem.Text = Translator.hae("Varausnakyma", "valikko_laskuta_varaus_nayta");
+                                laskutaVarausToolStripMenuItem.Text = Translator.Translate("Varausnakyma", "valikko_laskuta_varaus_nayta");
                                 List<Maksusuoritus> maksut = maksu_dao.haeLaskulla(lasku.Lasku_id);
                                 // The loop stops at the first fully paid invoice. Invoices further
                                 // on can still switch the label but cannot re-enable mark paid.
@@ -537,7 +537,9 @@ public partial class ReservationView : UserControl
         // yet, and the counter never resets, so every later binding runs the full styling.
         ++Alkulataus;
         //kun paivitetty 4 kertaa vaakanakymassa ja 5 kertaa pystynakymassa
-        if ((Settings.LandscapeView && Alkulataus < 4) || (!Settings.LandscapeView && Alkulataus < 5)) return;
+        // Mono binds the grid once per load, so a grid that already holds the employees is styled
+        // without waiting for the passes.
+        if (((Settings.LandscapeView && Alkulataus < 4) || (!Settings.LandscapeView && Alkulataus < 5)) && dataGridView_Tekijat.Columns.Count == 0) return;
 
 
 
@@ -554,7 +556,7 @@ public partial class ReservationView : UserControl
 
             if (Settings.WeekView)
             {
-                dataGridView_Tekijat.Columns[0].HeaderText = Translator.hae("Yleiset", "viikonpaiva");
+                dataGridView_Tekijat.Columns[0].HeaderText = Translator.Translate("Yleiset", "viikonpaiva");
             }
 
         }
@@ -713,15 +715,15 @@ public partial class ReservationView : UserControl
         // The form is handed the time range, date, worker, toimipiste and customer, which is null
         // when called from the plain menu item.
         ReservationForm add = new ReservationForm();
-        add.MdiParent = (Form)ServiceFactory.annaPaaohjelma();
+        add.MdiParent = (Form)ServiceFactory.GetMainForm();
         add.alustaUusi(time1, time2, paivanmaara_maanantai, varaaja, toimipiste, ask);
     }
 
     private void Varausvalikko_poistaClick(object sender, EventArgs e)
     {
-        if (dataGridView_Varaukset.SelectedCells[0].Value != DBNull.Value && AppContext.ajanvarausForm != null)
+        if (dataGridView_Varaukset.SelectedCells[0].Value != DBNull.Value && AppContext.Instance != null)
         {
-            AppContext.ajanvarausForm.poistaVaraus((dataGridView_Varaukset.SelectedCells[0].Value as Varaus));
+            AppContext.Instance.poistaVaraus((dataGridView_Varaukset.SelectedCells[0].Value as Varaus));
         }
     }
 
@@ -739,13 +741,13 @@ public partial class ReservationView : UserControl
             }
             leikattu = dataGridView_Varaukset.SelectedCells[0].Value as Varaus;
             LeikePoyta forml = new LeikePoyta(leikattu);
-            forml.MdiParent = (Form)MainForm.kalenteriohjelma;
+            forml.MdiParent = (Form)MainForm.Instance;
             forml.Show();
             leikepoyta = forml;
 
-            if (AppContext.ajanvarausForm != null)
+            if (AppContext.Instance != null)
             {
-                AppContext.ajanvarausForm.haePaiva(); //päivitetään ajanvaraukset
+                AppContext.Instance.Refresh(); //päivitetään ajanvaraukset
             }
         }
 
@@ -811,7 +813,7 @@ public partial class ReservationView : UserControl
 
         // paljon is the number of slots the cut booking takes at the current slot length. For
         // example, 60 minutes at 15-minute slots gives 4.
-        TimeSpan pituus = BranchHours.pituus();
+        TimeSpan pituus = BranchHours.GetSlotLength();
         int paljon = leikattu.laskeSolujenMaara(pituus);
 
         // The booking must fit before the end of the time axis. Starting at slot 10 with 4 slots
@@ -819,9 +821,9 @@ public partial class ReservationView : UserControl
         if ((ylin + paljon) >= dataGridView_Varaukset.Columns.Count && Settings.LandscapeView
             || (ylin + paljon) >= dataGridView_Varaukset.Rows.Count && !Settings.LandscapeView)
         {
-            Utils.MessageBoxExLib.MessageBoxEx forms = ServiceFactory.Huomio();
-            forms.Caption = Translator.hae("Yleiset", "virhe_otsikko");
-            forms.Text = Translator.hae("Varausnakyma", "ei_tilaa");//ei vain tilaa tällä tekijällä
+            Utils.MessageBoxExLib.MessageBoxEx forms = ServiceFactory.CreateMessageBox();
+            forms.Caption = Translator.Translate("Yleiset", "virhe_otsikko");
+            forms.Text = Translator.Translate("Varausnakyma", "ei_tilaa");//ei vain tilaa tällä tekijällä
             forms.Show();
             return;
         }
@@ -853,9 +855,9 @@ public partial class ReservationView : UserControl
             if (Settings.LandscapeView && dataGridView_Varaukset.Rows[index].Cells[ylin].Value != DBNull.Value ||
                 !Settings.LandscapeView && dataGridView_Varaukset.Rows[ylin].Cells[index].Value != DBNull.Value)
             {
-                Utils.MessageBoxExLib.MessageBoxEx forms = ServiceFactory.Huomio();
-                forms.Caption = Translator.hae("Yleiset", "virhe_otsikko");
-                forms.Text = Translator.hae("Varausnakyma", "ei_tilaa");
+                Utils.MessageBoxExLib.MessageBoxEx forms = ServiceFactory.CreateMessageBox();
+                forms.Caption = Translator.Translate("Yleiset", "virhe_otsikko");
+                forms.Text = Translator.Translate("Varausnakyma", "ei_tilaa");
                 forms.Show();
                 return;
             }
@@ -870,9 +872,9 @@ public partial class ReservationView : UserControl
         }
 
         liitaVaraus(time1, varaaja, paljon, pituus, paiva);
-        if (AppContext.ajanvarausForm != null)
+        if (AppContext.Instance != null)
         {
-            AppContext.ajanvarausForm.haePaiva(); //päivitetään ajanvaraukset
+            AppContext.Instance.Refresh(); //päivitetään ajanvaraukset
         }
     }
 
@@ -881,7 +883,7 @@ public partial class ReservationView : UserControl
         if (dataGridView_Varaukset.SelectedCells[0].Value != DBNull.Value) //varaus löyty tästä cellistä
         {
             ReservationForm avaa = new ReservationForm();
-            avaa.MdiParent = (Form)ServiceFactory.annaPaaohjelma();
+            avaa.MdiParent = (Form)ServiceFactory.GetMainForm();
             avaa.alustaVanha(dataGridView_Varaukset.SelectedCells[0].Value as Varaus);
         }
     }

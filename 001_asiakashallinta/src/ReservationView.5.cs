@@ -29,7 +29,7 @@ public partial class ReservationView : UserControl
         {
             tekija = comboBox_Asiakaspalvelija.SelectedItem as Tyontekija;
 
-            pvm = alkaaKello8(pvm);
+            pvm = GetWeekStart(pvm);
 
             if (Settings.LandscapeView)
             {
@@ -235,7 +235,7 @@ public partial class ReservationView : UserControl
                 valitseVuorolista.Vaihtoehto_id = tvehto.Vaihtoehto_id;
                 valitseVuorolista.Voimassaolo_alkaa = tyovuoronAlkuPaiva(pvm);
                 valitseVuorolista.Voimassaolo_paattyy = tyovuoronLoppuPaiva(pvm);
-                valitseVuorolista.Nimi = Translator.Translate("Yleiset", "viikko") + " " + paivaEsitys(valitseVuorolista.Voimassaolo_alkaa, valitseVuorolista.Voimassaolo_paattyy);
+                valitseVuorolista.Nimi = Translator.Translate("Yleiset", "viikko") + " " + FormatWeekRange(valitseVuorolista.Voimassaolo_alkaa, valitseVuorolista.Voimassaolo_paattyy);
                 tvuorolista_dao.tallenna(valitseVuorolista);
 
                 // The employee is linked to the new group only after the group and its list exist.
@@ -322,7 +322,7 @@ public partial class ReservationView : UserControl
                     valitseVuorolista.Voimassaolo_paattyy = tyovuoronLoppuPaiva(pvm);
                     // In this method ryhmanTyoIndeksi is never raised, so the number suffix is
                     // always made from 0.
-                    valitseVuorolista.Nimi = Translator.Translate("Yleiset", "viikko") + " " + paivaEsitys(valitseVuorolista.Voimassaolo_alkaa, valitseVuorolista.Voimassaolo_paattyy) + ryhmanTyonumero(ryhmanTyoIndeksi);
+                    valitseVuorolista.Nimi = Translator.Translate("Yleiset", "viikko") + " " + FormatWeekRange(valitseVuorolista.Voimassaolo_alkaa, valitseVuorolista.Voimassaolo_paattyy) + ryhmanTyonumero(ryhmanTyoIndeksi);
                     tvuorolista_dao.tallenna(valitseVuorolista);
                 }
                 else
@@ -435,7 +435,7 @@ public partial class ReservationView : UserControl
                     // was left unchanged.
                     if (ananEiTallentua)
                     {
-                        Utils.MessageBoxExLib.MessageBoxEx msgbox7 = ServiceFactory.CreateInfoMessageBox();
+                        Utils.MessageBoxExLib.MessageBoxEx msgbox7 = ServiceFactory.CreateMessageBox();
                         msgbox7.Caption = Translator.Translate("Varausnakyma", "vanha_tyovuorolista_vehto_kopio_otsikko");
                         msgbox7.Text = Translator.Translate("Varausnakyma", "vanha_tyovuorolista_vehto_kopio");
                         msgbox7.Show();
@@ -452,9 +452,9 @@ public partial class ReservationView : UserControl
 
         // The view is refreshed after success or a caught error. The early returns above skip
         // this.
-        if (AppContext.MainView != null)
+        if (AppContext.Instance != null)
         {
-            AppContext.MainView.RefreshView();
+            AppContext.Instance.Refresh();
         }
     }
 
@@ -479,7 +479,7 @@ public partial class ReservationView : UserControl
 
         if (Settings.WeekView)
         {
-            pvm = alkaaKello8(pvm);
+            pvm = GetWeekStart(pvm);
 
             if (Settings.LandscapeView)
             {
@@ -646,7 +646,7 @@ public partial class ReservationView : UserControl
                     valitseVuorolista.Vaihtoehto_id = tvehto.Vaihtoehto_id;
                     valitseVuorolista.Voimassaolo_alkaa = tyovuoronAlkuPaiva(pvm);
                     valitseVuorolista.Voimassaolo_paattyy = tyovuoronLoppuPaiva(pvm);
-                    valitseVuorolista.Nimi = Translator.Translate("Yleiset", "viikko") + " " + paivaEsitys(valitseVuorolista.Voimassaolo_alkaa, valitseVuorolista.Voimassaolo_paattyy) + ryhmanTyonumero(ryhmanTyoIndeksi);
+                    valitseVuorolista.Nimi = Translator.Translate("Yleiset", "viikko") + " " + FormatWeekRange(valitseVuorolista.Voimassaolo_alkaa, valitseVuorolista.Voimassaolo_paattyy) + ryhmanTyonumero(ryhmanTyoIndeksi);
                     tvuorolista_dao.tallenna(valitseVuorolista);
                 }
                 else
@@ -749,7 +749,7 @@ public partial class ReservationView : UserControl
 
                     if (ananEiTallentua)
                     {
-                        Utils.MessageBoxExLib.MessageBoxEx msgbox7 = ServiceFactory.CreateInfoMessageBox();
+                        Utils.MessageBoxExLib.MessageBoxEx msgbox7 = ServiceFactory.CreateMessageBox();
                         msgbox7.Caption = Translator.Translate("Varausnakyma", "vanha_tyovuorolista_vehto_kopio_otsikko");
                         msgbox7.Text = Translator.Translate("Varausnakyma", "vanha_tyovuorolista_vehto_kopio");
                         msgbox7.Show();
@@ -764,9 +764,9 @@ public partial class ReservationView : UserControl
             huom_lomake.ShowDialog();
         }
 
-        if (AppContext.MainView != null)
+        if (AppContext.Instance != null)
         {
-            AppContext.MainView.RefreshView();
+            AppContext.Instance.Refresh();
         }
     }
 

@@ -221,21 +221,21 @@ public class ReservationViewController
             
             string[] viikonpaivat = new string[] 
             {
-                Translator.GetMessage("Yleiset","maanantai"),
-                Translator.GetMessage("Yleiset","tiistai"),
-                Translator.GetMessage("Yleiset","keskiviikko"),
-                Translator.GetMessage("Yleiset","torstai"),
-                Translator.GetMessage("Yleiset","perjantai"),
-                Translator.GetMessage("Yleiset","lauantai"),
-                Translator.GetMessage("Yleiset","sunnuntai")
+                Translator.Translate("Yleiset","maanantai"),
+                Translator.Translate("Yleiset","tiistai"),
+                Translator.Translate("Yleiset","keskiviikko"),
+                Translator.Translate("Yleiset","torstai"),
+                Translator.Translate("Yleiset","perjantai"),
+                Translator.Translate("Yleiset","lauantai"),
+                Translator.Translate("Yleiset","sunnuntai")
             };
 
             // With no employee selected, id stays 0, so absences and reservations are matched only
             // against employee id 0.
             int id = 0;
-            if (lomake.EmployeeSelector().SelectedIndex > -1)
+            if (lomake.SelectedEmployee != null)
             {
-                id = (lomake.EmployeeSelector().SelectedItem as Tyontekija).Tyontekija_id;
+                id = lomake.SelectedEmployee.Tyontekija_id;
             }
 
             log.Info("Debug: Lisää työntekijät");
@@ -385,7 +385,7 @@ public class ReservationViewController
 
     public void SetCurrentTime()
     {
-        if (lomake.FollowCurrentTime)
+        if (lomake.IsAutoScrollChecked)
         {
             lomake.ScrollToTime(DateTime.Now);
         }

@@ -16,6 +16,13 @@ public static class Settings
         if (LicenseForm.Brivavik2011 || LicenseForm.BusinessType == 4) asiakaslomake_uusi_nakyma = true;
     }
 
+    /// <summary>Security levels of SecurityLevel: 0 none, 1 restricted rights, 2 login required.</summary>
+    public static class LicenseSeats
+    {
+        public const int RAJOITETTU = 1;
+        public const int KORKEA = 2;
+    }
+
 	public static string GetConnectionString()
     {
         // Values are joined without escaping, so a server, database, user or password containing
@@ -802,7 +809,7 @@ public static class Settings
 
         // Runs after every field has been read, so it receives the language loaded from the file.
         // If the file has no "kieli" column, it receives the default.
-        Translator.ᙎᙂ( kieli );
+        Translator.CurrentLanguage = kieli;
 
         return true;
     }
@@ -1502,9 +1509,9 @@ public static class Settings
         set
         {
             // The call happens before the field is assigned, so the callee still sees the old
-            // orientation. It is skipped when the value is unchanged or AppContext.ot is null, for
+            // orientation. It is skipped when the value is unchanged or AppContext.Instance is null, for
             // example while settings load before that object exists.
-            if (vaaka != value && AppContext.ot != null) AppContext.ot.ឮᙂ();
+            if (vaaka != value && AppContext.Instance != null) AppContext.Instance.NakymaVaihtuu();
             vaaka = value;
         }
     }
@@ -1514,8 +1521,8 @@ public static class Settings
         set
         {
             // Same order as LandscapeView: the call runs while the field still holds the old
-            // value, and only when the value really changes and AppContext.ot is not null.
-            if (viikkonakyma != value && AppContext.ot != null) AppContext.ot.ឮᙂ();
+            // value, and only when the value really changes and AppContext.Instance is not null.
+            if (viikkonakyma != value && AppContext.Instance != null) AppContext.Instance.NakymaVaihtuu();
             viikkonakyma = value;
         }
     }

@@ -163,7 +163,7 @@ public partial class SettingsForm : Form
         // as a number.
         int viiveaika = 30;
         int varausyksikko = LIST_NAYTA_TAUKOJEN_LISATIEDOT;
-        int pikavarausviive = LIST_NAYTA_TAUKOJEN_LISATIEDOT;
+        int pikavarausviive = 1;
 
         if (combo_viive.SelectedIndex >= 0)
         {
@@ -285,7 +285,7 @@ public partial class SettingsForm : Form
 
         // varmistetaan
 
-        MessageBoxEx varmistusBoxi = ServiceFactory.CreateConfirmBox();
+        MessageBoxEx varmistusBoxi = ServiceFactory.CreateConfirmMessageBox();
         varmistusBoxi.Caption = Translator.Translate("Asetuksetlomake", "varmistus_otsikko");
         varmistusBoxi.Text = Translator.Translate("Asetuksetlomake", "varmistus");
         // A change of security level swaps in a different confirmation text, so the user is warned
@@ -580,9 +580,9 @@ public partial class SettingsForm : Form
 
             // Only columns that currently have a form open are recoloured. Others pick up the new
             // colours when they are created.
-            if (AppContext.ReservationBook != null)
+            if (AppContext.Instance != null)
             {
-                List<ReservationViewController> valitutTyontekijat = AppContext.ReservationBook.SelectedStaffColumns;
+                List<ReservationViewController> valitutTyontekijat = AppContext.Instance.Views;
                 foreach (ReservationViewController tyontekijaSarake in valitutTyontekijat)
                 {
                     if (tyontekijaSarake.Form != null)
@@ -599,11 +599,11 @@ public partial class SettingsForm : Form
 
                 }
 
-                if (AppContext.ReservationBook != null)
+                if (AppContext.Instance != null)
                 {
                     // A full view refresh follows the per-column styling, so booking cells that
                     // depend on other settings are redrawn too.
-                    AppContext.ReservationBook.UpdateView();
+                    AppContext.Instance.Refresh();
                 }
 
             }

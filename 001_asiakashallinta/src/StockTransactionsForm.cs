@@ -38,29 +38,29 @@ public class StockTransactionsForm : BrivavikForm {
     }
 
     private void paivitaTekstit() {
-        Text = Translator.kaanna("VTapahtumalomake", "form_otsikko");
-        buttonSulje.Text = Translator.kaanna("VTapahtumalomake", "button_sulje");
-        labelHae.Text = Translator.kaanna("VTapahtumalomake", "label_aikavali");
-        buttonHae.Text = Translator.kaanna("VTapahtumalomake", "button_hae");
-        button_vastak.Text = Translator.kaanna("VTapahtumalomake", "button_vastak");
+        Text = Translator.Translate("VTapahtumalomake", "form_otsikko");
+        buttonSulje.Text = Translator.Translate("VTapahtumalomake", "button_sulje");
+        labelHae.Text = Translator.Translate("VTapahtumalomake", "label_aikavali");
+        buttonHae.Text = Translator.Translate("VTapahtumalomake", "button_hae");
+        button_vastak.Text = Translator.Translate("VTapahtumalomake", "button_vastak");
         dataGridView1.Columns[0].Visible = false;
-        dataGridView1.Columns[1].Name = Translator.kaanna("VTapahtumalomake", "taulu_paivamaara");
-        dataGridView1.Columns[2].Name = Translator.kaanna("VTapahtumalomake", "taulu_toimipiste");
-        dataGridView1.Columns[3].Name = Translator.kaanna("VTapahtumalomake", "taulu_tuote");
-        dataGridView1.Columns[4].Name = Translator.kaanna("VTapahtumalomake", "taulu_muutos");
-        dataGridView1.Columns[5].Name = Translator.kaanna("VTapahtumalomake", "taulu_nykytilanne");
-        dataGridView1.Columns[6].Name = Translator.kaanna("VTapahtumalomake", "taulu_kokonaishinta");
-        dataGridView1.Columns[7].Name = Translator.kaanna("VTapahtumalomake", "taulu_kappalehinta");
-        dataGridView1.Columns[8].Name = Translator.kaanna("VTapahtumalomake", "taulu_asiakas");
-        dataGridView1.Columns[9].Name = Translator.kaanna("VTapahtumalomake", "taulu_selite");
+        dataGridView1.Columns[1].Name = Translator.Translate("VTapahtumalomake", "taulu_paivamaara");
+        dataGridView1.Columns[2].Name = Translator.Translate("VTapahtumalomake", "taulu_toimipiste");
+        dataGridView1.Columns[3].Name = Translator.Translate("VTapahtumalomake", "taulu_tuote");
+        dataGridView1.Columns[4].Name = Translator.Translate("VTapahtumalomake", "taulu_muutos");
+        dataGridView1.Columns[5].Name = Translator.Translate("VTapahtumalomake", "taulu_nykytilanne");
+        dataGridView1.Columns[6].Name = Translator.Translate("VTapahtumalomake", "taulu_kokonaishinta");
+        dataGridView1.Columns[7].Name = Translator.Translate("VTapahtumalomake", "taulu_kappalehinta");
+        dataGridView1.Columns[8].Name = Translator.Translate("VTapahtumalomake", "taulu_asiakas");
+        dataGridView1.Columns[9].Name = Translator.Translate("VTapahtumalomake", "taulu_selite");
     }
 
     private void haeTietokannasta() {
         try {
-            IVarastotapahtumaDAO vtdao = ServiceFactory.VtapahtumaDao();
-            IVarastoDAO vdao = ServiceFactory.VarastoDao();
-            IToimipisteDAO tpdao = ServiceFactory.ToimipisteDao();
-            ITuoteDAO tdao = ServiceFactory.TuoteDao();
+            IVarastotapahtumaDAO vtdao = ServiceFactory.GetVarastotapahtumaDAO();
+            IVarastoDAO vdao = ServiceFactory.GetVarastoDAO();
+            IToimipisteDAO tpdao = ServiceFactory.GetToimipisteDAO();
+            ITuoteDAO tdao = ServiceFactory.GetTuoteDAO();
             vtapahtuma_lista = vtdao.annaKaikki();
             varasto_lista = vdao.annaKaikki();
             tp_lista = tpdao.annaKaikki();
@@ -194,8 +194,22 @@ public class StockTransactionsForm : BrivavikForm {
             if (vt == null) {
                 return false;
             }
+            // A counter-entry is not itself reversed, and a row is reversed once: a reversal is
+            // found as in the statistics, by the same product, place, customer, visit, employee
+            // and price with the opposite change.
+            string vastakirjaus = Translator.Translate("VTapahtumalomake", "selite_vastakirjaus");
+            if (String.Compare(vt.Selite, vastakirjaus) == 0) {
+                return false;
+            }
+            foreach (Varastotapahtuma v in vtapahtuma_lista) {
+                if (v.Poistettu != 1 && v.Muutos == -vt.Muutos && v.Tuote_id == vt.Tuote_id && v.Toimipiste_id == vt.Toimipiste_id
+                    && v.Asiakas_id == vt.Asiakas_id && v.Kaynti_id == vt.Kaynti_id && v.Tyontekija_id == vt.Tyontekija_id
+                    && v.Hinta == vt.Hinta && String.Compare(v.Selite, vastakirjaus) == 0) {
+                    return false;
+                }
+            }
             // toimipiste-olio
-            toimipiste = ServiceFactory.HaeToimipiste(vt.Toimipiste_id);
+            toimipiste = ServiceFactory.annaToimipiste(vt.Toimipiste_id);
             if (toimipiste == null) {
                 return false;
             }
@@ -229,15 +243,15 @@ public class StockTransactionsForm : BrivavikForm {
             }
             // haetaan työntekijä, jos Varastotapahtuma osoittaa yhteenkään
             if ((vt.Tyontekija_id != 0) && (vt.Tyontekija_id != -1)) {
-                tyontekija = ServiceFactory.haeTyontekija(vt.Tyontekija_id);
-                // A returned employee whose own id is 0 or -1 is treated as no employee.
-                if ((tyontekija.Tyontekija_id == 0) || (tyontekija.Tyontekija_id == -1)) {
+                tyontekija = ServiceFactory.annaTyontekija(vt.Tyontekija_id);
+                // A missing employee, or one whose own id is 0 or -1, is treated as no employee.
+                if ((tyontekija != null) && ((tyontekija.Tyontekija_id == 0) || (tyontekija.Tyontekija_id == -1))) {
                     tyontekija = null;
                 }
             }
 
             // tehdään vastakirjaus, selite rivin muutoksesta
-            if (SaleService.RegisterSale(tuote, toimipiste, asiakas, kaynti, tyontekija, (-vt.Muutos), Translator.kaanna("VTapahtumalomake", "selite_vastakirjaus"), vt.Hinta) == 0) {
+            if (SaleService.RegisterSale(tuote, toimipiste, asiakas, kaynti, tyontekija, (-vt.Muutos), Translator.Translate("VTapahtumalomake", "selite_vastakirjaus"), vt.Hinta) == 0) {
                 return true;
             }
         }
@@ -256,9 +270,9 @@ public class StockTransactionsForm : BrivavikForm {
         if (dataGridView1.SelectedRows.Count == 0) {
             return;
         }
-        MessageBoxEx msgb = ServiceFactory.CreateConfirmationBox();
-        msgb.Caption = Translator.kaanna("VTapahtumalomake", "vahvista_vastak_otsikko");
-        msgb.Text = Translator.kaanna("VTapahtumalomake", "vahvista_vastak");
+        MessageBoxEx msgb = ServiceFactory.CreateConfirmMessageBox();
+        msgb.Caption = Translator.Translate("VTapahtumalomake", "vahvista_vastak_otsikko");
+        msgb.Text = Translator.Translate("VTapahtumalomake", "vahvista_vastak");
         // Only the "ei" answer cancels; any other result from the box goes ahead with the
         // counter-entry.
         if (msgb.Show() == "ei") {
@@ -271,8 +285,8 @@ public class StockTransactionsForm : BrivavikForm {
             haeTapahtumat();
         } else {
             MessageBoxEx msgb2 = ServiceFactory.CreateMessageBox();
-            msgb2.Caption = Translator.kaanna("VTapahtumalomake", "vastak_epaonnistui_otsikko");
-            msgb2.Text = Translator.kaanna("VTapahtumalomake", "vastak_epaonnistui");
+            msgb2.Caption = Translator.Translate("VTapahtumalomake", "vastak_epaonnistui_otsikko");
+            msgb2.Text = Translator.Translate("VTapahtumalomake", "vastak_epaonnistui");
             msgb2.Show();
         }
     }

@@ -206,7 +206,7 @@ public class TableGateway
         string sql;
 
         sql = "SELECT * FROM " + tablename + " WHERE aikatunniste > '" + timestamp.ToString("s") + "'";
-        sql += " OR aikatunniste = '"+ServiceFactory.LocalTimestamp.ToString("s")+"'";
+        sql += " OR aikatunniste = '"+ServiceFactory.CurrentTime.ToString("s")+"'";
         return this.Query(sql);
     }
 
@@ -508,7 +508,7 @@ public class TableGateway
                 {
                     ReleaseConnection();
                 }
-                if (returnPrimaryKeyAs >= 0 && sqliteEx.ErrorCode == SQLiteErrorCode.Constraint)
+                if (returnPrimaryKeyAs >= 0 && sqliteEx.ResultCode == SQLiteErrorCode.Constraint)
                 {
                     Update(row, trans); // Update
                     return returnPrimaryKeyAs;

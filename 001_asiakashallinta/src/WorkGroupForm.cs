@@ -636,7 +636,7 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
                 var lista = this.l_list_listat.Items[i] as asiakashallinta.Tyovuorolista;
                 if (lista.Ryhma_id == ryhma.Ryhma_id)
                 {
-                    MessageBoxEx ilmoitus = ServiceFactory.CreateInfoMessageBox();
+                    MessageBoxEx ilmoitus = ServiceFactory.CreateMessageBox();
                     ilmoitus.Caption = Translator.Translate("Tyoryhmalomake", "poista_ryhma_otsikko");
                     ilmoitus.Text = Translator.Translate("Tyoryhmalomake", "poisto_ryhma_kaytossa");
                     ilmoitus.Show();
@@ -644,7 +644,7 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
                 }
             }
 
-            var kysymys = ServiceFactory.CreateQuestionMessageBox();
+            var kysymys = ServiceFactory.CreateConfirmMessageBox();
             kysymys.Caption = Translator.Translate("Tyoryhmalomake", "poista_ryhma_otsikko");
             kysymys.Text = Translator.Translate("Tyoryhmalomake", "poista_ryhma") + ryhma.Ryhma_nimi + "?";
             // Show returns the pressed button's value. "ei" means the user declined.
@@ -691,6 +691,11 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
             this.v_combo_ryhma.Items.Remove(ryhma);
             this.v_combo_ryhmat.Items.Remove(ryhma);
             this.paivitaVaihtoehto();
+        }
+        else
+        {
+            // An unsaved group is only in the group list.
+            this.r_list_ryhmat.Items.Remove(ryhma);
         }
     }
 
@@ -1211,7 +1216,7 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
             // without a database call.
             if (lista.Tyovuoro_id != 0)
             {
-                var kysymys = ServiceFactory.CreateQuestionMessageBox();
+                var kysymys = ServiceFactory.CreateConfirmMessageBox();
                 kysymys.Caption = Translator.Translate("Tyoryhmalomake", "poista_lista_otsikko");
                 kysymys.Text = Translator.Translate("Tyoryhmalomake", "poista_lista") + lista.Nimi + "?";
                 if (kysymys.Show() == "ei")
@@ -1585,8 +1590,9 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
 
     private void V_button_lisaaClick(object sender, EventArgs e)
     {
-        // The group filter goes back to "all" first, so the blank option, put first in vehdot, is
-        // not filtered out by group. Selecting index 0 then opens it in the editor.
+        // The name and group filters are cleared first, so the blank option, put first in vehdot,
+        // is not filtered out. Selecting index 0 then opens it in the editor.
+        v_text_haku.Text = "";
         v_combo_ryhmat.SelectedIndex = 0;
         this.vehdot.Insert(0, new asiakashallinta.Tyovuorovaihtoehto());
         this.suodata_v_ryhmat();
@@ -1608,7 +1614,7 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
                     var lista = this.l_list_listat.Items[i] as asiakashallinta.Tyovuorolista;
                     if (lista.Vaihtoehto_id == vaihtoehto.Vaihtoehto_id)
                     {
-                        MessageBoxEx ilmoitus = ServiceFactory.CreateInfoMessageBox();
+                        MessageBoxEx ilmoitus = ServiceFactory.CreateMessageBox();
                         ilmoitus.Caption = Translator.Translate("Tyoryhmalomake", "poista_vaihtoehto_otsikko");
                         ilmoitus.Text = Translator.Translate("Tyoryhmalomake", "poisto_vaihtoehto_kaytossa");
                         ilmoitus.Show();
@@ -1616,7 +1622,7 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
                     }
                 }
 
-                var kysymys = ServiceFactory.CreateQuestionMessageBox();
+                var kysymys = ServiceFactory.CreateConfirmMessageBox();
                 kysymys.Caption = Translator.Translate("Tyoryhmalomake", "poista_vaihtoehto_otsikko");
                 kysymys.Text = Translator.Translate("Tyoryhmalomake", "poista_vaihtoehto") + vaihtoehto.Nimi + "?";
                 if (kysymys.Show() == "ei")
@@ -2017,9 +2023,9 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
 
         // Every open view is reloaded so it shows the edits. All views are disabled before any
         // reload and re-enabled only after all have reloaded.
-        if (AppContext.MainView != null)
+        if (AppContext.Instance != null)
         {
-            var nakymat = AppContext.MainView.Views;
+            var nakymat = AppContext.Instance.Views;
             foreach (var nakyma in nakymat)
             {
                 if (nakyma.Form != null)
@@ -2041,9 +2047,9 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
                     nakyma.Form.UpdatesEnabled = true;
                 }
             }
-            if (AppContext.MainView != null)
+            if (AppContext.Instance != null)
             {
-                AppContext.MainView.RefreshAll();
+                AppContext.Instance.Refresh();
             }
         }
 

@@ -201,7 +201,7 @@ Public Class FtpClient
 				If FtpClient.tiedostojen_koko < 1 Then
 					FtpClient.tiedostojen_koko = 1
 				End If
-				UpdateForm.Instance.UpdateProgress(FtpClient.tiedostojen_koko)
+				If UpdateForm.Instance IsNot Nothing Then UpdateForm.Instance.UpdateProgress(FtpClient.tiedostojen_koko)
 				output.Write(buffer, 0, nBytes)
 			Loop While nBytes > 0
 			output.Close()

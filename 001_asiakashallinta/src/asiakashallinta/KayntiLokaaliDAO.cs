@@ -7,7 +7,7 @@ namespace asiakashallinta
     /// <summary>
     /// Visits are stored in kaynnit. Every search here leaves out visits whose poistettu is not 0.
     /// </summary>
-    public class KayntiLokaaliDAO : IVisitRepository
+    public class KayntiLokaaliDAO : IKayntiDAO
     {
         public int tallenna( Kaynti kaynti )
         {
@@ -36,7 +36,7 @@ namespace asiakashallinta
         public List<Kaynti> haeSanalla( string[] sanat )
         {
             TableGateway lh = new TableGateway( "kaynnit" );
-            DataTable rivit = lh.Query( muodostaHakustring( sanat ) + " and (kaynti.poistettu=0)" );
+            DataTable rivit = lh.Query( "select * " + muodostaHakustring( sanat ) + " and (kaynti.poistettu=0)" );
 
             return AppUtilities.DataTableToKayntiList( rivit );
         }

@@ -18,6 +18,12 @@ namespace asiakashallinta
         private static readonly ILog log = LogManager.GetLogger(typeof(Suorakorvauslomake));
 
         private string salausavain = "ENCRYPTION_KEY_PLACEHOLDER";
+
+        /// <summary>
+        /// The row objects shown in the grid, so that saving keeps what the grid does not show
+        /// (type, invoice or visit link) and can release rows removed from the claim.
+        /// </summary>
+        private List<SuorakorvausRivi> ladatutRivit = new List<SuorakorvausRivi>();
         
         /// <summary>
         /// Number of rows printed on page 1, and also the count above which a second page is
@@ -56,29 +62,29 @@ namespace asiakashallinta
         
         private void paivitaTekstit()
         {
-            Text = Localizer.GetTranslation("Suorakorvauslomake", "form_otsikko");
-            label_antaja_nimi_puh.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_antaja_nimi_puh");
-            label_osoite.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_osoite");
-            label_iban_tilinro.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_iban_tilinumero");
-            label_tunniste.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_tunniste");
-            label_laatija_nimi_puh.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_laatija_nimi_puh");
-            label_bic_pankkitunniste.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_bic_pankkitunniste");
-            label_viitenro.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_viitenro");
-            label_paivamaara.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_paiva");
-            label_vaaka.Text = Localizer.GetTranslation("Suorakorvauslomake", "label_vaaka");
-            button_tallenna.Text = Localizer.GetTranslation("Suorakorvauslomake", "button_tallenna");
-            button_sulje.Text = Localizer.GetTranslation("Suorakorvauslomake", "button_sulje");
-            button_tulosta.Text = Localizer.GetTranslation("Suorakorvauslomake", "button_tulosta");
-            button_lisaa_odottavat.Text = Localizer.GetTranslation("Suorakorvauslomake", "button_lisaa_odottavat");
+            Text = Translator.Translate("Suorakorvauslomake", "form_otsikko");
+            label_antaja_nimi_puh.Text = Translator.Translate("Suorakorvauslomake", "label_antaja_nimi_puh");
+            label_osoite.Text = Translator.Translate("Suorakorvauslomake", "label_osoite");
+            label_iban_tilinro.Text = Translator.Translate("Suorakorvauslomake", "label_iban_tilinumero");
+            label_tunniste.Text = Translator.Translate("Suorakorvauslomake", "label_tunniste");
+            label_laatija_nimi_puh.Text = Translator.Translate("Suorakorvauslomake", "label_laatija_nimi_puh");
+            label_bic_pankkitunniste.Text = Translator.Translate("Suorakorvauslomake", "label_bic_pankkitunniste");
+            label_viitenro.Text = Translator.Translate("Suorakorvauslomake", "label_viitenro");
+            label_paivamaara.Text = Translator.Translate("Suorakorvauslomake", "label_paiva");
+            label_vaaka.Text = Translator.Translate("Suorakorvauslomake", "label_vaaka");
+            button_tallenna.Text = Translator.Translate("Suorakorvauslomake", "button_tallenna");
+            button_sulje.Text = Translator.Translate("Suorakorvauslomake", "button_sulje");
+            button_tulosta.Text = Translator.Translate("Suorakorvauslomake", "button_tulosta");
+            button_lisaa_odottavat.Text = Translator.Translate("Suorakorvauslomake", "button_lisaa_odottavat");
             dataGridView1.Columns[0].HeaderText = "";
-            dataGridView1.Columns[1].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_nro");
-            dataGridView1.Columns[2].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_asiakas_nimi");
-            dataGridView1.Columns[3].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_htunnus");
-            dataGridView1.Columns[4].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_paiva");
-            dataGridView1.Columns[5].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_erapaiva");
-            dataGridView1.Columns[6].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_kustannukset");
-            dataGridView1.Columns[7].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_korvaus");
-            dataGridView1.Columns[8].HeaderText = Localizer.GetTranslation("Suorakorvauslomake", "column_omavastuu");
+            dataGridView1.Columns[1].HeaderText = Translator.Translate("Suorakorvauslomake", "column_nro");
+            dataGridView1.Columns[2].HeaderText = Translator.Translate("Suorakorvauslomake", "column_asiakas_nimi");
+            dataGridView1.Columns[3].HeaderText = Translator.Translate("Suorakorvauslomake", "column_htunnus");
+            dataGridView1.Columns[4].HeaderText = Translator.Translate("Suorakorvauslomake", "column_paiva");
+            dataGridView1.Columns[5].HeaderText = Translator.Translate("Suorakorvauslomake", "column_erapaiva");
+            dataGridView1.Columns[6].HeaderText = Translator.Translate("Suorakorvauslomake", "column_kustannukset");
+            dataGridView1.Columns[7].HeaderText = Translator.Translate("Suorakorvauslomake", "column_korvaus");
+            dataGridView1.Columns[8].HeaderText = Translator.Translate("Suorakorvauslomake", "column_omavastuu");
         }
 			
 		private void taytaKentat()
@@ -134,10 +140,16 @@ namespace asiakashallinta
 			// object.
 			foreach (DataGridViewRow row in dataGridView1.Rows)
 			{
-				SuorakorvausRivi rivi = new SuorakorvausRivi();
+				SuorakorvausRivi rivi = null;
 				
 				try
 				{
+					int rivi_id = Convert.ToInt32(row.Cells[9].Value);
+					rivi = ladatutRivit.Find(r => r.Suorakorvausrivi_id != 0 && r.Suorakorvausrivi_id == rivi_id);
+					if (rivi == null)
+					{
+						rivi = new SuorakorvausRivi();
+					}
 					rivi.Numero = Convert.ToInt32(row.Cells[1].Value); //hae integer-arvo TableCell Value propertysta
 					rivi.Kateismaksu_paiva = Convert.ToDateTime(row.Cells[4].Value); //hae datetime-arvo TableCell Value propertysta
 					rivi.Tilisiirron_erapaiva = Convert.ToDateTime(row.Cells[5].Value); //hae datetime-arvo TableCell Value propertysta
@@ -175,7 +187,7 @@ namespace asiakashallinta
             {
                 asiakkaat = new Asiakas[rivit.Count];
 
-                ICustomerRepository memdb = ServiceLocator.GetCustomerRepository();
+                CustomerRepository2 memdb = ServiceFactory.GetCustomerRepository();
 
                 // haetaan kaikkien suorakorvausrivien asiakkaiden tiedot ja talletetaan
                 // asiakkaat-taulukkoon
@@ -210,7 +222,7 @@ namespace asiakashallinta
                 if (!loydetty)
                 {
                     Object[] rivi_data = new Object[12];
-                    rivi_data[0] = Localizer.GetTranslation("Suorakorvauslomake", "column_poista");
+                    rivi_data[0] = Translator.Translate("Suorakorvauslomake", "column_poista");
                     // The shown number continues after the rows already in the grid instead of
                     // taking rivi.Numero.
                     rivi_data[1] = (dataGridView1.Rows.Count + 1);
@@ -235,6 +247,7 @@ namespace asiakashallinta
                     rivi_data[8] = rivi.Omavastuu;
                     rivi_data[9] = rivi.Suorakorvausrivi_id;
                     rivi_data[11] = asiakas;
+                    ladatutRivit.Add(rivi);
                     // Attaching the customer here gives the print a name for rows that came in
                     // through the constructor.
                     rivi.Asiakas = asiakas;
@@ -260,9 +273,9 @@ namespace asiakashallinta
 			// Saving an empty grid is refused before anything is copied into the claim.
 			if(dataGridView1.Rows.Count == 0)
 			{
-				MessageBoxEx msgBoxEx = ServiceLocator.GetMessageBoxEx();
-				msgBoxEx.Caption = Localizer.GetTranslation("Suorakorvauslomake", "ei_riveja_otsikko");
-				msgBoxEx.Text = Localizer.GetTranslation("Suorakorvauslomake", "ei_riveja_teksti");
+				MessageBoxEx msgBoxEx = ServiceFactory.CreateMessageBox();
+				msgBoxEx.Caption = Translator.Translate("Suorakorvauslomake", "ei_riveja_otsikko");
+				msgBoxEx.Text = Translator.Translate("Suorakorvauslomake", "ei_riveja_teksti");
 				msgBoxEx.Show();
 				return;
 			}
@@ -276,9 +289,9 @@ namespace asiakashallinta
 			lueKentat();
 			if(!lueRivit())
 			{
-				MessageBoxEx msgBoxEx = ServiceLocator.GetMessageBoxEx();
-				msgBoxEx.Caption = Localizer.GetTranslation("Suorakorvauslomake", "virheita_otsikko");
-				msgBoxEx.Text = Localizer.GetTranslation("Suorakorvauslomake", "virheita_teksti");
+				MessageBoxEx msgBoxEx = ServiceFactory.CreateMessageBox();
+				msgBoxEx.Caption = Translator.Translate("Suorakorvauslomake", "virheita_otsikko");
+				msgBoxEx.Text = Translator.Translate("Suorakorvauslomake", "virheita_teksti");
 				msgBoxEx.Show();
 				return;
 			}
@@ -286,17 +299,17 @@ namespace asiakashallinta
 			// copied into the claim even when this check stops the save.
 			if(suorakorvaus.Rivit.Count > RivejaYhteensa)
 			{
-				MessageBoxEx msgBoxEx = ServiceLocator.GetMessageBoxEx();
-				msgBoxEx.Caption = Localizer.GetTranslation("Suorakorvauslomake", "liikaa_riveja_otsikko");
-				msgBoxEx.Text = Localizer.GetTranslation("Suorakorvauslomake", "liikaa_riveja_1") + RivejaYhteensa + Localizer.GetTranslation("Suorakorvauslomake", "liikaa_riveja_2");
+				MessageBoxEx msgBoxEx = ServiceFactory.CreateMessageBox();
+				msgBoxEx.Caption = Translator.Translate("Suorakorvauslomake", "liikaa_riveja_otsikko");
+				msgBoxEx.Text = Translator.Translate("Suorakorvauslomake", "liikaa_riveja_1") + RivejaYhteensa + Translator.Translate("Suorakorvauslomake", "liikaa_riveja_2");
 				msgBoxEx.Show();
 				return;
 			}
 
             try
             {
-                ISuorakorvausDAO skdao = ServiceLocator.annaSuorakorvausDAO();
-                ISuorakorvausRiviDAO skrividao = ServiceLocator.annaSuorakorvausriviDAO();
+                ISuorakorvausDAO skdao = ServiceFactory.annaSuorakorvausDAO();
+                ISuorakorvausRiviDAO skrividao = ServiceFactory.annaSuorakorvausriviDAO();
 
                 // An id of 0 means the claim is not stored yet, so it is inserted; otherwise it is
                 // updated.
@@ -323,10 +336,19 @@ namespace asiakashallinta
                         skrividao.paivita(rivi);
                     }
                 }
+                // Rows removed from the grid leave the claim and wait for a claim again.
+                foreach (SuorakorvausRivi rivi in ladatutRivit)
+                {
+                    if (rivi.Suorakorvaus_id == suorakorvaus.Suorakorvaus_id && rivi.Suorakorvausrivi_id != 0 && !suorakorvaus.Rivit.Contains(rivi))
+                    {
+                        rivi.Suorakorvaus_id = 0;
+                        skrividao.paivita(rivi);
+                    }
+                }
 
-                MessageBoxEx msgBoxEx = ServiceLocator.GetMessageBoxEx();
-                msgBoxEx.Caption = Localizer.GetTranslation("Suorakorvauslomake", "tallennus_otsikko");
-                msgBoxEx.Text = Localizer.GetTranslation("Suorakorvauslomake", "tallennus_teksti");
+                MessageBoxEx msgBoxEx = ServiceFactory.CreateMessageBox();
+                msgBoxEx.Caption = Translator.Translate("Suorakorvauslomake", "tallennus_otsikko");
+                msgBoxEx.Text = Translator.Translate("Suorakorvauslomake", "tallennus_teksti");
                 msgBoxEx.Show();
             }
             catch (Exception ex)
@@ -344,9 +366,9 @@ namespace asiakashallinta
         {
             if (LicenseForm.IsDemo)
             {
-                MessageBoxEx msgBoxEx = ServiceLocator.GetMessageBoxEx();
-                msgBoxEx.Caption = Localizer.GetTranslation("Suorakorvauslomake", "demo_tulostus_otsikko");
-                msgBoxEx.Text = Localizer.GetTranslation("Suorakorvauslomake", "demo_tulostus");
+                MessageBoxEx msgBoxEx = ServiceFactory.CreateMessageBox();
+                msgBoxEx.Caption = Translator.Translate("Suorakorvauslomake", "demo_tulostus_otsikko");
+                msgBoxEx.Text = Translator.Translate("Suorakorvauslomake", "demo_tulostus");
                 msgBoxEx.Show();
                 return;
             }
@@ -354,9 +376,9 @@ namespace asiakashallinta
             // Printing needs a claim object, which a new form has only after a save attempt.
             if (suorakorvaus == null)
             {
-                MessageBoxEx msgBoxEx = ServiceLocator.GetMessageBoxEx();
-                msgBoxEx.Caption = Localizer.GetTranslation("Suorakorvauslomake", "tulostus_tallenna_otsikko");
-                msgBoxEx.Text = Localizer.GetTranslation("Suorakorvauslomake", "tulostus_tallenna");
+                MessageBoxEx msgBoxEx = ServiceFactory.CreateMessageBox();
+                msgBoxEx.Caption = Translator.Translate("Suorakorvauslomake", "tulostus_tallenna_otsikko");
+                msgBoxEx.Text = Translator.Translate("Suorakorvauslomake", "tulostus_tallenna");
                 msgBoxEx.Show();
                 return;
             }
@@ -365,6 +387,8 @@ namespace asiakashallinta
             pd.PrintPage += new PrintPageEventHandler(tulostaSuorakorvaus);
             PrintDialog pdialog = new PrintDialog();
             pdialog.Document = pd;
+            // The form and its coordinates are laid out for landscape A4.
+            pd.DefaultPageSettings.Landscape = true;
             // The page counter must be set back to 1 before each print job, because the PrintPage
             // handler only ever advances it.
             TulostusSivu = 1;
@@ -388,6 +412,7 @@ namespace asiakashallinta
             // Each page has its own background image, "lomake_suorakorvaus1.dat" or
             // "lomake_suorakorvaus2.dat", unpacked by BackupManager.
             MemoryStream ms = decXml.PuraMuistiin("lomake_suorakorvaus" + TulostusSivu + ".dat");
+            ms.Position = 0;
 
             Image image = Image.FromStream(ms);
             ms.Close();
@@ -544,7 +569,7 @@ namespace asiakashallinta
 			List<SuorakorvausRivi> rivit;
 			try
 			{
-				ISuorakorvausRiviDAO rividao = ServiceLocator.annaSuorakorvausriviDAO();
+				ISuorakorvausRiviDAO rividao = ServiceFactory.annaSuorakorvausriviDAO();
 				
 				rivit = rividao.annaOdottavat();
 			}
@@ -559,9 +584,9 @@ namespace asiakashallinta
 			// An empty result only shows a notice; the grid is left as it is.
 			if(rivit.Count == 0)
 			{
-                MessageBoxEx msgBoxEx = ServiceLocator.GetMessageBoxEx();
-				msgBoxEx.Caption = Localizer.GetTranslation("Suorakorvauslomake", "mene_kayntil_otsikko");
-				msgBoxEx.Text = Localizer.GetTranslation("Suorakorvauslomake", "mene_kayntil_teksti");
+                MessageBoxEx msgBoxEx = ServiceFactory.CreateMessageBox();
+				msgBoxEx.Caption = Translator.Translate("Suorakorvauslomake", "mene_kayntil_otsikko");
+				msgBoxEx.Text = Translator.Translate("Suorakorvauslomake", "mene_kayntil_teksti");
 				msgBoxEx.Show();
 				return;
 			}
