@@ -1,6 +1,7 @@
 using System;
 using System.Diagnostics;
 using System.IO;
+using System.Linq;
 using asiakashallinta;
 using Xunit;
 
@@ -31,6 +32,12 @@ static class Testiymparisto
         if (luokka != edellinenLuokka)
         {
             edellinenLuokka = luokka;
+            // No window of an earlier test class stays open: the main window and the booking
+            // views start anew too.
+            foreach (System.Windows.Forms.Form lomake in System.Windows.Forms.Application.OpenForms.Cast<System.Windows.Forms.Form>().ToList())
+                lomake.Dispose();
+            MainForm.Instance = null;
+            AppContext.Instance = null;
             TableGateway.CloseConnection();
             File.Delete("database.db");
             File.Delete("asetukset.cxml");
