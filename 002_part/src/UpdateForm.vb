@@ -11,6 +11,11 @@ Partial Public Class UpdateForm
 	End Sub
 	
 	Public Sub UpdateProgress(ByVal luettavaa_jaljella As Long)
+		' Lataus on omassa threadissaan: ikkunaa muutetaan sen omassa threadissa.
+		If Me.InvokeRequired Then
+			Me.Invoke(New Action(Of Long)(AddressOf UpdateProgress), luettavaa_jaljella)
+			Return
+		End If
 		If TotalBytes = Nothing Then
 			Return
 		End If
@@ -25,7 +30,7 @@ Partial Public Class UpdateForm
 	Private Sub AjoLlaen()
 		Program.WriteLog("Haettavia tiedostoja " & Downloader.GetRemainingCount() & " kpl.")
 		While (Downloader.GetRemainingCount() > 0)
-			tiedostonimi.Text = Downloader.GetCurrentFileName()
+			Me.Invoke(New MethodInvoker(Sub() tiedostonimi.Text = Downloader.GetCurrentFileName()))
 			Program.WriteLog("Haetaan tiedostoa " & Downloader.GetCurrentFileName())
 			Try
 				Downloader.DownloadNext()
@@ -44,7 +49,7 @@ Partial Public Class UpdateForm
 			Program.WriteLog("Virhe käynnistettäessä asiakashallinta.exeä: " & ex.ToString())
 		End Try
 		
-		Me.Close()
+		Me.Invoke(New MethodInvoker(AddressOf Me.Close))
 	End Sub
 	
 	Private Sub MainFormShown(ByVal sender As Object, ByVal e As EventArgs)

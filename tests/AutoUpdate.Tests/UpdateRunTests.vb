@@ -4,8 +4,8 @@ Imports System.Net.Sockets
 Imports System.Linq
 Imports System.Threading
 
-' AutoUpdate.exe against the update server's stand-in (stubs/ftp_update_server.py) on 127.0.0.1:21.
-' The setting ftp_osoite points the updater at it: every run here sets it first.
+' AutoUpdate.exe against the update server's stand-in (stubs/ftp_update_server.py) on 127.0.0.1:21,
+' where the setting ftp_osoite of the built AutoUpdate.exe.config points the updater.
 Public Class UpdateRunTests
 	Private Shared ReadOnly BinDir As String = AppDomain.CurrentDomain.BaseDirectory
 
@@ -15,27 +15,29 @@ Public Class UpdateRunTests
 		Return folder
 	End Function
 
-	' A small asiakashallinta.exe that leaves kaynnistetty.txt in its working folder when started.
-	Private Shared Sub WriteClientProgram(ByVal exe As String, ByVal mark As String)
+	' A small asiakashallinta.exe that leaves kaynnistetty.txt in its working folder when started;
+	' with ballast, a resource of that many bytes makes it large.
+	Private Shared Sub WriteClientProgram(ByVal exe As String, ByVal mark As String, Optional ByVal ballast As Integer = 0)
 		Dim options As New CompilerParameters() With {.GenerateExecutable = True, .OutputAssembly = exe}
+		If ballast > 0 Then
+			Dim resource As String = exe & ".bin"
+			Dim bytes(ballast - 1) As Byte
+			Call New Random(1).NextBytes(bytes)
+			File.WriteAllBytes(resource, bytes)
+			options.EmbeddedResources.Add(resource)
+		End If
 		Dim result = New Microsoft.CSharp.CSharpCodeProvider().CompileAssemblyFromSource(options,
 			"class K { static void Main() { System.IO.File.WriteAllText(""kaynnistetty.txt"", """ & mark & """); } }")
 		Assert.Empty(result.Errors)
 	End Sub
 
-	' Serves the folder, runs the updater in the install folder and returns its log.
-	Private Shared Function RunUpdater(ByVal served As String, ByVal install As String) As String
-		Dim config As String = Path.Combine(BinDir, "AutoUpdate.exe.config")
-		Dim doc = XDocument.Load(config)
-		doc.Root.Elements("appSettings").Remove()
-		doc.Root.Add(<appSettings><add key="ftp_osoite" value="127.0.0.1"/></appSettings>)
-		doc.Save(config)
-
+	' Serves the folder (at rate bytes a second, when given), runs the updater in the install folder and returns its log.
+	Private Shared Function RunUpdater(ByVal served As String, ByVal install As String, Optional ByVal rate As String = "") As String
 		Dim root As New DirectoryInfo(BinDir)
 		While Not Directory.Exists(Path.Combine(root.FullName, "stubs"))
 			root = root.Parent
 		End While
-		Dim server As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", """" & Path.Combine(root.FullName, "stubs", "ftp_update_server.py") & """ """ & served & """") With {.UseShellExecute = False})
+		Dim server As Process = Process.Start(New ProcessStartInfo("/usr/bin/python3", """" & Path.Combine(root.FullName, "stubs", "ftp_update_server.py") & """ """ & served & """ " & rate) With {.UseShellExecute = False})
 		Try
 			Dim ready As Boolean = False
 			For i As Integer = 1 To 100
@@ -80,13 +82,15 @@ Public Class UpdateRunTests
 	<Fact>
 	Public Sub NewerFilesAreDownloadedAndTheProgramStarted()
 		Dim served As String = NewFolder("palvelin")
-		WriteClientProgram(Path.Combine(served, "asiakashallinta.exe"), "uusi")
+		' Large enough for thousands of progress steps.
+		WriteClientProgram(Path.Combine(served, "asiakashallinta.exe"), "uusi", 2000000)
+		File.Delete(Path.Combine(served, "asiakashallinta.exe.bin"))
 		File.WriteAllText(Path.Combine(served, "fi.xml"), "<kieli>uusi</kieli>")
 		File.WriteAllText(Path.Combine(served, "ohje.txt"), "ohje")
 		File.WriteAllText(Path.Combine(served, "ajantasainen.dll"), "palvelimen")
 		File.WriteAllText(Path.Combine(served, "files.txt"), String.Join(vbLf, {
 			"4",
-			"2030-01-01 12:00:00", "asiakashallinta.exe", "3072",
+			"2030-01-01 12:00:00", "asiakashallinta.exe", New FileInfo(Path.Combine(served, "asiakashallinta.exe")).Length.ToString(),
 			"2030-01-01 12:00:00", "fi.xml", "19",
 			"2030-01-01 12:00:00", "ohje.txt", "4",
 			"2000-01-01 12:00:00", "ajantasainen.dll", "10",
@@ -99,7 +103,8 @@ Public Class UpdateRunTests
 		File.WriteAllText(Path.Combine(install, "lang", "fi.xml"), "<kieli>vanha</kieli>")
 		File.WriteAllText(Path.Combine(install, "ajantasainen.dll"), "paikallinen")
 
-		Dim log As String = RunUpdater(served, install)
+		' A slow line: the window shows the progress while the download goes on.
+		Dim log As String = RunUpdater(served, install, "250000")
 
 		Assert.Contains("Haettavia tiedostoja 3 kpl.", log)
 		Assert.DoesNotContain("Virhe", log)
