@@ -231,6 +231,13 @@ public partial class CustomerForm : BrivavikForm
         { checkBox_luku1.Checked = true; }
         else if (asiakas.Luku1 == 0)
         { checkBox_luku1.Checked = false; }
+
+        // Asiakkaan ryhmä valitaan, kun ryhmälista on täytetty jo ennen asiakkaan asettamista.
+        foreach (Asiakasryhma ryhma in combo_asiakasryhma.Items)
+        {
+            if (ryhma.Asiakasryhma_id == asiakas.Luku2)
+            { combo_asiakasryhma.SelectedItem = ryhma; }
+        }
         
         boxi_kaynnit.Items.Clear();
         kayntilista = kaynnit;

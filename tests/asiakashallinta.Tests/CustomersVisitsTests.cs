@@ -576,4 +576,25 @@ public class CustomersVisitsTests : IDisposable
         Assert.Equal(0, new CustomerDao().annaAsiakas(a2.Asiakas_id).Poistettu);
         haku.Close();
     }
+
+    [Fact]
+    public void CardKeepsTheCustomersGroupWhenSavedAgain()
+    {
+        Asiakasryhma ryhma = new Asiakasryhma { Nimi = "Kuntoutujat" };
+        ServiceFactory.GetCustomerGroupService().tallenna(ryhma);
+        Asiakas a = TallennaAsiakas("Liisa", "Ryhmalainen", "");
+        a.Luku2 = ryhma.Asiakasryhma_id;
+        new CustomerDao().paivita(a);
+        using (LomakeApu apu = new LomakeApu())
+        {
+            CustomerForm kortti = new CustomerForm();
+            kortti.MdiParent = paaikkuna;
+            kortti.OpenExistingCustomer(a);
+            Odota();
+            ((TextBox)Kentta(kortti, "boxi_puhelinnumero")).Text = "050 765 4321";
+            apu.Vastaa("sulje");
+            Paina(kortti, "Nappula_talletaClick");
+        }
+        Assert.Equal(ryhma.Asiakasryhma_id, new CustomerDao().annaAsiakas(a.Asiakas_id).Luku2);
+    }
 }
