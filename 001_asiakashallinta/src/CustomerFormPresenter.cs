@@ -442,6 +442,8 @@ public class CustomerFormPresenter {
                 kayntilomake.OpenNew();
 
                 kayntilomake.SetCustomer(asiakas);
+                // The card, if still open, shows the saved visit once the visit form closes.
+                kayntilomake.FormClosed += delegate { if (!lomake.IsDisposed) LoadCustomer(asiakas); };
 
                 kayntilomake.Select();
             } catch (Exception e) {

@@ -97,6 +97,19 @@ public class VisitPresenter
         try
         {
             kayntiDAO.paivita(kaynti);
+
+            // The visit's billing line not yet on an invoice takes the new price, and is deleted
+            // with a deleted visit; a line already on an invoice stays as it is.
+            IBillingTransactionService laskutapahtumat = ServiceFactory.GetBillingTransactionService();
+            foreach (asiakashallinta.Laskutapahtuma lt in laskutapahtumat.haeAsiakkaalla(kaynti.Asiakas_id))
+            {
+                if (lt.Tyyppi == 1 && lt.Tapahtuma_id == kaynti.Kaynti_id && lt.Lasku_id == 0)
+                {
+                    lt.Hinta = kaynti.Kokonaishinta;
+                    lt.Poistettu = kaynti.Poistettu;
+                    laskutapahtumat.paivita(lt);
+                }
+            }
             
             this.lomake.poistaOdotusKursori();
         }

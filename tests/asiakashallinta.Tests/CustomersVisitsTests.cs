@@ -597,4 +597,45 @@ public class CustomersVisitsTests : IDisposable
         }
         Assert.Equal(ryhma.Asiakasryhma_id, new CustomerDao().annaAsiakas(a.Asiakas_id).Luku2);
     }
+
+    [Fact]
+    public void VisitsFromTheCardShowThereAndStayBilledAtTheirLastPrice()
+    {
+        Asiakas a = TallennaAsiakas("Veikko", "Veloitettava", "");
+        using (LomakeApu apu = new LomakeApu())
+        {
+            CustomerForm kortti = new CustomerForm();
+            kortti.MdiParent = paaikkuna;
+            kortti.OpenExistingCustomer(a);
+            Odota();
+            foreach (string hinta in new[] { "65", "50" })
+            {
+                apu.Vastaa("kylla", "sulje");
+                Paina(kortti, "Nappula_kaynnin_lisaysClick");
+                VisitForm uusi = MainForm.Instance.MdiChildren.OfType<VisitForm>().Single();
+                ((ComboBox)Kentta(uusi, "combo_tyontekija")).SelectedIndex = 0;
+                ((ComboBox)Kentta(uusi, "combo_palvelu")).SelectedIndex = 0;
+                ((TextBox)Kentta(uusi, "text_hinta")).Text = hinta;
+                Paina(uusi, "Button_tallennaClick");
+                Odota();
+            }
+            ListBox kaynnit = (ListBox)Kentta(kortti, "boxi_kaynnit");
+            Assert.Equal(2, kaynnit.Items.Count);
+
+            // The 65,00 visit is changed to 60,00 and the 50,00 visit is deleted.
+            List<Kaynti> lista = (List<Kaynti>)Kentta(kortti, "kayntilista");
+            kaynnit.SelectedIndex = lista.FindIndex(k => k.Kokonaishinta == 65);
+            Paina(kortti, "Button_avaa_kayntiClick");
+            ((TextBox)Kentta(Avoin<VisitForm>(), "text_hinta")).Text = "60";
+            apu.Vastaa("sulje");
+            Paina(Avoin<VisitForm>(), "Button_tallennaClick");
+            kaynnit.SelectedIndex = lista.FindIndex(k => k.Kokonaishinta == 50);
+            Paina(kortti, "Button_avaa_kayntiClick");
+            apu.Vastaa("kylla");
+            Paina(Avoin<VisitForm>(), "Button_poistaClick");
+            Avoin<VisitForm>()?.Close();
+            kortti.Close();
+        }
+        Assert.Equal(60, ServiceFactory.GetBillingTransactionService().haeAsiakkaalla(a.Asiakas_id).Sum(l => l.Hinta * l.MaaraYht));
+    }
 }
