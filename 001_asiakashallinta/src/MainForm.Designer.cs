@@ -23,6 +23,7 @@ partial class MainForm
     private ToolStripMenuItem menu_varaushaku;
     private ToolStripMenuItem menu_asiakasryhmat;
     private ToolStripMenuItem menu_toimenpiteet;
+    private ToolStripMenuItem menu_fysioselvitys;
     private ToolStripMenuItem menu_tuotteet;
     private ToolStripMenuItem menu_suorakorvaus;
     private StatusStrip statusStrip1;
@@ -64,6 +65,7 @@ partial class MainForm
         this.menu_varaushaku = new ToolStripMenuItem();
         this.menu_asiakasryhmat = new ToolStripMenuItem();
         this.menu_toimenpiteet = new ToolStripMenuItem();
+        this.menu_fysioselvitys = new ToolStripMenuItem();
         this.menu_tuotteet = new ToolStripMenuItem();
         this.menu_suorakorvaus = new ToolStripMenuItem();
         this.statusStrip1 = new StatusStrip();
@@ -137,7 +139,7 @@ partial class MainForm
         // 
         // menu_rekisterit
         // 
-        this.menu_rekisterit.DropDownItems.AddRange(new ToolStripItem[] { this.menu_varaushaku, this.menu_asiakasryhmat, this.menu_toimenpiteet, this.menu_tuotteet, this.menu_suorakorvaus });
+        this.menu_rekisterit.DropDownItems.AddRange(new ToolStripItem[] { this.menu_varaushaku, this.menu_asiakasryhmat, this.menu_toimenpiteet, this.menu_fysioselvitys, this.menu_tuotteet, this.menu_suorakorvaus });
         this.menu_rekisterit.Name = "menu_rekisterit";
         this.menu_rekisterit.Text = "Rekisterit";
         this.menu_varaushaku.Name = "menu_varaushaku";
@@ -149,6 +151,9 @@ partial class MainForm
         this.menu_toimenpiteet.Name = "menu_toimenpiteet";
         this.menu_toimenpiteet.Text = "Toimenpiteet";
         this.menu_toimenpiteet.Click += new System.EventHandler(this.Menu_toimenpiteetClick);
+        this.menu_fysioselvitys.Name = "menu_fysioselvitys";
+        this.menu_fysioselvitys.Text = "Fysioterapian selvityslomake";
+        this.menu_fysioselvitys.Click += new System.EventHandler(this.Menu_fysioselvitysClick);
         this.menu_tuotteet.Name = "menu_tuotteet";
         this.menu_tuotteet.Text = "Tuotteet";
         this.menu_tuotteet.Click += new System.EventHandler(this.Menu_tuotteetClick);

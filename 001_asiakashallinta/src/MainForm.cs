@@ -61,6 +61,7 @@ public partial class MainForm : Form
         menu_varaushaku.Text = Translator.Translate("MainForm", "menu_varaushaku");
         menu_asiakasryhmat.Text = Translator.Translate("MainForm", "menu_asiakasryhmat");
         menu_toimenpiteet.Text = Translator.Translate("MainForm", "menu_toimenpiteet");
+        menu_fysioselvitys.Text = Translator.Translate("MainForm", "menu_fysioselvitys");
         menu_tuotteet.Text = Translator.Translate("MainForm", "menu_tuotteet");
         menu_suorakorvaus.Text = Translator.Translate("MainForm", "menu_suorakorvaus");
         status_asiakas.Text = "";
@@ -406,6 +407,14 @@ public partial class MainForm : Form
     {
         if (LicenseForm.AllowCustomerRegister)
             avaa(new Toimenpiteetlomake());
+        else
+            eiOikeuksia();
+    }
+
+    private void Menu_fysioselvitysClick(object sender, EventArgs e)
+    {
+        if (LicenseForm.Option2Enabled)
+            avaa(new Fysioselvityslomake());
         else
             eiOikeuksia();
     }

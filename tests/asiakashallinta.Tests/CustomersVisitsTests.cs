@@ -638,4 +638,19 @@ public class CustomersVisitsTests : IDisposable
         }
         Assert.Equal(60, ServiceFactory.GetBillingTransactionService().haeAsiakkaalla(a.Asiakas_id).Sum(l => l.Hinta * l.MaaraYht));
     }
+
+    [Fact]
+    public void ClaimFormMenuItemRefusesInTheDemo()
+    {
+        using (LomakeApu apu = new LomakeApu())
+        {
+            ToolStripMenuItem rekisterit = (ToolStripMenuItem)Kentta(MainForm.Instance, "menu_rekisterit");
+            ToolStripMenuItem kohta = (ToolStripMenuItem)Kentta(MainForm.Instance, "menu_fysioselvitys");
+            Assert.Contains(kohta, rekisterit.DropDownItems.Cast<ToolStripItem>());
+            Assert.Equal(Translator.Translate("MainForm", "menu_fysioselvitys"), kohta.Text);
+            kohta.PerformClick();
+            Assert.Equal(Translator.Translate("Yleiset", "ei_oikeuksia"), apu.Viestit.Single());
+            Assert.Null(Avoin<Fysioselvityslomake>());
+        }
+    }
 }
