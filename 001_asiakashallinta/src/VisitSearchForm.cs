@@ -92,6 +92,9 @@ public partial class VisitSearchForm : BrivavikForm
 			sarake.DisplayIndex = i;
 			sarake.HeaderText = Translator.Translate("Kayntihakulomake", "sarake_" + naytettavat[i]);
 		}
+		// sarakkeiden näkyvyyden muutos ei jaa leveyttä uudelleen: täyttöleveydet lasketaan
+		// näytettäville sarakkeille asettelemalla taulukko uudelleen
+		dataGrid_kaynnit.PerformLayout();
 	}
 
 	/// <summary>
