@@ -576,4 +576,81 @@ public class CustomersVisitsTests : IDisposable
         Assert.Equal(0, new CustomerDao().annaAsiakas(a2.Asiakas_id).Poistettu);
         haku.Close();
     }
+
+    [Fact]
+    public void CardKeepsTheCustomersGroupWhenSavedAgain()
+    {
+        Asiakasryhma ryhma = new Asiakasryhma { Nimi = "Kuntoutujat" };
+        ServiceFactory.GetCustomerGroupService().tallenna(ryhma);
+        Asiakas a = TallennaAsiakas("Liisa", "Ryhmalainen", "");
+        a.Luku2 = ryhma.Asiakasryhma_id;
+        new CustomerDao().paivita(a);
+        using (LomakeApu apu = new LomakeApu())
+        {
+            CustomerForm kortti = new CustomerForm();
+            kortti.MdiParent = paaikkuna;
+            kortti.OpenExistingCustomer(a);
+            Odota();
+            ((TextBox)Kentta(kortti, "boxi_puhelinnumero")).Text = "050 765 4321";
+            apu.Vastaa("sulje");
+            Paina(kortti, "Nappula_talletaClick");
+        }
+        Assert.Equal(ryhma.Asiakasryhma_id, new CustomerDao().annaAsiakas(a.Asiakas_id).Luku2);
+    }
+
+    [Fact]
+    public void VisitsFromTheCardShowThereAndStayBilledAtTheirLastPrice()
+    {
+        Asiakas a = TallennaAsiakas("Veikko", "Veloitettava", "");
+        using (LomakeApu apu = new LomakeApu())
+        {
+            CustomerForm kortti = new CustomerForm();
+            kortti.MdiParent = paaikkuna;
+            kortti.OpenExistingCustomer(a);
+            Odota();
+            foreach (string hinta in new[] { "65", "50" })
+            {
+                apu.Vastaa("kylla", "sulje");
+                Paina(kortti, "Nappula_kaynnin_lisaysClick");
+                VisitForm uusi = MainForm.Instance.MdiChildren.OfType<VisitForm>().Single();
+                ((ComboBox)Kentta(uusi, "combo_tyontekija")).SelectedIndex = 0;
+                ((ComboBox)Kentta(uusi, "combo_palvelu")).SelectedIndex = 0;
+                ((TextBox)Kentta(uusi, "text_hinta")).Text = hinta;
+                Paina(uusi, "Button_tallennaClick");
+                Odota();
+            }
+            ListBox kaynnit = (ListBox)Kentta(kortti, "boxi_kaynnit");
+            Assert.Equal(2, kaynnit.Items.Count);
+
+            // The 65,00 visit is changed to 60,00 and the 50,00 visit is deleted.
+            List<Kaynti> lista = (List<Kaynti>)Kentta(kortti, "kayntilista");
+            kaynnit.SelectedIndex = lista.FindIndex(k => k.Kokonaishinta == 65);
+            Paina(kortti, "Button_avaa_kayntiClick");
+            ((TextBox)Kentta(Avoin<VisitForm>(), "text_hinta")).Text = "60";
+            apu.Vastaa("sulje");
+            Paina(Avoin<VisitForm>(), "Button_tallennaClick");
+            kaynnit.SelectedIndex = lista.FindIndex(k => k.Kokonaishinta == 50);
+            Paina(kortti, "Button_avaa_kayntiClick");
+            apu.Vastaa("kylla");
+            Paina(Avoin<VisitForm>(), "Button_poistaClick");
+            Avoin<VisitForm>()?.Close();
+            kortti.Close();
+        }
+        Assert.Equal(60, ServiceFactory.GetBillingTransactionService().haeAsiakkaalla(a.Asiakas_id).Sum(l => l.Hinta * l.MaaraYht));
+    }
+
+    [Fact]
+    public void ClaimFormMenuItemRefusesInTheDemo()
+    {
+        using (LomakeApu apu = new LomakeApu())
+        {
+            ToolStripMenuItem rekisterit = (ToolStripMenuItem)Kentta(MainForm.Instance, "menu_rekisterit");
+            ToolStripMenuItem kohta = (ToolStripMenuItem)Kentta(MainForm.Instance, "menu_fysioselvitys");
+            Assert.Contains(kohta, rekisterit.DropDownItems.Cast<ToolStripItem>());
+            Assert.Equal(Translator.Translate("MainForm", "menu_fysioselvitys"), kohta.Text);
+            kohta.PerformClick();
+            Assert.Equal(Translator.Translate("Yleiset", "ei_oikeuksia"), apu.Viestit.Single());
+            Assert.Null(Avoin<Fysioselvityslomake>());
+        }
+    }
 }
