@@ -288,6 +288,8 @@ public partial class SettingsForm : Form {
         // ArgumentOutOfRangeException for a value outside the control's Minimum and Maximum. This
         // applies to every numeric field filled here.
         numericKorvausprosentti.Value = (Decimal) Settings.Korvausprosentti*100;
+        numericUpDown_omavastuu.Value = Settings.Omavastuu;
+        numericUpDown_voimassaolo.Value = Settings.Voimassaolo;
         check_0alv.Checked = Settings.Nayta_laskulla_0alv;
         text_0alv.Text = Settings.Laskun_teksti_0alv;
         check_kryptaa_kanta.Checked = Settings.SecurityEncryptDatabase;

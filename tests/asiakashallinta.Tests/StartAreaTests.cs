@@ -455,6 +455,23 @@ public class SettingsAndServiceTests
     }
 
     [Fact]
+    public void TheKelaValuesAreShownOnTheirTabAndKeptByASaveOfAnotherTab()
+    {
+        Settings.Omavastuu = 12.5m;
+        Settings.Voimassaolo = 7;
+        using (MainForm paaikkuna = new MainForm())
+        using (SettingsForm lomake = new SettingsForm(paaikkuna))
+        {
+            lomake.Show();
+            Assert.Equal(12.5m, Kayttaja.Ohjain<NumericUpDown>(lomake, "numericUpDown_omavastuu").Value);
+            Kayttaja.Kirjoita(lomake, "text_ynimi", "Kelaklinikka");
+            Kayttaja.Vastaa("kylla", () => Kayttaja.Paina(lomake, "nappula_tallenna"));
+        }
+        Assert.Equal(12.5m, Settings.Omavastuu);
+        Assert.Equal(7, Settings.Voimassaolo);
+    }
+
+    [Fact]
     public void ABackupIsWrittenPlainAndEncryptedAndTheEncryptedOneDecryptsToTheSameBytes()
     {
         ServiceFactory.GetToimipisteDAO().annaKaikki();
