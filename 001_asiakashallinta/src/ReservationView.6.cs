@@ -172,6 +172,7 @@ public partial class ReservationView : UserControl
 		this.dataGridView_Varaukset.EditMode = System.Windows.Forms.DataGridViewEditMode.EditProgrammatically;
 		this.dataGridView_Varaukset.Location = new System.Drawing.Point(13, 58);
 		this.dataGridView_Varaukset.Name = "dataGridView_Varaukset";
+		this.dataGridView_Varaukset.ReadOnly = true;
 		dataGridViewCellStyle3.Alignment = System.Windows.Forms.DataGridViewContentAlignment.MiddleLeft;
 		dataGridViewCellStyle3.BackColor = System.Drawing.SystemColors.Control;
 		dataGridViewCellStyle3.Font = new System.Drawing.Font("Microsoft Sans Serif", 8.25F, System.Drawing.FontStyle.Regular, System.Drawing.GraphicsUnit.Point, ((byte)(0)));

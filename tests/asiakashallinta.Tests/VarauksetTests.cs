@@ -202,6 +202,25 @@ public class VarauksetTests : IDisposable
     }
 
     [Fact]
+    public void KaksoisklikkausVapaaseenAikaanAvaaLomakkeenEikaMuokkaaSolua()
+    {
+        // A double-click as the grid gets it: two presses on the slot, the second one of two clicks.
+        int sarake = Sarake(tekija1), rivi = Rivi("08:30");
+        Rectangle solu = Ruudukko.GetCellDisplayRectangle(sarake, rivi, false);
+        foreach (int klikkeja in new[] { 1, 2 })
+            Kutsu(Ruudukko, "OnMouseDown", new MouseEventArgs(MouseButtons.Left, klikkeja, solu.X + 5, solu.Y + 5, 0));
+        Kutsu(Ruudukko, "OnCellDoubleClick", new DataGridViewCellEventArgs(sarake, rivi));
+        ReservationForm lomake = AvoinLomake();
+        Assert.False(Ruudukko.IsCurrentCellInEditMode);
+        Kentta<TextBox>(lomake, "textBox_etunimi").Text = "Kalle";
+        Kentta<TextBox>(lomake, "textBox_sukunimi").Text = "Klikkaaja";
+        Dialogit.Vastaa("ok");
+        Kentta<Button>(lomake, "button_tallenna").PerformClick();
+        Application.DoEvents();
+        Assert.Equal(maanantai.AddHours(9), Solu(tekija1, "08:45").Aika_paattyy);
+    }
+
+    [Fact]
     public void PaallekkainenVarausHylataanJaDemorajaPitaa()
     {
         Varaus olemassa = Tallenna(tekija2, "13:00", "14:00");
