@@ -20,8 +20,6 @@ public class DataGridViewPrinter
     private Color otsikkoVari;
     private bool sivunumerot;
 
-    private const float reunus = 20;
-
     // Seuraavaksi tulostettava rivi ja sivun numero
     private int rivi = 0;
     private int sivu = 0;
@@ -40,16 +38,15 @@ public class DataGridViewPrinter
     }
 
     /// <summary>
-    /// Piirtää yhden sivun. Palauttaa true, jos rivejä jäi seuraavalle sivulle.
+    /// Piirtää yhden sivun reunusten sisään (alue: PrintPageEventArgs.MarginBounds). Palauttaa true,
+    /// jos rivejä jäi seuraavalle sivulle.
     /// </summary>
-    public bool Draw(Graphics g)
+    public bool Draw(Graphics g, Rectangle alue)
     {
-        // Tulostusalue on sivun piirrettävä alue reunuksineen.
-        RectangleF alue = g.VisibleClipBounds;
-        float vasen = alue.Left + reunus;
-        float ylin = alue.Top + reunus;
-        float leveys = alue.Width - 2 * reunus;
-        float alin = alue.Bottom - reunus;
+        float vasen = alue.Left;
+        float ylin = alue.Top;
+        float leveys = alue.Width;
+        float alin = alue.Bottom;
 
         List<DataGridViewColumn> sarakkeet = new List<DataGridViewColumn>();
         float taulukonLeveys = taulukko.RowHeadersVisible ? taulukko.RowHeadersWidth : 0;
@@ -99,6 +96,7 @@ public class DataGridViewPrinter
             y += otsikonKorkeus;
         }
 
+        float rivienAlku = y;
         for (; rivi < taulukko.Rows.Count; rivi++)
         {
             DataGridViewRow r = taulukko.Rows[rivi];
@@ -107,7 +105,7 @@ public class DataGridViewPrinter
                 continue;
             }
             // Sivulle mahtuu ainakin yksi rivi, vaikka rivi olisi sivua korkeampi.
-            if (y + r.Height > alin && y > ylin + otsikonKorkeus)
+            if (y + r.Height > alin && y > rivienAlku)
             {
                 sivu++;
                 piirraSivunumero(g, vasen, leveys, alin);

@@ -418,7 +418,7 @@ public partial class ReservationView : UserControl
     {
         // The printer reports whether rows remain, and that keeps the print job asking for further
         // pages.
-        e.HasMorePages = MyDataGridViewPrinter.Draw(e.Graphics);
+        e.HasMorePages = MyDataGridViewPrinter.Draw(e.Graphics, e.MarginBounds);
     }
 
     // pikavaraus

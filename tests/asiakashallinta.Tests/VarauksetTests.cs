@@ -430,36 +430,40 @@ public class VarauksetTests : IDisposable
     }
 
     [Fact]
-    public void PaivanakymaTulostuuKuvaksiVarauksineen()
+    public void PaivanakymaTulostuuSivunReunustenSisaanJaTulostusPaattyy()
     {
         Tallenna(tekija1, "10:00", "10:30");
         AppContext.Instance.Refresh();
-        DataGridViewPrinter tulostin = new DataGridViewPrinter(Ruudukko, new PrintDocument(), true, true, "Keskusta", new Font("Arial", 12), Color.Black, false);
-        int sivuja = 0;
-        // A page drawn onto an image, as PrintPage draws it onto the printer.
+        typeof(ReservationView).GetField("MyDataGridViewPrinter", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(nakyma,
+            new DataGridViewPrinter(Ruudukko, new PrintDocument(), true, true, "Keskusta", new Font("Arial", 12), Color.Black, false));
         using (Bitmap kuva = new Bitmap(827, 1169))
         {
-            bool lisaa = true;
-            while (lisaa && sivuja < 10)
+            // The view's PrintPage handler draws the pages as the print job hands them out (at most 50).
+            Func<Rectangle, int> tulosta = reunat =>
             {
-                using (Graphics g = Graphics.FromImage(kuva))
+                PrintPageEventArgs e;
+                int sivuja = 0;
+                do
                 {
-                    g.Clear(Color.White);
-                    lisaa = tulostin.Draw(g);
-                }
-                sivuja++;
-                if (sivuja == 1)
-                {
-                    // The booking's background colour is on the first page.
-                    bool loytyi = false;
-                    for (int x = 0; x < kuva.Width && !loytyi; x += 2)
-                        for (int y = 0; y < kuva.Height && !loytyi; y += 2)
-                            loytyi = kuva.GetPixel(x, y).ToArgb() == Settings.BookingBackColor.ToArgb();
-                    Assert.True(loytyi);
-                }
-            }
+                    using (Graphics g = Graphics.FromImage(kuva))
+                    {
+                        g.Clear(Color.White);
+                        e = new PrintPageEventArgs(g, reunat, new Rectangle(0, 0, 827, 1169), new PageSettings());
+                        Kutsu(nakyma, "MyPrintDocument_PrintPage", null, e);
+                    }
+                } while (e.HasMorePages && ++sivuja < 50);
+                return sivuja + 1;
+            };
+            Func<Rectangle, Func<Color, bool>, bool> kuvassa = (alue, ehto) => Enumerable.Range(0, alue.Width / 2)
+                .Any(x => Enumerable.Range(0, alue.Height / 2).Any(y => ehto(kuva.GetPixel(alue.X + 2 * x, alue.Y + 2 * y))));
+
+            // A4 with the view's margins (0, 0, 50, 50): the day on one page, nothing in the top margin.
+            Assert.Equal(1, tulosta(new Rectangle(0, 50, 827, 1069)));
+            Assert.False(kuvassa(new Rectangle(0, 0, 827, 50), c => c.ToArgb() != Color.White.ToArgb()));
+            Assert.True(kuvassa(new Rectangle(0, 50, 827, 1069), c => c.ToArgb() == Settings.BookingBackColor.ToArgb()));
+            // Margins that hold not even the title: each page still takes a row, and the print ends.
+            Assert.InRange(tulosta(new Rectangle(0, 50, 827, 10)), 2, 49);
         }
-        Assert.InRange(sivuja, 1, 9);
     }
 
     [Fact]
