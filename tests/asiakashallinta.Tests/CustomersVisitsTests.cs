@@ -510,6 +510,24 @@ public class CustomersVisitsTests : IDisposable
     }
 
     [Fact]
+    public void CardPrintShowsItsLinesAndPageNumberOnThePrinter()
+    {
+        Asiakas a = TallennaAsiakas("Paula", "Paperinen", "");
+        ServiceFactory.annaKayntiDAO().tallenna(new Kaynti { Asiakas_id = a.Asiakas_id, Tyontekija_id = terapeutti.Tyontekija_id,
+            Palvelu_id = palvelu.Palvelu_id, Paivamaara = DateTime.Now, Teksti1 = "Hoito tehty" });
+        CustomerForm kortti = new CustomerForm();
+        kortti.MdiParent = paaikkuna;
+        kortti.OpenExistingCustomer(a);
+        Odota();
+        ((CheckBox)Kentta(kortti, "check_tulosta_kaynnit")).Checked = true;
+        ((CheckBox)Kentta(kortti, "check_kaynti_lisatiedot1")).Checked = true;
+        List<string> tekstit = InvoicingTests.sivunTekstit(InvoicingTests.tulostimelle(e => LomakeApu.Kutsu(kortti, "tulostaKorttiSivu", null, e)));
+        Assert.Contains("Hoito tehty", tekstit);
+        Assert.Contains("1", tekstit);
+        kortti.Close();
+    }
+
+    [Fact]
     public void SearchFiltersBulkDeleteRestoreInvoicingAndAddressLabels()
     {
         Asiakas a1 = TallennaAsiakas("Eka", "Massatesti", "");
