@@ -251,29 +251,19 @@ public partial class InvoiceForm : BrivavikForm
 				
 				System.Drawing.Rectangle r = dataGridView1.GetCellDisplayRectangle(c.ColumnIndex, c.RowIndex, false);
 				
-				int x,y;
-				// The popup is placed from the form, grid and cell positions, with offsets that
-				// depend on whether the form is maximized.
-				if (this.WindowState == FormWindowState.Maximized)
-				{
-					x = this.Location.X + dataGridView1.Location.X + r.Location.X + 25;
-					y = this.Location.Y + dataGridView1.Location.Y + r.Location.Y + 165;
-				}
-				else
-				{
-					x = this.Location.X + dataGridView1.Location.X + r.Location.X + 23;
-					y = this.Location.Y + dataGridView1.Location.Y + r.Location.Y + 80;
-				}
-				
-				ehdottaja.Location = new System.Drawing.Point(x,y);
-				// Showing the popup can move focus, so the cell is made current again and editing
-				// restarted so that typing continues in the cell.
+				// The popup is placed under the cell: in the MDI client's coordinates when it is an
+				// MDI child, on the screen otherwise.
+				System.Drawing.Point p = dataGridView1.PointToScreen(new System.Drawing.Point(r.Left, r.Bottom));
+				ehdottaja.Location = ehdottaja.MdiParent != null ? this.Parent.PointToClient(p) : p;
+				// Showing the popup activates it, and the grid ends the edit when it loses focus. The
+				// cell is still the current one, so editing is restarted in it with the caret after
+				// the typed text (a new editing control would otherwise select it all).
 				if (!ehdottaja.Visible)
 				{
 					ehdottaja.Show();
-					dataGridView1.CurrentCell = c;
 					dataGridView1.BeginEdit(false);
-					dgc.Focus();
+					dgc = (DataGridViewTextBoxEditingControl)dataGridView1.EditingControl;
+					dgc.SelectionStart = dgc.Text.Length;
 				}
 			}
 			else if (ehdottaja != null)
@@ -311,6 +301,9 @@ public partial class InvoiceForm : BrivavikForm
 		if (dataGridView1.SelectedCells.Count == 1)
 		{
 			// The chosen suggestion goes into the single selected cell before the popup is closed.
+			// The edit still open in it is ended first, or it would later save the typed text over
+			// the suggestion.
+			dataGridView1.EndEdit();
 			dataGridView1.SelectedCells[0].Value = e.Ehdotus;
 		}
 		

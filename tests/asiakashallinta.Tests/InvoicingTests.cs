@@ -218,6 +218,47 @@ public class InvoicingTests
     }
 
     [Fact]
+    public void TypingADescriptionOffersSavedTextsKeepsEveryLetterAndFillsThePickedOne()
+    {
+        using (LomakeApu apu = new LomakeApu())
+        {
+            Asiakas a = LomakeApu.UusiAsiakas("Kirjoittaja");
+            InvoiceForm f = avaaLasku(a, new List<Laskutapahtuma> { LomakeApu.UusiRivi(a, 0, 30.0, "Kotiharjoitteet") });
+            painaValilehdella(f, 0, "button_tallenna");
+            f.Close();
+
+            // A new invoice, an MDI child of the main window as the program opens it.
+            Form paaikkuna = new Form { IsMdiContainer = true };
+            paaikkuna.Show();
+            f = new InvoiceForm { MdiParent = paaikkuna, SelectedCustomer = a, SelectedTransactions = new List<Laskutapahtuma> { LomakeApu.UusiRivi(a, 0, 20.0, "") } };
+            f.Show();
+            LomakeApu.Pumppaa();
+            DataGridView rivit = LomakeApu.Kentta<DataGridView>(f, "dataGridView1");
+            rivit.CurrentCell = rivit.Rows[0].Cells["column_selite"];
+            rivit.BeginEdit(true);
+            // Each letter goes where a typed one goes: into the grid's editing control of the moment.
+            foreach (char merkki in "Koti")
+            {
+                TextBox solu = (TextBox)rivit.EditingControl;
+                solu.SelectedText = merkki.ToString();
+                LomakeApu.Kutsu(solu, "OnKeyUp", new KeyEventArgs((Keys)char.ToUpper(merkki)));
+                LomakeApu.Pumppaa();
+            }
+            Assert.Equal("Koti", rivit.EditingControl.Text);
+            EhdotuksetLomake ehdottaja = LomakeApu.Kentta<EhdotuksetLomake>(f, "ehdottaja");
+            ListBox lista = LomakeApu.Kentta<ListBox>(ehdottaja, "listEhdotukset");
+            Assert.True(ehdottaja.Visible);
+            Assert.Contains("Kotiharjoitteet", lista.Items.Cast<string>());
+
+            lista.SelectedItem = "Kotiharjoitteet";
+            LomakeApu.Kutsu(ehdottaja, "ListEhdotuksetClick", lista, EventArgs.Empty);
+            LomakeApu.Pumppaa();
+            Assert.Equal("Kotiharjoitteet", rivit.Rows[0].Cells["column_selite"].Value);
+            paaikkuna.Close();
+        }
+    }
+
+    [Fact]
     public void DescriptionSuggestionsOfferEarlierTexts()
     {
         using (LomakeApu apu = new LomakeApu())
