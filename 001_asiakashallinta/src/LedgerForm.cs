@@ -407,6 +407,7 @@ public class LedgerForm : BrivavikForm
 						o.Maksutapa_id = lasku.Maksutapa_id;
 						
 						mdao.tallenna(o);
+						suoritukset.Add(o);
 					}
 					catch (Exception ex)
 					{

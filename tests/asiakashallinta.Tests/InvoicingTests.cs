@@ -218,6 +218,34 @@ public class InvoicingTests
     }
 
     [Fact]
+    public void SummaryRightAfterMarkingPaidCountsTheNewPayments()
+    {
+        using (LomakeApu apu = new LomakeApu())
+        {
+            string nimi = "Maksettava" + Guid.NewGuid().ToString("N").Substring(0, 6);
+            Asiakas a = LomakeApu.UusiAsiakas(nimi);
+            InvoiceForm f = avaaLasku(a, new List<Laskutapahtuma> { LomakeApu.UusiRivi(a, 0, 80.0, "Rivi") });
+            painaValilehdella(f, 0, "button_tallenna");
+            f.Close();
+
+            LedgerForm reskontra = new LedgerForm(null);
+            reskontra.Show();
+            LomakeApu.Pumppaa();
+            LomakeApu.Kentta<TextBox>(reskontra, "text_haku").Text = nimi;
+            foreach (string nappi in new[] { "button_hae", "button_valitse_kaikki", "button_maksetuiksi", "button_yhteenveto" })
+                LomakeApu.Kentta<Button>(reskontra, nappi).PerformClick();
+            LomakeApu.Pumppaa();
+            LaskuYhteenvetolomake yhteenveto = Application.OpenForms.OfType<LaskuYhteenvetolomake>().Last();
+            DataGridView summat = LomakeApu.Kentta<DataGridView>(yhteenveto, "dataGridView1");
+            Assert.Equal("1", summat.Rows[1].Cells[1].Value);
+            Assert.Equal("80,00", summat.Rows[6].Cells[1].Value);
+            Assert.Equal("0,00", summat.Rows[7].Cells[1].Value);
+            yhteenveto.Close();
+            reskontra.Close();
+        }
+    }
+
+    [Fact]
     public void TypingADescriptionOffersSavedTextsKeepsEveryLetterAndFillsThePickedOne()
     {
         using (LomakeApu apu = new LomakeApu())
