@@ -262,6 +262,75 @@ public class InvoicingTests
     }
 
     [Fact]
+    public void SummaryRightAfterMarkingPaidCountsTheNewPayments()
+    {
+        using (LomakeApu apu = new LomakeApu())
+        {
+            string nimi = "Maksettava" + Guid.NewGuid().ToString("N").Substring(0, 6);
+            Asiakas a = LomakeApu.UusiAsiakas(nimi);
+            InvoiceForm f = avaaLasku(a, new List<Laskutapahtuma> { LomakeApu.UusiRivi(a, 0, 80.0, "Rivi") });
+            painaValilehdella(f, 0, "button_tallenna");
+            f.Close();
+
+            LedgerForm reskontra = new LedgerForm(null);
+            reskontra.Show();
+            LomakeApu.Pumppaa();
+            LomakeApu.Kentta<TextBox>(reskontra, "text_haku").Text = nimi;
+            foreach (string nappi in new[] { "button_hae", "button_valitse_kaikki", "button_maksetuiksi", "button_yhteenveto" })
+                LomakeApu.Kentta<Button>(reskontra, nappi).PerformClick();
+            LomakeApu.Pumppaa();
+            LaskuYhteenvetolomake yhteenveto = Application.OpenForms.OfType<LaskuYhteenvetolomake>().Last();
+            DataGridView summat = LomakeApu.Kentta<DataGridView>(yhteenveto, "dataGridView1");
+            Assert.Equal("1", summat.Rows[1].Cells[1].Value);
+            Assert.Equal("80,00", summat.Rows[6].Cells[1].Value);
+            Assert.Equal("0,00", summat.Rows[7].Cells[1].Value);
+            yhteenveto.Close();
+            reskontra.Close();
+        }
+    }
+
+    [Fact]
+    public void TypingADescriptionOffersSavedTextsKeepsEveryLetterAndFillsThePickedOne()
+    {
+        using (LomakeApu apu = new LomakeApu())
+        {
+            Asiakas a = LomakeApu.UusiAsiakas("Kirjoittaja");
+            InvoiceForm f = avaaLasku(a, new List<Laskutapahtuma> { LomakeApu.UusiRivi(a, 0, 30.0, "Kotiharjoitteet") });
+            painaValilehdella(f, 0, "button_tallenna");
+            f.Close();
+
+            // A new invoice, an MDI child of the main window as the program opens it.
+            Form paaikkuna = new Form { IsMdiContainer = true };
+            paaikkuna.Show();
+            f = new InvoiceForm { MdiParent = paaikkuna, SelectedCustomer = a, SelectedTransactions = new List<Laskutapahtuma> { LomakeApu.UusiRivi(a, 0, 20.0, "") } };
+            f.Show();
+            LomakeApu.Pumppaa();
+            DataGridView rivit = LomakeApu.Kentta<DataGridView>(f, "dataGridView1");
+            rivit.CurrentCell = rivit.Rows[0].Cells["column_selite"];
+            rivit.BeginEdit(true);
+            // Each letter goes where a typed one goes: into the grid's editing control of the moment.
+            foreach (char merkki in "Koti")
+            {
+                TextBox solu = (TextBox)rivit.EditingControl;
+                solu.SelectedText = merkki.ToString();
+                LomakeApu.Kutsu(solu, "OnKeyUp", new KeyEventArgs((Keys)char.ToUpper(merkki)));
+                LomakeApu.Pumppaa();
+            }
+            Assert.Equal("Koti", rivit.EditingControl.Text);
+            EhdotuksetLomake ehdottaja = LomakeApu.Kentta<EhdotuksetLomake>(f, "ehdottaja");
+            ListBox lista = LomakeApu.Kentta<ListBox>(ehdottaja, "listEhdotukset");
+            Assert.True(ehdottaja.Visible);
+            Assert.Contains("Kotiharjoitteet", lista.Items.Cast<string>());
+
+            lista.SelectedItem = "Kotiharjoitteet";
+            LomakeApu.Kutsu(ehdottaja, "ListEhdotuksetClick", lista, EventArgs.Empty);
+            LomakeApu.Pumppaa();
+            Assert.Equal("Kotiharjoitteet", rivit.Rows[0].Cells["column_selite"].Value);
+            paaikkuna.Close();
+        }
+    }
+
+    [Fact]
     public void DescriptionSuggestionsOfferEarlierTexts()
     {
         using (LomakeApu apu = new LomakeApu())
