@@ -1209,4 +1209,14 @@ public static class AppUtilities
             throw e;
         }
     }
+
+    /// <summary>
+    /// Tulostussivun mitat ovat sadasosatuumia. Monon tulostin sijoittaa tekstin pisteinä mutta
+    /// muuntaa viivat ja rajaukset sivun yksikköön, joten kaikki piirretään pisteinä kertoimella 0,72.
+    /// </summary>
+    public static void asetaTulostusyksikko(Graphics g)
+    {
+        g.PageUnit = GraphicsUnit.Point;
+        g.Transform = new System.Drawing.Drawing2D.Matrix(0.72f, 0, 0, 0.72f, 0, 0);
+    }
 }

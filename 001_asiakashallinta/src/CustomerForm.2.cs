@@ -466,10 +466,7 @@ public partial class CustomerForm : BrivavikForm
 	 */
 	private void tulostaKorttiSivu(object sender, PrintPageEventArgs e)
 	{
-		// sivun mitat ovat sadasosatuumia: Monon tulostin sijoittaa tekstin pisteinä ja muuntaa sivun
-		// yksikköön vain viivat ja rajaukset, joten piirretään pisteinä kertoimella 0,72
-		e.Graphics.PageUnit = GraphicsUnit.Point;
-		e.Graphics.Transform = new System.Drawing.Drawing2D.Matrix(0.72f, 0, 0, 0.72f, 0, 0);
+		AppUtilities.asetaTulostusyksikko(e.Graphics);
 		Font otsikkoFontti = new Font("Arial", 14, FontStyle.Bold);
 		Font lihava = new Font("Arial", 10, FontStyle.Bold);
 		Font fontti = new Font("Arial", 10);

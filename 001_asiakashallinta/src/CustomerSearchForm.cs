@@ -1023,6 +1023,7 @@ public class CustomerSearchForm : BrivavikForm
     /// <param name="e">-</param>
     public void PrintLabelPage(object sender, PrintPageEventArgs e)
     {
+        AppUtilities.asetaTulostusyksikko(e.Graphics);
         // tarroja_pysty counts labels across the page (columns) and tarroja_vaaka counts labels
         // down it (rows), so each page holds 3 x 8 = 24 labels.
         int tarroja_pysty = 3;

@@ -416,10 +416,7 @@ public partial class ReservationView : UserControl
     }
     private void MyPrintDocument_PrintPage(object sender, PrintPageEventArgs e)
     {
-        // The layout is in hundredths of an inch. Mono's printer places text in points but
-        // converts lines and clip boxes to the page unit, so all is drawn in points * 0.72.
-        e.Graphics.PageUnit = GraphicsUnit.Point;
-        e.Graphics.Transform = new System.Drawing.Drawing2D.Matrix(0.72f, 0, 0, 0.72f, 0, 0);
+        AppUtilities.asetaTulostusyksikko(e.Graphics);
         // The printer reports whether rows remain, and that keeps the print job asking for further
         // pages.
         e.HasMorePages = MyDataGridViewPrinter.Draw(e.Graphics, e.MarginBounds);

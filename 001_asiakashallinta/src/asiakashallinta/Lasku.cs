@@ -481,10 +481,7 @@ namespace asiakashallinta
             e.HasMorePages = false;
 
             Graphics graphic = e.Graphics;
-            // The layout is in hundredths of an inch. Mono's printer places text in points but
-            // converts lines and clip boxes to the page unit, so all is drawn in points * 0.72.
-            graphic.PageUnit = GraphicsUnit.Point;
-            graphic.Transform = new System.Drawing.Drawing2D.Matrix(0.72f, 0, 0, 0.72f, 0, 0);
+            AppUtilities.asetaTulostusyksikko(graphic);
             int pagewidth = e.PageBounds.Width;
             int half = pagewidth / 2;
             Pen blackpen = new Pen(Color.Black, 1);
