@@ -21,10 +21,10 @@ public class CustomersVisitsTests : IDisposable
     static Palvelu palvelu;
 
     readonly Form paaikkuna;
+    readonly LomakeApu apu = new LomakeApu();
 
     public CustomersVisitsTests()
     {
-        Testiymparisto.Alusta();
         if (MainForm.Instance == null)
             new MainForm();
         if (terapeutti == null)
@@ -46,6 +46,7 @@ public class CustomersVisitsTests : IDisposable
             f.Close();
         paaikkuna.Close();
         paaikkuna.Dispose();
+        apu.Dispose();
     }
 
     static object Kentta(object o, string nimi)
@@ -118,7 +119,7 @@ public class CustomersVisitsTests : IDisposable
         ((TextBox)Kentta(kortti, "boxi_etunimi")).Text = "Aino";
         ((TextBox)Kentta(kortti, "boxi_sukunimi")).Text = "Hakulainen";
         ((TextBox)Kentta(kortti, "boxi_puhelinnumero")).Text = "040 123 4567";
-        Dialogit.Vastaa("sulje");
+        apu.Vastaa("sulje");
         Paina(kortti, "Nappula_talletaClick");
         Odota();
 
@@ -141,18 +142,17 @@ public class CustomersVisitsTests : IDisposable
         TallennaAsiakas("Ville", "Vanha", "121270-111H");
         CustomerForm kortti = UusiKortti();
         ((TextBox)Kentta(kortti, "boxi_sukunimi")).Text = "Nimeton";
-        Dialogit.Vastaa("ok");
         Paina(kortti, "Nappula_talletaClick");
         Odota();
         Assert.Empty(Hae("Nimeton"));
 
         ((TextBox)Kentta(kortti, "boxi_etunimi")).Text = "Toinen";
         ((TextBox)Kentta(kortti, "boxi_syntymavuosi")).Text = "121270-111H";
-        List<string> tekstit = Dialogit.Vastaa("ok");
+        apu.Viestit.Clear();
         Paina(kortti, "Nappula_talletaClick");
         Odota();
         Assert.Empty(Hae("Nimeton"));
-        Assert.Equal(Translator.Translate("Asiakaslomake", "vanha_henkilotunnus"), tekstit.Single());
+        Assert.Equal(Translator.Translate("Asiakaslomake", "vanha_henkilotunnus"), apu.Viestit.Single());
         kortti.Close();
     }
 
@@ -183,7 +183,7 @@ public class CustomersVisitsTests : IDisposable
         kortti.MdiParent = paaikkuna;
         kortti.OpenExistingCustomer(a);
         Odota();
-        Dialogit.Vastaa("kylla");
+        apu.Vastaa("kylla");
         Paina(kortti, "Nappula_poistaClick");
         Odota();
         Assert.Equal(1, new CustomerDao().annaAsiakas(a.Asiakas_id).Poistettu);
@@ -193,7 +193,7 @@ public class CustomersVisitsTests : IDisposable
         kortti.OpenExistingCustomer(new CustomerDao().annaAsiakas(a.Asiakas_id));
         Odota();
         Assert.Equal(Translator.Translate("Asiakaslomake", "button_palauta"), ((Button)Kentta(kortti, "nappula_tallenna")).Text);
-        Dialogit.Vastaa("sulje");
+        apu.Vastaa("sulje");
         Paina(kortti, "Nappula_talletaClick");
         Odota();
         Assert.Equal(0, new CustomerDao().annaAsiakas(a.Asiakas_id).Poistettu);
@@ -210,18 +210,7 @@ public class CustomersVisitsTests : IDisposable
             CustomerForm kortti = UusiKortti();
             ((TextBox)Kentta(kortti, "boxi_etunimi")).Text = "Yksi";
             ((TextBox)Kentta(kortti, "boxi_sukunimi")).Text = "Liikaa";
-            // The limit is told in a plain MessageBox, which is closed once it shows.
-            System.Threading.Thread sulkija = new System.Threading.Thread(delegate ()
-            {
-                for (int i = 0; i < 500; i++)
-                {
-                    Form ilmoitus = Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.GetType().Name == "MessageBoxForm" && f.Visible);
-                    if (ilmoitus != null) { ilmoitus.Invoke((MethodInvoker)ilmoitus.Close); return; }
-                    System.Threading.Thread.Sleep(20);
-                }
-            });
-            sulkija.IsBackground = true;
-            sulkija.Start();
+            // The limit is told in a plain MessageBox, which the helper closes.
             Paina(kortti, "Nappula_talletaClick");
             Odota();
             Assert.Empty(Hae("Liikaa"));
@@ -242,7 +231,7 @@ public class CustomersVisitsTests : IDisposable
         lomake.OpenNew();
         lomake.ladataTiedot(a.Asiakas_id, terapeutti.Tyontekija_id, ServiceFactory.GetBranches(true)[0].Toimipiste_id, palvelu.Palvelu_id, 77, alkaa, 49.5);
         Odota();
-        Dialogit.Vastaa("sulje");
+        apu.Vastaa("sulje");
         Paina(lomake, "Button_tallennaClick");
         Odota();
 
@@ -263,13 +252,13 @@ public class CustomersVisitsTests : IDisposable
         muokkaus.alustaVanha(k);
         Odota();
         ((TextBox)Kentta(muokkaus, "text_hinta")).Text = "kymppi";
-        List<string> virhe = Dialogit.Vastaa("ok");
+        apu.Viestit.Clear();
         Paina(muokkaus, "Button_tallennaClick");
         Odota();
         Assert.Equal(49.5, ServiceFactory.annaKayntiDAO().annaKaynti(k.Kaynti_id).Kokonaishinta);
-        Assert.Contains(Translator.Translate("Kaynti", "virheellinen_hinta"), virhe.Single());
+        Assert.Contains(Translator.Translate("Kaynti", "virheellinen_hinta"), apu.Viestit.Single());
         ((TextBox)Kentta(muokkaus, "text_hinta")).Text = "60,25";
-        Dialogit.Vastaa("tarkastele");
+        apu.Vastaa("tarkastele");
         Paina(muokkaus, "Button_tallennaClick");
         Odota();
         Assert.Equal(60.25, ServiceFactory.annaKayntiDAO().annaKaynti(k.Kaynti_id).Kokonaishinta);
@@ -277,7 +266,7 @@ public class CustomersVisitsTests : IDisposable
         // "tarkastele" opened the saved visit in a new window of the main window; delete it from there.
         VisitForm avattu = MainForm.Instance.MdiChildren.OfType<VisitForm>().FirstOrDefault();
         Assert.NotNull(avattu);
-        Dialogit.Vastaa("kylla");
+        apu.Vastaa("kylla");
         Paina(avattu, "Button_poistaClick");
         Odota();
         Assert.Empty(ServiceFactory.annaKayntiDAO().haeAsiakkaalla(a.Asiakas_id));
@@ -395,7 +384,7 @@ public class CustomersVisitsTests : IDisposable
         CheckedListBox tehdyt = (CheckedListBox)Kentta(kaynti, "checkedList_toimenpiteet");
         Assert.Equal(1, tehdyt.Items.Count);
         tehdyt.SetItemChecked(0, true);
-        Dialogit.Vastaa("sulje");
+        apu.Vastaa("sulje");
         Paina(kaynti, "Button_tallennaClick");
         Odota();
 
@@ -443,7 +432,7 @@ public class CustomersVisitsTests : IDisposable
         lomake.MdiParent = paaikkuna;
         lomake.Show();
         Odota();
-        Dialogit.Vastaa("kylla");
+        apu.Vastaa("kylla");
         Paina(lomake, "Button_tuoVakiotClick");
         Odota();
         Assert.Contains(ServiceFactory.annaToimenpideDAO().annaKaikki(), t => t.Koodi == "FT05" && t.Korvaus == 8);
@@ -571,7 +560,7 @@ public class CustomersVisitsTests : IDisposable
         }
 
         // Invoicing the ticked customers makes one invoice of the unbilled line.
-        Dialogit.Vastaa("ei");
+        apu.Vastaa("ei");
         Paina(haku, "Button_laskutaClick");
         Odota();
         Assert.NotEqual(0, ServiceFactory.GetBillingTransactionService().haeAsiakkaalla(a1.Asiakas_id).Single().Lasku_id);
@@ -579,7 +568,7 @@ public class CustomersVisitsTests : IDisposable
         // Bulk delete and restore of the ticked customers.
         hae();
         Paina(haku, "Button_valitse_kaikkiClick");
-        Dialogit.Vastaa("kylla");
+        apu.Vastaa("kylla");
         Paina(haku, "Button_poista_asiakkaatClick");
         Odota();
         Assert.Equal(1, new CustomerDao().annaAsiakas(a2.Asiakas_id).Poistettu);
@@ -588,7 +577,7 @@ public class CustomersVisitsTests : IDisposable
         hae();
         Assert.Equal(2, taulukko.Rows.Count);
         Paina(haku, "Button_valitse_kaikkiClick");
-        Dialogit.Vastaa("kylla");
+        apu.Vastaa("kylla");
         Paina(haku, "ButtonPalautaClick");
         Odota();
         Assert.Equal(0, new CustomerDao().annaAsiakas(a2.Asiakas_id).Poistettu);
@@ -603,16 +592,13 @@ public class CustomersVisitsTests : IDisposable
         Asiakas a = TallennaAsiakas("Liisa", "Ryhmalainen", "");
         a.Luku2 = ryhma.Asiakasryhma_id;
         new CustomerDao().paivita(a);
-        using (LomakeApu apu = new LomakeApu())
-        {
-            CustomerForm kortti = new CustomerForm();
-            kortti.MdiParent = paaikkuna;
-            kortti.OpenExistingCustomer(a);
-            Odota();
-            ((TextBox)Kentta(kortti, "boxi_puhelinnumero")).Text = "050 765 4321";
-            apu.Vastaa("sulje");
-            Paina(kortti, "Nappula_talletaClick");
-        }
+        CustomerForm kortti = new CustomerForm();
+        kortti.MdiParent = paaikkuna;
+        kortti.OpenExistingCustomer(a);
+        Odota();
+        ((TextBox)Kentta(kortti, "boxi_puhelinnumero")).Text = "050 765 4321";
+        apu.Vastaa("sulje");
+        Paina(kortti, "Nappula_talletaClick");
         Assert.Equal(ryhma.Asiakasryhma_id, new CustomerDao().annaAsiakas(a.Asiakas_id).Luku2);
     }
 
@@ -620,55 +606,49 @@ public class CustomersVisitsTests : IDisposable
     public void VisitsFromTheCardShowThereAndStayBilledAtTheirLastPrice()
     {
         Asiakas a = TallennaAsiakas("Veikko", "Veloitettava", "");
-        using (LomakeApu apu = new LomakeApu())
+        CustomerForm kortti = new CustomerForm();
+        kortti.MdiParent = paaikkuna;
+        kortti.OpenExistingCustomer(a);
+        Odota();
+        foreach (string hinta in new[] { "65", "50" })
         {
-            CustomerForm kortti = new CustomerForm();
-            kortti.MdiParent = paaikkuna;
-            kortti.OpenExistingCustomer(a);
+            apu.Vastaa("kylla", "sulje");
+            Paina(kortti, "Nappula_kaynnin_lisaysClick");
+            VisitForm uusi = MainForm.Instance.MdiChildren.OfType<VisitForm>().Single();
+            ((ComboBox)Kentta(uusi, "combo_tyontekija")).SelectedIndex = 0;
+            ((ComboBox)Kentta(uusi, "combo_palvelu")).SelectedIndex = 0;
+            ((TextBox)Kentta(uusi, "text_hinta")).Text = hinta;
+            Paina(uusi, "Button_tallennaClick");
             Odota();
-            foreach (string hinta in new[] { "65", "50" })
-            {
-                apu.Vastaa("kylla", "sulje");
-                Paina(kortti, "Nappula_kaynnin_lisaysClick");
-                VisitForm uusi = MainForm.Instance.MdiChildren.OfType<VisitForm>().Single();
-                ((ComboBox)Kentta(uusi, "combo_tyontekija")).SelectedIndex = 0;
-                ((ComboBox)Kentta(uusi, "combo_palvelu")).SelectedIndex = 0;
-                ((TextBox)Kentta(uusi, "text_hinta")).Text = hinta;
-                Paina(uusi, "Button_tallennaClick");
-                Odota();
-            }
-            ListBox kaynnit = (ListBox)Kentta(kortti, "boxi_kaynnit");
-            Assert.Equal(2, kaynnit.Items.Count);
-
-            // The 65,00 visit is changed to 60,00 and the 50,00 visit is deleted.
-            List<Kaynti> lista = (List<Kaynti>)Kentta(kortti, "kayntilista");
-            kaynnit.SelectedIndex = lista.FindIndex(k => k.Kokonaishinta == 65);
-            Paina(kortti, "Button_avaa_kayntiClick");
-            ((TextBox)Kentta(Avoin<VisitForm>(), "text_hinta")).Text = "60";
-            apu.Vastaa("sulje");
-            Paina(Avoin<VisitForm>(), "Button_tallennaClick");
-            kaynnit.SelectedIndex = lista.FindIndex(k => k.Kokonaishinta == 50);
-            Paina(kortti, "Button_avaa_kayntiClick");
-            apu.Vastaa("kylla");
-            Paina(Avoin<VisitForm>(), "Button_poistaClick");
-            Avoin<VisitForm>()?.Close();
-            kortti.Close();
         }
+        ListBox kaynnit = (ListBox)Kentta(kortti, "boxi_kaynnit");
+        Assert.Equal(2, kaynnit.Items.Count);
+
+        // The 65,00 visit is changed to 60,00 and the 50,00 visit is deleted.
+        List<Kaynti> lista = (List<Kaynti>)Kentta(kortti, "kayntilista");
+        kaynnit.SelectedIndex = lista.FindIndex(k => k.Kokonaishinta == 65);
+        Paina(kortti, "Button_avaa_kayntiClick");
+        ((TextBox)Kentta(Avoin<VisitForm>(), "text_hinta")).Text = "60";
+        apu.Vastaa("sulje");
+        Paina(Avoin<VisitForm>(), "Button_tallennaClick");
+        kaynnit.SelectedIndex = lista.FindIndex(k => k.Kokonaishinta == 50);
+        Paina(kortti, "Button_avaa_kayntiClick");
+        apu.Vastaa("kylla");
+        Paina(Avoin<VisitForm>(), "Button_poistaClick");
+        Avoin<VisitForm>()?.Close();
+        kortti.Close();
         Assert.Equal(60, ServiceFactory.GetBillingTransactionService().haeAsiakkaalla(a.Asiakas_id).Sum(l => l.Hinta * l.MaaraYht));
     }
 
     [Fact]
     public void ClaimFormMenuItemRefusesInTheDemo()
     {
-        using (LomakeApu apu = new LomakeApu())
-        {
-            ToolStripMenuItem rekisterit = (ToolStripMenuItem)Kentta(MainForm.Instance, "menu_rekisterit");
-            ToolStripMenuItem kohta = (ToolStripMenuItem)Kentta(MainForm.Instance, "menu_fysioselvitys");
-            Assert.Contains(kohta, rekisterit.DropDownItems.Cast<ToolStripItem>());
-            Assert.Equal(Translator.Translate("MainForm", "menu_fysioselvitys"), kohta.Text);
-            kohta.PerformClick();
-            Assert.Equal(Translator.Translate("Yleiset", "ei_oikeuksia"), apu.Viestit.Single());
-            Assert.Null(Avoin<Fysioselvityslomake>());
-        }
+        ToolStripMenuItem rekisterit = (ToolStripMenuItem)Kentta(MainForm.Instance, "menu_rekisterit");
+        ToolStripMenuItem kohta = (ToolStripMenuItem)Kentta(MainForm.Instance, "menu_fysioselvitys");
+        Assert.Contains(kohta, rekisterit.DropDownItems.Cast<ToolStripItem>());
+        Assert.Equal(Translator.Translate("MainForm", "menu_fysioselvitys"), kohta.Text);
+        kohta.PerformClick();
+        Assert.Equal(Translator.Translate("Yleiset", "ei_oikeuksia"), apu.Viestit.Single());
+        Assert.Null(Avoin<Fysioselvityslomake>());
     }
 }

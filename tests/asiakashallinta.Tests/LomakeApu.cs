@@ -1,18 +1,26 @@
 using System;
 using System.Collections.Generic;
+using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
 using asiakashallinta;
 
-// Drives the forms of invoicing, bank statements, Kela, stock and statistics as a user would:
-// fields filled, buttons pressed, and each dialog answered (MessageBoxEx by the Value of a button,
-// any other dialog closed) by a timer on the test's own thread, so that nothing waits for a user.
+// Drives the program's forms as a user would: fields filled, buttons pressed, and each dialog
+// answered by a timer on the test's own thread, so that nothing waits for a user: MessageBoxEx by
+// the Value of a button, any other window handed to the test (Ikkuna) or closed.
 sealed class LomakeApu : IDisposable
 {
     static bool ladattu;
     readonly Queue<string> vastaukset = new Queue<string>();
     readonly Timer ajastin = new Timer();
+    readonly DateTime raja = DateTime.Now.AddSeconds(60);
     public readonly List<string> Viestit = new List<string>();
+
+    /// <summary>
+    /// Gets the topmost window that is no message box (the program's main window too) and tells
+    /// whether the test keeps it; one it does not keep, or any after 60 s, is closed.
+    /// </summary>
+    public Func<Form, bool> Ikkuna = f => !f.Modal;
 
     public LomakeApu()
     {
@@ -36,23 +44,18 @@ sealed class LomakeApu : IDisposable
 
     void vastaa(object o, EventArgs e)
     {
-        foreach (Form f in Application.OpenForms)
+        Form f = Application.OpenForms.Cast<Form>().LastOrDefault(l => l.Visible && !l.IsMdiChild);
+        if (f == null) return;
+        if (f.Name == "MessageBoxEx")
         {
-            if (!f.Visible) continue;
-            if (f.Name == "MessageBoxEx")
-            {
-                Control[] teksti = f.Controls.Find("label_teksti", true);
-                Viestit.Add(teksti.Length > 0 ? teksti[0].Text : f.Text);
-                Control[] nappi = f.Controls.Find(vastaukset.Count > 0 ? vastaukset.Dequeue() : "ok", true);
-                if (nappi.Length > 0) ((Button)nappi[0]).PerformClick(); else f.Close();
-                return;
-            }
-            if (f.Modal)
-            {
-                Viestit.Add(f.Text);
-                f.Close();
-                return;
-            }
+            Viestit.Add(f.Controls.Find("label_teksti", true)[0].Text);
+            Control[] nappi = f.Controls.Find(vastaukset.Count > 0 ? vastaukset.Dequeue() : "ok", true);
+            if (nappi.Length > 0) ((Button)nappi[0]).PerformClick(); else f.Close();
+        }
+        else if (DateTime.Now > raja || !Ikkuna(f))
+        {
+            Viestit.Add(f.Text);
+            f.Close();
         }
     }
 
@@ -66,19 +69,31 @@ sealed class LomakeApu : IDisposable
         return (T)Kentta(olio, nimi);
     }
 
+    public static void Kirjoita(Form lomake, string nimi, string teksti)
+    {
+        Kentta<Control>(lomake, nimi).Text = teksti;
+    }
+
+    public static void Paina(Form lomake, string nappi)
+    {
+        Kentta<Button>(lomake, nappi).PerformClick();
+    }
+
     /// <summary>Runs a handler the designer hooks to a control that is hidden on this screen.</summary>
     public static void Kutsu(object olio, string nimi, params object[] parametrit)
     {
         olio.GetType().GetMethod(nimi, BindingFlags.NonPublic | BindingFlags.Public | BindingFlags.Instance).Invoke(olio, parametrit);
     }
 
-    public static void Pumppaa()
+    /// <summary>Lets the window loop run a moment, or until the condition holds (at most 20 s).</summary>
+    public static bool Pumppaa(Func<bool> ehto = null)
     {
-        for (int i = 0; i < 20; i++)
+        for (int i = 0; ehto == null ? i < 20 : !ehto() && i < 2000; i++)
         {
             Application.DoEvents();
             System.Threading.Thread.Sleep(10);
         }
+        return ehto == null || ehto();
     }
 
     public static Asiakas UusiAsiakas(string sukunimi)
@@ -104,6 +119,16 @@ sealed class LomakeApu : IDisposable
         lt.Selite = selite;
         new BillingTransactionService2().tallenna(lt);
         return lt;
+    }
+
+    /// <summary>A site put into the local database as input (no screen creates sites).</summary>
+    public static Toimipiste UusiToimipiste()
+    {
+        Toimipiste t = new Toimipiste();
+        t.Nimi = "T" + Guid.NewGuid().ToString("N").Substring(0, 8);
+        t.Osoite = ""; t.Puhelin = ""; t.Sahkoposti = ""; t.Lisatiedot = "";
+        ServiceFactory.GetToimipisteDAO().tallenna(t);
+        return t;
     }
 
     public void Dispose()

@@ -11,132 +11,18 @@ using Xunit;
 // Start, licence, login, settings, backup, error report, remote listener, update check and the
 // staff forms (jobs S1-S9, T1-T4), driven as a user drives them.
 
-/// <summary>What a user does: fills controls, presses buttons and answers the dialogs.</summary>
-static class Kayttaja
+public class StartTests : IDisposable
 {
-    public static T Ohjain<T>(Form lomake, string nimi) where T : Control
-    {
-        return (T)lomake.Controls.Find(nimi, true).Single();
-    }
+    readonly LomakeApu apu = new LomakeApu();
 
-    public static void Kirjoita(Form lomake, string nimi, string teksti)
-    {
-        Ohjain<Control>(lomake, nimi).Text = teksti;
-    }
-
-    public static void Paina(Form lomake, string nappi)
-    {
-        Ohjain<Button>(lomake, nappi).PerformClick();
-    }
-
-    public static Form Auki(string tyyppi)
-    {
-        return Application.OpenForms.Cast<Form>().FirstOrDefault(f => f.GetType().Name == tyyppi && !f.IsDisposed);
-    }
-
-    /// <summary>
-    /// Runs the action; every message box it shows is answered with the button of the given value
-    /// ("ok", "kylla", "ei"), and any other modal window is handed to kunAuki. Returns the texts of
-    /// the message boxes. A window left open after 30 s is closed, so nothing hangs.
-    /// </summary>
-    public static List<string> Vastaa(string arvo, Action toiminto, Action<Form> kunAuki = null)
-    {
-        List<string> tekstit = new List<string>();
-        DateTime raja = DateTime.Now.AddSeconds(30);
-        Timer ajastin = new Timer();
-        ajastin.Interval = 100;
-        ajastin.Tick += delegate
-        {
-            foreach (Form f in Application.OpenForms.Cast<Form>().ToList())
-            {
-                if (!f.Modal || f.IsDisposed)
-                    continue;
-                if (f.Name == "MessageBoxEx")
-                {
-                    tekstit.Add(string.Join(" ", f.Controls.Cast<Control>().Select(c => c.Text)));
-                    Control nappi = f.Controls.Find(arvo, true).FirstOrDefault() ?? f.Controls.Find("ok", true).First();
-                    ((Button)nappi).PerformClick();
-                }
-                else if (DateTime.Now > raja)
-                {
-                    f.Close();
-                }
-                else if (kunAuki != null)
-                {
-                    kunAuki(f);
-                }
-                return;
-            }
-        };
-        ajastin.Start();
-        try
-        {
-            toiminto();
-        }
-        finally
-        {
-            ajastin.Dispose();
-        }
-        return tekstit;
-    }
-
-    /// <summary>Lets the window loop run until the condition holds (at most 20 s).</summary>
-    public static bool Odota(Func<bool> ehto)
-    {
-        DateTime raja = DateTime.Now.AddSeconds(20);
-        while (!ehto() && DateTime.Now < raja)
-        {
-            Application.DoEvents();
-            System.Threading.Thread.Sleep(20);
-        }
-        return ehto();
-    }
-
-    /// <summary>A site put into the local database as input (no screen creates sites).</summary>
-    public static Toimipiste UusiToimipiste()
-    {
-        Toimipiste t = new Toimipiste();
-        t.Nimi = "T" + Guid.NewGuid().ToString("N").Substring(0, 8);
-        t.Osoite = ""; t.Puhelin = ""; t.Sahkoposti = ""; t.Lisatiedot = "";
-        ServiceFactory.GetToimipisteDAO().tallenna(t);
-        return t;
-    }
-
-    /// <summary>Runs the program's Main; naytto drives each window it opens until Main returns.</summary>
-    public static void KaynnistaOhjelma(Func<Form, bool> naytto)
-    {
-        DateTime raja = DateTime.Now.AddSeconds(60);
-        Timer ajastin = new Timer();
-        ajastin.Interval = 150;
-        ajastin.Tick += delegate
-        {
-            Form paalla = Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Visible && !f.IsDisposed && !f.IsMdiChild);
-            if (paalla == null)
-                return;
-            if (paalla.Name == "MessageBoxEx")
-                ((Button)paalla.Controls.Find("ok", true).First()).PerformClick();
-            else if (DateTime.Now > raja || !naytto(paalla))
-                paalla.Close();
-        };
-        ajastin.Start();
-        try
-        {
-            Program.Main();
-        }
-        finally
-        {
-            ajastin.Dispose();
-        }
-    }
-}
-
-public class StartTests
-{
     public StartTests()
     {
-        Testiymparisto.Alusta();
-        Translator.Load();
         Settings.CheckUpdates = false;
+    }
+
+    public void Dispose()
+    {
+        apu.Dispose();
     }
 
     [Fact]
@@ -148,23 +34,24 @@ public class StartTests
         string koodi = "01111111111-AAAA1BBBB-0000-0000";
         string yritys = "Klinikka " + Guid.NewGuid().ToString("N").Substring(0, 6);
         List<string> avatut = new List<string>();
-        Kayttaja.KaynnistaOhjelma(delegate(Form f)
+        apu.Ikkuna = delegate(Form f)
         {
             avatut.Add(f.GetType().Name);
             if (f is StartupWizard)
             {
-                string otsikko = Kayttaja.Ohjain<Label>(f, "label_otsikko").Text;
+                string otsikko = LomakeApu.Kentta<Label>(f, "label_otsikko").Text;
                 if (otsikko == Translator.Translate("Aloituswizard", "lisenssi_otsikko"))
-                    Kayttaja.Kirjoita(f, "textBox1", koodi);
+                    LomakeApu.Kirjoita(f, "textBox1", koodi);
                 if (otsikko == Translator.Translate("Aloituswizard", "ynimi_otsikko"))
-                    Kayttaja.Kirjoita(f, "textBox1", yritys);
-                Kayttaja.Paina(f, "button_seuraava");
+                    LomakeApu.Kirjoita(f, "textBox1", yritys);
+                LomakeApu.Paina(f, "button_seuraava");
                 return true;
             }
             Assert.Contains(f.MdiChildren, c => c is Painikelomake);
             Assert.Contains(f.MdiChildren, c => c is TabsForm);
             return false;
-        });
+        };
+        Program.Main();
         Assert.Contains("StartupWizard", avatut);
         Assert.Equal("MainForm", avatut.Last());
         Assert.Equal(koodi, File.ReadAllLines("code.lf")[0]);
@@ -172,11 +59,12 @@ public class StartTests
         // The next start finds what the wizard saved and goes straight to the main window.
         avatut.Clear();
         Settings.CompanyName = "";
-        Kayttaja.KaynnistaOhjelma(delegate(Form f)
+        apu.Ikkuna = delegate(Form f)
         {
             avatut.Add(f.GetType().Name);
             return false;
-        });
+        };
+        Program.Main();
         Assert.Equal(new[] { "MainForm" }, avatut.Distinct());
         Assert.Equal(yritys, Settings.CompanyName);
         Assert.True(LicenseForm.IsDemo);
@@ -188,9 +76,9 @@ public class StartTests
         using (LicenseForm lomake = new LicenseForm())
         {
             lomake.Show();
-            Kayttaja.Kirjoita(lomake, "textBox_lisenssikoodi", "11311111111-ABCD1EFGH-1234-5678");
-            List<string> ilmoitukset = Kayttaja.Vastaa("ok", () => Kayttaja.Paina(lomake, "button_lisenssilomake_vaihda"));
-            Assert.Contains(ilmoitukset, t => t.Contains(Translator.Translate("Lisenssinhallinta", "vaara_uusi_lisenssi")));
+            LomakeApu.Kirjoita(lomake, "textBox_lisenssikoodi", "11311111111-ABCD1EFGH-1234-5678");
+            LomakeApu.Paina(lomake, "button_lisenssilomake_vaihda");
+            Assert.Contains(apu.Viestit, t => t.Contains(Translator.Translate("Lisenssinhallinta", "vaara_uusi_lisenssi")));
         }
         Assert.True(LicenseForm.IsDemo);
         Assert.False(LicenseForm.Brivavik2011);
@@ -211,16 +99,16 @@ public class StartTests
             using (LoginForm lomake = new LoginForm())
             {
                 lomake.Show();
-                Kayttaja.Kirjoita(lomake, "boxi_kayttajatunnus", Settings.AltUserId);
-                Kayttaja.Kirjoita(lomake, "boxi_salasana", Settings.AltPassword + "x");
-                List<string> vaarin = Kayttaja.Vastaa("ok", () => Kayttaja.Paina(lomake, "nappula_kirjaudu"));
-                Assert.Contains(vaarin, t => t.Contains(Translator.Translate("Kirjautumislomake", "eitasmaa")));
+                LomakeApu.Kirjoita(lomake, "boxi_kayttajatunnus", Settings.AltUserId);
+                LomakeApu.Kirjoita(lomake, "boxi_salasana", Settings.AltPassword + "x");
+                LomakeApu.Paina(lomake, "nappula_kirjaudu");
+                Assert.Contains(apu.Viestit, t => t.Contains(Translator.Translate("Kirjautumislomake", "eitasmaa")));
                 Assert.False(ServiceFactory.AllowExtras);
                 Assert.False(lomake.IsDisposed);
 
-                Kayttaja.Kirjoita(lomake, "boxi_kayttajatunnus", Settings.AltUserId);
-                Kayttaja.Kirjoita(lomake, "boxi_salasana", Settings.AltPassword);
-                Kayttaja.Vastaa("ok", () => Kayttaja.Paina(lomake, "nappula_kirjaudu"));
+                LomakeApu.Kirjoita(lomake, "boxi_kayttajatunnus", Settings.AltUserId);
+                LomakeApu.Kirjoita(lomake, "boxi_salasana", Settings.AltPassword);
+                LomakeApu.Paina(lomake, "nappula_kirjaudu");
                 Assert.True(ServiceFactory.AllowExtras);
                 Assert.True(lomake.IsDisposed);
             }
@@ -232,12 +120,13 @@ public class StartTests
     }
 }
 
-public class StaffTests
+public class StaffTests : IDisposable
 {
-    public StaffTests()
+    readonly LomakeApu apu = new LomakeApu();
+
+    public void Dispose()
     {
-        Testiymparisto.Alusta();
-        Translator.Load();
+        apu.Dispose();
     }
 
     [Fact]
@@ -247,32 +136,32 @@ public class StaffTests
         using (WorkGroupForm lomake = new WorkGroupForm())
         {
             lomake.Show();
-            Kayttaja.Paina(lomake, "r_button_lisaa");
-            Kayttaja.Kirjoita(lomake, "r_text_nimi", "Ryhma " + nimi);
-            Kayttaja.Paina(lomake, "r_button_tallenna");
+            LomakeApu.Paina(lomake, "r_button_lisaa");
+            LomakeApu.Kirjoita(lomake, "r_text_nimi", "Ryhma " + nimi);
+            LomakeApu.Paina(lomake, "r_button_tallenna");
 
-            TabControl valilehdet = Kayttaja.Ohjain<TabControl>(lomake, "tabControl1");
+            TabControl valilehdet = LomakeApu.Kentta<TabControl>(lomake, "tabControl1");
             valilehdet.SelectedIndex = 2;
-            Kayttaja.Kirjoita(lomake, "v_text_haku", "ei osu mihinkaan");
-            Kayttaja.Paina(lomake, "v_button_lisaa");
-            Kayttaja.Kirjoita(lomake, "v_text_nimi", "Vuoro " + nimi);
+            LomakeApu.Kirjoita(lomake, "v_text_haku", "ei osu mihinkaan");
+            LomakeApu.Paina(lomake, "v_button_lisaa");
+            LomakeApu.Kirjoita(lomake, "v_text_nimi", "Vuoro " + nimi);
             foreach (string paiva in new[] { "ma", "ti", "ke", "to", "pe" })
             {
-                ComboBox alkaa = Kayttaja.Ohjain<ComboBox>(lomake, "v_combo_" + paiva + "_alkaa");
-                ComboBox loppuu = Kayttaja.Ohjain<ComboBox>(lomake, "v_combo_" + paiva + "_loppuu");
+                ComboBox alkaa = LomakeApu.Kentta<ComboBox>(lomake, "v_combo_" + paiva + "_alkaa");
+                ComboBox loppuu = LomakeApu.Kentta<ComboBox>(lomake, "v_combo_" + paiva + "_loppuu");
                 alkaa.SelectedIndex = alkaa.Items.Cast<object>().ToList().FindIndex(i => i.ToString().StartsWith("08"));
                 loppuu.SelectedIndex = loppuu.Items.Cast<object>().ToList().FindIndex(i => i.ToString().StartsWith("16"));
             }
-            Kayttaja.Paina(lomake, "v_button_tallenna");
+            LomakeApu.Paina(lomake, "v_button_tallenna");
 
             valilehdet.SelectedIndex = 1;
-            Kayttaja.Paina(lomake, "l_button_lisaa");
-            Kayttaja.Kirjoita(lomake, "l_text_nimi", "Lista " + nimi);
-            ListBox ryhmat = Kayttaja.Ohjain<ListBox>(lomake, "l_list_ryhmat");
+            LomakeApu.Paina(lomake, "l_button_lisaa");
+            LomakeApu.Kirjoita(lomake, "l_text_nimi", "Lista " + nimi);
+            ListBox ryhmat = LomakeApu.Kentta<ListBox>(lomake, "l_list_ryhmat");
             ryhmat.SelectedIndex = ryhmat.Items.Cast<object>().ToList().FindIndex(i => i.ToString().Contains(nimi));
-            ListBox vaihtoehdot = Kayttaja.Ohjain<ListBox>(lomake, "l_list_vaihtoehdot");
+            ListBox vaihtoehdot = LomakeApu.Kentta<ListBox>(lomake, "l_list_vaihtoehdot");
             vaihtoehdot.SelectedIndex = vaihtoehdot.Items.Cast<object>().ToList().FindIndex(i => i.ToString().Contains(nimi));
-            Kayttaja.Paina(lomake, "l_button_tallenna");
+            LomakeApu.Paina(lomake, "l_button_tallenna");
         }
         Tyoryhma ryhma = ServiceFactory.GetTyoryhmaDAO().annaKaikki().Single(r => r.Ryhma_nimi == "Ryhma " + nimi);
         Tyovuorovaihtoehto vaihtoehto = ServiceFactory.GetTyovuorovaihtoehtoDAO().annaKaikki().Single(v => v.Nimi == "Vuoro " + nimi);
@@ -286,20 +175,20 @@ public class StaffTests
     [Fact]
     public void AnEmployeeIsAddedGivenAPasswordAndLogsIn()
     {
-        Toimipiste paikka = Kayttaja.UusiToimipiste();
+        Toimipiste paikka = LomakeApu.UusiToimipiste();
         string tunnus = "t" + Guid.NewGuid().ToString("N").Substring(0, 8);
         using (Tyontekijalomake lomake = new Tyontekijalomake())
         {
             lomake.Show();
-            Kayttaja.Paina(lomake, "button_uusi");
-            Kayttaja.Kirjoita(lomake, "text_etunimi", "Tiina");
-            Kayttaja.Kirjoita(lomake, "text_sukunimi", "Testaaja");
-            ComboBox toimipisteet = Kayttaja.Ohjain<ComboBox>(lomake, "combo_toimipiste");
+            LomakeApu.Paina(lomake, "button_uusi");
+            LomakeApu.Kirjoita(lomake, "text_etunimi", "Tiina");
+            LomakeApu.Kirjoita(lomake, "text_sukunimi", "Testaaja");
+            ComboBox toimipisteet = LomakeApu.Kentta<ComboBox>(lomake, "combo_toimipiste");
             toimipisteet.SelectedIndex = toimipisteet.Items.IndexOf(toimipisteet.Items.Cast<Toimipiste>().Single(t => t.Nimi == paikka.Nimi));
-            Kayttaja.Kirjoita(lomake, "text_kayttajatunnus", tunnus);
-            Kayttaja.Kirjoita(lomake, "text_salasana", "kissa123");
-            Kayttaja.Paina(lomake, "button_tallenna");
-            Assert.Contains(Kayttaja.Ohjain<ListBox>(lomake, "list_tyontekijat").Items.Cast<Tyontekija>(), t => t.Kayttajatunnus == tunnus);
+            LomakeApu.Kirjoita(lomake, "text_kayttajatunnus", tunnus);
+            LomakeApu.Kirjoita(lomake, "text_salasana", "kissa123");
+            LomakeApu.Paina(lomake, "button_tallenna");
+            Assert.Contains(LomakeApu.Kentta<ListBox>(lomake, "list_tyontekijat").Items.Cast<Tyontekija>(), t => t.Kayttajatunnus == tunnus);
         }
         Tyontekija tallennettu = ServiceFactory.GetEmployeeRepository().annaKaikki().Single(t => t.Kayttajatunnus == tunnus);
         Assert.Equal(AppUtilities.kryptaaSalasana("kissa123"), tallennettu.Salasana);
@@ -314,14 +203,14 @@ public class StaffTests
             using (LoginForm kirjautuminen = new LoginForm())
             {
                 kirjautuminen.Show();
-                Kayttaja.Kirjoita(kirjautuminen, "boxi_kayttajatunnus", tunnus);
-                Kayttaja.Kirjoita(kirjautuminen, "boxi_salasana", "vaara");
-                Kayttaja.Vastaa("ok", () => Kayttaja.Paina(kirjautuminen, "nappula_kirjaudu"));
+                LomakeApu.Kirjoita(kirjautuminen, "boxi_kayttajatunnus", tunnus);
+                LomakeApu.Kirjoita(kirjautuminen, "boxi_salasana", "vaara");
+                LomakeApu.Paina(kirjautuminen, "nappula_kirjaudu");
                 Assert.Null(ServiceFactory.KirjautunutTyontekija);
 
-                Kayttaja.Kirjoita(kirjautuminen, "boxi_kayttajatunnus", tunnus);
-                Kayttaja.Kirjoita(kirjautuminen, "boxi_salasana", "kissa123");
-                Kayttaja.Vastaa("ok", () => Kayttaja.Paina(kirjautuminen, "nappula_kirjaudu"));
+                LomakeApu.Kirjoita(kirjautuminen, "boxi_kayttajatunnus", tunnus);
+                LomakeApu.Kirjoita(kirjautuminen, "boxi_salasana", "kissa123");
+                LomakeApu.Paina(kirjautuminen, "nappula_kirjaudu");
                 Assert.Equal(tallennettu.Tyontekija_id, ServiceFactory.KirjautunutTyontekija.Tyontekija_id);
             }
         }
@@ -336,7 +225,7 @@ public class StaffTests
     [Fact]
     public void AnAbsenceIsSavedAndTheBookingItClashesWithIsReported()
     {
-        Toimipiste paikka = Kayttaja.UusiToimipiste();
+        Toimipiste paikka = LomakeApu.UusiToimipiste();
         Tyontekija tekija = new Tyontekija();
         tekija.Etunimi = "Pekka"; tekija.Sukunimi = "P" + Guid.NewGuid().ToString("N").Substring(0, 6);
         tekija.Toimipiste_id = paikka.Toimipiste_id; tekija.Kayttajatunnus = ""; tekija.Salasana = "";
@@ -350,12 +239,12 @@ public class StaffTests
         using (AbsenceForm lomake = new AbsenceForm(tekija))
         {
             lomake.Show();
-            Kayttaja.Ohjain<DateTimePicker>(lomake, "date_alkaa").Value = DateTime.Today.AddDays(1);
-            Kayttaja.Ohjain<DateTimePicker>(lomake, "date_paattyy").Value = DateTime.Today.AddDays(3);
-            Kayttaja.Kirjoita(lomake, "text_lisatietoja", "Koulutus");
-            List<string> ilmoitukset = Kayttaja.Vastaa("ok", () => Kayttaja.Paina(lomake, "button_lisaa"));
-            Assert.Equal(3, Kayttaja.Ohjain<ListBox>(lomake, "list_poissaolot").Items.Count);
-            Assert.Contains(ilmoitukset, t => t.Contains(varaus.Aika_alkaa.ToString("d.M.yyyy HH:mm")));
+            LomakeApu.Kentta<DateTimePicker>(lomake, "date_alkaa").Value = DateTime.Today.AddDays(1);
+            LomakeApu.Kentta<DateTimePicker>(lomake, "date_paattyy").Value = DateTime.Today.AddDays(3);
+            LomakeApu.Kirjoita(lomake, "text_lisatietoja", "Koulutus");
+            LomakeApu.Paina(lomake, "button_lisaa");
+            Assert.Equal(3, LomakeApu.Kentta<ListBox>(lomake, "list_poissaolot").Items.Count);
+            Assert.Contains(apu.Viestit, t => t.Contains(varaus.Aika_alkaa.ToString("d.M.yyyy HH:mm")));
         }
         List<Poissaolo> poissaolot = ServiceFactory.annaPoissaoloDAO().haeTekijalla(tekija.Tyontekija_id);
         Assert.Equal(new[] { 1, 2, 3 }, poissaolot.Select(p => (p.Alkaa - DateTime.Today).Days).OrderBy(d => d));
@@ -364,13 +253,13 @@ public class StaffTests
     [Fact]
     public void OpeningHoursAreSavedForASiteWithAClosedDayAndShownAgain()
     {
-        Toimipiste paikka = Kayttaja.UusiToimipiste();
+        Toimipiste paikka = LomakeApu.UusiToimipiste();
         using (Aukiolotlomake lomake = new Aukiolotlomake())
         {
             lomake.Show();
-            TabControl valilehdet = Kayttaja.Ohjain<TabControl>(lomake, "tabControl1");
+            TabControl valilehdet = LomakeApu.Kentta<TabControl>(lomake, "tabControl1");
             TabPage sivu = valilehdet.TabPages.Cast<TabPage>().Single(p => p.Text == paikka.Nimi);
-            Kayttaja.Paina(lomake, "button_muokkaa");
+            LomakeApu.Paina(lomake, "button_muokkaa");
             // Every site's hours must be valid for the save; the new site is open Mon-Sat.
             foreach (TabPage valilehti in valilehdet.TabPages)
             {
@@ -388,8 +277,9 @@ public class StaffTests
                 ((CheckBox)valilehti.Controls.Find("check_su", true).Single()).Checked = true;
             }
             valilehdet.SelectedTab = sivu;
-            List<string> ilmoitukset = Kayttaja.Vastaa("kylla", () => Kayttaja.Paina(lomake, "button_tallenna"));
-            Assert.Contains(ilmoitukset, t => t.Contains(Translator.Translate("Aukiolotlomake", "ok_teksti")));
+            apu.Vastaa("kylla");
+            LomakeApu.Paina(lomake, "button_tallenna");
+            Assert.Contains(apu.Viestit, t => t.Contains(Translator.Translate("Aukiolotlomake", "ok_teksti")));
 
             // The tab is read again from what was saved.
             ComboBox ma = (ComboBox)sivu.Controls.Find("boxi_ma_alkaa", true).Single();
@@ -404,12 +294,13 @@ public class StaffTests
     }
 }
 
-public class SettingsAndServiceTests
+public class SettingsAndServiceTests : IDisposable
 {
-    public SettingsAndServiceTests()
+    readonly LomakeApu apu = new LomakeApu();
+
+    public void Dispose()
     {
-        Testiymparisto.Alusta();
-        Translator.Load();
+        apu.Dispose();
     }
 
     [Fact]
@@ -419,23 +310,24 @@ public class SettingsAndServiceTests
         using (SettingsForm lomake = new SettingsForm(paaikkuna))
         {
             lomake.Show();
-            Kayttaja.Ohjain<CheckBox>(lomake, "checkBox1").Checked = true;
-            Kayttaja.Kirjoita(lomake, "text_ynimi", "Asetusklinikka");
-            Kayttaja.Kirjoita(lomake, "text_tili1_numero", "FI21 1234 5600 0007 85");
-            Kayttaja.Ohjain<TextBox>(lomake, "text_varaus").BackColor = System.Drawing.Color.FromArgb(255, 10, 20, 30);
-            Kayttaja.Ohjain<RadioButton>(lomake, "radiobutton_viikko").Checked = true;
-            Kayttaja.Ohjain<NumericUpDown>(lomake, "numericMaksuaika").Value = 21;
-            Kayttaja.Kirjoita(lomake, "text_mail_palvelin", "smtp.localhost");
-            Kayttaja.Kirjoita(lomake, "text_etayhteys_portti", "4141");
-            Kayttaja.Ohjain<NumericUpDown>(lomake, "numericUpDown_voimassaolo").Value = 6;
-            Kayttaja.Ohjain<RadioButton>(lomake, "checkbox_ei_kirjautumista").Checked = true;
-            Kayttaja.Kirjoita(lomake, "boxi_vanha_kayttajatunnus", Settings.AltUserId);
-            Kayttaja.Kirjoita(lomake, "boxi_vanha_salasana", Settings.AltPassword);
-            Kayttaja.Kirjoita(lomake, "boxi_uusi_kayttajatunnus", "paakayttaja");
-            Kayttaja.Kirjoita(lomake, "boxi_uusi_salasana", "uusi1234");
-            Kayttaja.Kirjoita(lomake, "boxi_uusi_salasana_uudelleen", "uusi1234");
-            List<string> kysymykset = Kayttaja.Vastaa("kylla", () => Kayttaja.Paina(lomake, "nappula_tallenna"));
-            Assert.Contains(kysymykset, t => t.Contains(Translator.Translate("Asetuksetlomake", "varmistus_suojaustaso")));
+            LomakeApu.Kentta<CheckBox>(lomake, "checkBox1").Checked = true;
+            LomakeApu.Kirjoita(lomake, "text_ynimi", "Asetusklinikka");
+            LomakeApu.Kirjoita(lomake, "text_tili1_numero", "FI21 1234 5600 0007 85");
+            LomakeApu.Kentta<TextBox>(lomake, "text_varaus").BackColor = System.Drawing.Color.FromArgb(255, 10, 20, 30);
+            LomakeApu.Kentta<RadioButton>(lomake, "radiobutton_viikko").Checked = true;
+            LomakeApu.Kentta<NumericUpDown>(lomake, "numericMaksuaika").Value = 21;
+            LomakeApu.Kirjoita(lomake, "text_mail_palvelin", "smtp.localhost");
+            LomakeApu.Kirjoita(lomake, "text_etayhteys_portti", "4141");
+            LomakeApu.Kentta<NumericUpDown>(lomake, "numericUpDown_voimassaolo").Value = 6;
+            LomakeApu.Kentta<RadioButton>(lomake, "checkbox_ei_kirjautumista").Checked = true;
+            LomakeApu.Kirjoita(lomake, "boxi_vanha_kayttajatunnus", Settings.AltUserId);
+            LomakeApu.Kirjoita(lomake, "boxi_vanha_salasana", Settings.AltPassword);
+            LomakeApu.Kirjoita(lomake, "boxi_uusi_kayttajatunnus", "paakayttaja");
+            LomakeApu.Kirjoita(lomake, "boxi_uusi_salasana", "uusi1234");
+            LomakeApu.Kirjoita(lomake, "boxi_uusi_salasana_uudelleen", "uusi1234");
+            apu.Vastaa("kylla");
+            LomakeApu.Paina(lomake, "nappula_tallenna");
+            Assert.Contains(apu.Viestit, t => t.Contains(Translator.Translate("Asetuksetlomake", "varmistus_suojaustaso")));
         }
         Settings.CompanyName = "";
         Settings.Laskun_maksuaika = 0;
@@ -463,9 +355,10 @@ public class SettingsAndServiceTests
         using (SettingsForm lomake = new SettingsForm(paaikkuna))
         {
             lomake.Show();
-            Assert.Equal(12.5m, Kayttaja.Ohjain<NumericUpDown>(lomake, "numericUpDown_omavastuu").Value);
-            Kayttaja.Kirjoita(lomake, "text_ynimi", "Kelaklinikka");
-            Kayttaja.Vastaa("kylla", () => Kayttaja.Paina(lomake, "nappula_tallenna"));
+            Assert.Equal(12.5m, LomakeApu.Kentta<NumericUpDown>(lomake, "numericUpDown_omavastuu").Value);
+            LomakeApu.Kirjoita(lomake, "text_ynimi", "Kelaklinikka");
+            apu.Vastaa("kylla");
+            LomakeApu.Paina(lomake, "nappula_tallenna");
         }
         Assert.Equal(12.5m, Settings.Omavastuu);
         Assert.Equal(7, Settings.Voimassaolo);
@@ -486,8 +379,8 @@ public class SettingsAndServiceTests
                 using (DatabaseBackupForm lomake = new DatabaseBackupForm())
                 {
                     lomake.Show();
-                    Kayttaja.Kirjoita(lomake, "boxi_tiedostonimi_talletettava", Path.Combine(kansio, "kopio" + suojaus));
-                    Kayttaja.Vastaa("ok", () => Kayttaja.Paina(lomake, "nappula_talleta"));
+                    LomakeApu.Kirjoita(lomake, "boxi_tiedostonimi_talletettava", Path.Combine(kansio, "kopio" + suojaus));
+                    LomakeApu.Paina(lomake, "nappula_talleta");
                 }
             }
             File.Copy("database.db", Path.Combine(kansio, "nyt.db"));
@@ -516,7 +409,7 @@ public class SettingsAndServiceTests
             {
                 using (MainForm paaikkuna = new MainForm())
                 {
-                    Kayttaja.Vastaa("ok", () => paaikkuna.Show());
+                    paaikkuna.Show();
                     paaikkuna.Close();
                 }
             }
@@ -541,10 +434,10 @@ public class SettingsAndServiceTests
         {
             // The demo licence shows one site; with more sites in the database the main window
             // says so when it opens.
-            Kayttaja.Vastaa("ok", () => paaikkuna.Show());
+            paaikkuna.Show();
             try
             {
-                Assert.True(Kayttaja.Odota(() => { try { new TcpClient("127.0.0.1", Settings.Etahallinta_portti).Close(); return true; } catch (SocketException) { return false; } }));
+                Assert.True(LomakeApu.Pumppaa(() => { try { new TcpClient("127.0.0.1", Settings.Etahallinta_portti).Close(); return true; } catch (SocketException) { return false; } }));
                 foreach (string etunimi in new[] { "Eka", "Toka" })
                 {
                     using (TcpClient yhteys = new TcpClient("127.0.0.1", Settings.Etahallinta_portti))
@@ -553,7 +446,7 @@ public class SettingsAndServiceTests
                             + "</Henkilotunnus><Etunimi>" + etunimi + "</Etunimi><Sukunimi>Etäinen</Sukunimi></Viesti>");
                         yhteys.GetStream().Write(viesti, 0, viesti.Length);
                     }
-                    Assert.True(Kayttaja.Odota(() => paaikkuna.MdiChildren.OfType<CustomerForm>().Count() == (etunimi == "Eka" ? 1 : 2)));
+                    Assert.True(LomakeApu.Pumppaa(() => paaikkuna.MdiChildren.OfType<CustomerForm>().Count() == (etunimi == "Eka" ? 1 : 2)));
                 }
                 // The second message found the customer the first one saved: one customer, "Eka".
                 List<Asiakas> loydetyt = ServiceFactory.GetCustomerRepository().haeHenkilotunnuksella(htunnus, 0, 7);
@@ -584,7 +477,7 @@ public class SettingsAndServiceTests
             "\"" + Path.Combine(juuri, "stubs", "ftp_update_server.py") + "\" \"" + palvelin + "\"") { UseShellExecute = false });
         try
         {
-            Assert.True(Kayttaja.Odota(() => { try { new TcpClient("127.0.0.1", 21).Close(); return true; } catch (SocketException) { return false; } }));
+            Assert.True(LomakeApu.Pumppaa(() => { try { new TcpClient("127.0.0.1", 21).Close(); return true; } catch (SocketException) { return false; } }));
             Directory.CreateDirectory("lang");
             File.WriteAllText(Path.Combine("lang", "noupdate"), "");
             UpdateChecker tarkistaja = new UpdateChecker();
@@ -609,8 +502,8 @@ public class SettingsAndServiceTests
         using (ErrorDialog lomake = new ErrorDialog(new InvalidOperationException(virhe)))
         {
             lomake.Show();
-            List<string> ilmoitukset = Kayttaja.Vastaa("ok", () => Kayttaja.Paina(lomake, "button_laheta"));
-            Assert.Contains(ilmoitukset, t => t.Contains(Translator.Translate("Virhelomake", "lahetetty")));
+            LomakeApu.Paina(lomake, "button_laheta");
+            Assert.Contains(apu.Viestit, t => t.Contains(Translator.Translate("Virhelomake", "lahetetty")));
         }
         using (var yhteys = new MySql.Data.MySqlClient.MySqlConnection("SERVER=errors.reports.example;DATABASE=nettivar_bugs;UID=nettivar_bugs;PASSWORD=DB_PASSWORD_PLACEHOLDER;"))
         {

@@ -21,7 +21,6 @@ static class Testiymparisto
 
     public static void Alusta()
     {
-        Dialogit.Peru();
         if (!alustettu)
         {
             Directory.SetCurrentDirectory(AppDomain.CurrentDomain.BaseDirectory);

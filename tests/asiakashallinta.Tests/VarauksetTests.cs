@@ -21,10 +21,10 @@ public class VarauksetTests : IDisposable
 
     private Form ikkuna;
     private ReservationView nakyma;
+    private readonly LomakeApu apu = new LomakeApu();
 
     public VarauksetTests()
     {
-        Testiymparisto.Alusta();
         if (paikka == null)
         {
             paikka = new Toimipiste { Nimi = "Keskusta" };
@@ -56,6 +56,7 @@ public class VarauksetTests : IDisposable
             f.Close();
         ikkuna.Close();
         ikkuna.Dispose();
+        apu.Dispose();
     }
 
     private static T Kentta<T>(object olio, string nimi)
@@ -188,7 +189,6 @@ public class VarauksetTests : IDisposable
         Kentta<TextBox>(lomake, "textBox_etunimi").Text = "Maija";
         Kentta<TextBox>(lomake, "textBox_sukunimi").Text = "Meikäläinen";
         Kentta<ComboBox>(lomake, "comboBox_palvelu").SelectedItem = Kentta<ComboBox>(lomake, "comboBox_palvelu").Items.Cast<Palvelu>().Single(p => p.Palvelu_id == palvelu.Palvelu_id);
-        List<string> ilmoitukset = Dialogit.Vastaa("ok");
         Kentta<Button>(lomake, "button_tallenna").PerformClick();
         Application.DoEvents();
 
@@ -198,7 +198,7 @@ public class VarauksetTests : IDisposable
         Assert.Equal(maanantai.AddHours(12), tallennettu.Aika_paattyy);
         Assert.Equal(palvelu.Palvelu_id, tallennettu.Palvelu_id);
         Assert.Equal("Maija", ServiceFactory.annaAsiakas(tallennettu.Asiakas_id).Etunimi);
-        Assert.StartsWith("Varaus tallennettu:", ilmoitukset.Single());
+        Assert.StartsWith("Varaus tallennettu:", apu.Viestit.Single());
     }
 
     [Fact]
@@ -214,7 +214,6 @@ public class VarauksetTests : IDisposable
         Assert.False(Ruudukko.IsCurrentCellInEditMode);
         Kentta<TextBox>(lomake, "textBox_etunimi").Text = "Kalle";
         Kentta<TextBox>(lomake, "textBox_sukunimi").Text = "Klikkaaja";
-        Dialogit.Vastaa("ok");
         Kentta<Button>(lomake, "button_tallenna").PerformClick();
         Application.DoEvents();
         Assert.Equal(maanantai.AddHours(9), Solu(tekija1, "08:45").Aika_paattyy);
@@ -226,10 +225,9 @@ public class VarauksetTests : IDisposable
         Varaus olemassa = Tallenna(tekija2, "13:00", "14:00");
         ReservationForm lomake = new ReservationForm();
         lomake.alustaUusi(Klo("13:30"), Klo("14:30"), maanantai, tekija2.Tyontekija_id, paikka.Toimipiste_id);
-        List<string> ilmoitukset = Dialogit.Vastaa("ok");
         Kentta<Button>(lomake, "button_tallenna").PerformClick();
         Application.DoEvents();
-        Assert.Equal("Työntekijällä on jo varaus tälle ajalle.", ilmoitukset.Single());
+        Assert.Equal("Työntekijällä on jo varaus tälle ajalle.", apu.Viestit.Single());
         Assert.False(lomake.IsDisposed);
         lomake.Close();
 
@@ -239,9 +237,9 @@ public class VarauksetTests : IDisposable
         List<Varaus> lisatyt = new List<Varaus>();
         while (taulu.CountRows() < LicenseForm.DemoAppointmentLimit)
             lisatyt.Add(Tallenna(tekija2, "15:00", "15:15", x => x.Poistettu = 1));
-        ilmoitukset = Dialogit.Vastaa("ok");
+        apu.Viestit.Clear();
         Assert.False(new ReservationController().SaveReservation(new Varaus { Tyontekija_id = tekija2.Tyontekija_id, Aika_alkaa = maanantai.AddHours(8), Aika_paattyy = maanantai.AddHours(9) }, null, null, null, false));
-        Assert.Contains("100", ilmoitukset.Single());
+        Assert.Contains("100", apu.Viestit.Single());
         foreach (Varaus v in lisatyt)
             taulu.Delete("varaus_id=" + v.Varaus_id);
     }
@@ -257,14 +255,13 @@ public class VarauksetTests : IDisposable
         Assert.Equal(Klo("14:30"), Kentta<ComboBox>(lomake, "comboBox_loppuu").Text);
         Kentta<ComboBox>(lomake, "comboBox_loppuu").Text = "15:00";
         Kentta<TextBox>(lomake, "textBox_teksti2").Text = "uusi";
-        List<string> ilmoitukset = Dialogit.Vastaa("ok");
         Kentta<Button>(lomake, "button_tallenna").PerformClick();
         Application.DoEvents();
 
         Varaus luettu = Lue(v.Varaus_id);
         Assert.Equal(maanantai.AddHours(15), luettu.Aika_paattyy);
         Assert.Equal("uusi", luettu.Teksti2);
-        Assert.StartsWith("Varaus päivitetty:", ilmoitukset.Single());
+        Assert.StartsWith("Varaus päivitetty:", apu.Viestit.Single());
         Assert.Equal(v.Varaus_id, Solu(tekija1, "14:45").Varaus_id);
     }
 
@@ -275,7 +272,6 @@ public class VarauksetTests : IDisposable
         lomake.alustaUusi(Klo("10:00"), Klo("10:30"), maanantai, tekija2.Tyontekija_id, paikka.Toimipiste_id);
         Kentta<CheckBox>(lomake, "checkBox_toistuva").Checked = true;
         Kentta<NumericUpDown>(lomake, "numericUpDown_kerrat").Value = 3;
-        Dialogit.Vastaa("ok");
         Kentta<Button>(lomake, "button_tallenna").PerformClick();
         Application.DoEvents();
         Varaus ensimmainen = Solu(tekija2, "10:00");
@@ -283,9 +279,10 @@ public class VarauksetTests : IDisposable
         Assert.Equal(new[] { 0, 7, 14 }, sarja.Select(x => (x.Aika_alkaa - maanantai.AddHours(10)).Days).OrderBy(x => x));
 
         Valitse(tekija2, "10:00");
-        List<string> ilmoitukset = Dialogit.Vastaa("kylla", "kylla", "ok");
+        apu.Viestit.Clear();
+        apu.Vastaa("kylla", "kylla");
         Valikosta("Varausvalikko_poista");
-        Assert.Equal(3, ilmoitukset.Count);
+        Assert.Equal(3, apu.Viestit.Count);
         Assert.All(ServiceFactory.GetReservationRepository().haeToistuvat(ensimmainen.Varaus_id), x => Assert.Equal(1, x.Poistettu));
         Assert.Null(Solu(tekija2, "10:00"));
     }
@@ -380,9 +377,9 @@ public class VarauksetTests : IDisposable
         Valitse(tekija2, "08:00", "11:45");
         // The employee gets a work group of their own with a shift list for the week. The menu
         // item needs the licence's feature access, so the test calls what it calls.
-        List<string> ilmoitukset = Dialogit.Vastaa("kylla");
+        apu.Vastaa("kylla");
         Kutsu(nakyma, "asetaPikavuoroTekijalle", null, false);
-        Assert.Single(ilmoitukset);
+        Assert.Single(apu.Viestit);
         Tyontekija luettu = ServiceFactory.GetEmployeeRepository().annaKaikki().Single(t => t.Tyontekija_id == tekija2.Tyontekija_id);
         Assert.True(luettu.Tyovuororyhma_id != 0 && luettu.Tyovuororyhma_id != -1);
         List<Tyovuorovaihtoehto> vuorot = ReservationView.annaTyontekijanTyoajat(luettu, keskiviikko);
@@ -395,10 +392,16 @@ public class VarauksetTests : IDisposable
         DateTime torstai = maanantai.AddDays(3);
         AppContext.Instance.ChangeDate(torstai);
         Valitse(tekija2, "10:00", "11:45");
-        Dialogit.Kasittele<ShiftListPickerDialog>(d => Kentta<Button>(d, "button_kayta").PerformClick());
-        ilmoitukset = Dialogit.Vastaa("kylla");
+        apu.Ikkuna = delegate(Form d)
+        {
+            if (d is ShiftListPickerDialog)
+                Kentta<Button>(d, "button_kayta").PerformClick();
+            return true;
+        };
+        apu.Viestit.Clear();
+        apu.Vastaa("kylla");
         Kutsu(nakyma, "asetaPikavuoroTekijalle", null, true);
-        Assert.Single(ilmoitukset);
+        Assert.Single(apu.Viestit);
         Tyovuorovaihtoehto vuoro = ReservationView.annaTyontekijanTyoajat(luettu, torstai).Single();
         Assert.Equal(new DateTime(2000, 1, 1, 10, 0, 0), vuoro.To_alkaa);
         Assert.Equal(new DateTime(2000, 1, 1, 8, 0, 0), vuoro.Ke_alkaa);
@@ -476,11 +479,9 @@ public class VarauksetTests : IDisposable
         int paikkoja = ServiceFactory.GetBranches(true).Count(t => t.Poistettu != 1);
         // A limit of 9 or more means no limit.
         int naytetaan = LicenseForm.BranchCount < 9 ? Math.Min(paikkoja, LicenseForm.BranchCount) : paikkoja;
-        List<string> ilmoitukset = naytetaan < paikkoja ? Dialogit.Vastaa("ok") : null;
         TabsForm valilehdet = new TabsForm(null);
         TabControl tabit = Kentta<TabControl>(valilehdet, "tabControl1");
-        if (ilmoitukset != null)
-            Assert.Single(ilmoitukset);
+        Assert.Equal(naytetaan < paikkoja ? 1 : 0, apu.Viestit.Count);
         Assert.Equal(naytetaan, tabit.TabPages.Count);
         Assert.Equal(tabit.TabPages.Count, AppContext.Instance.Views.Count);
         Assert.IsType<ReservationView>(tabit.TabPages[0].Controls[0]);
