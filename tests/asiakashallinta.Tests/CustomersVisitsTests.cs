@@ -9,6 +9,7 @@ using System.Reflection;
 using System.Windows.Forms;
 using asiakashallinta;
 using Xunit;
+using static LomakeApu;
 
 /// <summary>
 /// Customers, visits and clinical records (jobs C1-C12) on the local database: the forms are
@@ -49,19 +50,9 @@ public class CustomersVisitsTests : IDisposable
         apu.Dispose();
     }
 
-    static object Kentta(object o, string nimi)
-    {
-        return o.GetType().GetField(nimi, BindingFlags.NonPublic | BindingFlags.Instance | BindingFlags.Public).GetValue(o);
-    }
-
     static void Paina(object o, string kasittelija)
     {
         o.GetType().GetMethod(kasittelija, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(o, new object[] { null, EventArgs.Empty });
-    }
-
-    static void Odota()
-    {
-        for (int i = 0; i < 10; i++) { Application.DoEvents(); System.Threading.Thread.Sleep(5); }
     }
 
     static T Avoin<T>() where T : Form
@@ -95,7 +86,7 @@ public class CustomersVisitsTests : IDisposable
         CustomerForm kortti = new CustomerForm();
         kortti.MdiParent = paaikkuna;
         kortti.OpenNew();
-        Odota();
+        Pumppaa();
         return kortti;
     }
 
@@ -121,7 +112,7 @@ public class CustomersVisitsTests : IDisposable
         ((TextBox)Kentta(kortti, "boxi_puhelinnumero")).Text = "040 123 4567";
         apu.Vastaa("sulje");
         Paina(kortti, "Nappula_talletaClick");
-        Odota();
+        Pumppaa();
 
         Assert.True(kortti.IsDisposed);
         CustomerSearchForm haku = CustomerSearchForm.OpenInstance ?? new CustomerSearchForm();
@@ -129,7 +120,7 @@ public class CustomersVisitsTests : IDisposable
         haku.Show();
         ((TextBox)Kentta(haku, "boxi_hakuteksti")).Text = "Hakulainen";
         Paina(haku, "Nappula_haeClick");
-        Odota();
+        Pumppaa();
         DataGridView taulukko = (DataGridView)Kentta(haku, "dataGrid_asiakas");
         Assert.Equal(1, taulukko.Rows.Count);
         Assert.Equal("040 123 4567", Hae("Hakulainen")[0].Puhelinnumero);
@@ -143,14 +134,14 @@ public class CustomersVisitsTests : IDisposable
         CustomerForm kortti = UusiKortti();
         ((TextBox)Kentta(kortti, "boxi_sukunimi")).Text = "Nimeton";
         Paina(kortti, "Nappula_talletaClick");
-        Odota();
+        Pumppaa();
         Assert.Empty(Hae("Nimeton"));
 
         ((TextBox)Kentta(kortti, "boxi_etunimi")).Text = "Toinen";
         ((TextBox)Kentta(kortti, "boxi_syntymavuosi")).Text = "121270-111H";
         apu.Viestit.Clear();
         Paina(kortti, "Nappula_talletaClick");
-        Odota();
+        Pumppaa();
         Assert.Empty(Hae("Nimeton"));
         Assert.Equal(Translator.Translate("Asiakaslomake", "vanha_henkilotunnus"), apu.Viestit.Single());
         kortti.Close();
@@ -162,7 +153,7 @@ public class CustomersVisitsTests : IDisposable
         TallennaAsiakas("Ennustettava", "Esimerkki", "");
         CustomerForm kortti = UusiKortti();
         ((TextBox)Kentta(kortti, "boxi_etunimi")).Text = "Ennust";
-        Odota();
+        Pumppaa();
         ListBox ehdotukset = (ListBox)Kentta(kortti, "boxi_asiakaslista");
         Assert.Equal(1, ehdotukset.Items.Count);
         Assert.Contains("Ennustettava Esimerkki", ehdotukset.GetItemText(ehdotukset.Items[0]));
@@ -170,7 +161,7 @@ public class CustomersVisitsTests : IDisposable
         // A double-click opens the suggested customer in the card.
         ehdotukset.SelectedIndex = 0;
         Paina(kortti, "asiakasListaTuplaClick");
-        Odota();
+        Pumppaa();
         Assert.Equal("Esimerkki", ((TextBox)Kentta(kortti, "boxi_sukunimi")).Text);
         kortti.Close();
     }
@@ -182,20 +173,20 @@ public class CustomersVisitsTests : IDisposable
         CustomerForm kortti = new CustomerForm();
         kortti.MdiParent = paaikkuna;
         kortti.OpenExistingCustomer(a);
-        Odota();
+        Pumppaa();
         apu.Vastaa("kylla");
         Paina(kortti, "Nappula_poistaClick");
-        Odota();
+        Pumppaa();
         Assert.Equal(1, new CustomerDao().annaAsiakas(a.Asiakas_id).Poistettu);
 
         kortti = new CustomerForm();
         kortti.MdiParent = paaikkuna;
         kortti.OpenExistingCustomer(new CustomerDao().annaAsiakas(a.Asiakas_id));
-        Odota();
+        Pumppaa();
         Assert.Equal(Translator.Translate("Asiakaslomake", "button_palauta"), ((Button)Kentta(kortti, "nappula_tallenna")).Text);
         apu.Vastaa("sulje");
         Paina(kortti, "Nappula_talletaClick");
-        Odota();
+        Pumppaa();
         Assert.Equal(0, new CustomerDao().annaAsiakas(a.Asiakas_id).Poistettu);
     }
 
@@ -212,7 +203,7 @@ public class CustomersVisitsTests : IDisposable
             ((TextBox)Kentta(kortti, "boxi_sukunimi")).Text = "Liikaa";
             // The limit is told in a plain MessageBox, which the helper closes.
             Paina(kortti, "Nappula_talletaClick");
-            Odota();
+            Pumppaa();
             Assert.Empty(Hae("Liikaa"));
         }
         finally
@@ -230,10 +221,10 @@ public class CustomersVisitsTests : IDisposable
         lomake.MdiParent = paaikkuna;
         lomake.OpenNew();
         lomake.ladataTiedot(a.Asiakas_id, terapeutti.Tyontekija_id, ServiceFactory.GetBranches(true)[0].Toimipiste_id, palvelu.Palvelu_id, 77, alkaa, 49.5);
-        Odota();
+        Pumppaa();
         apu.Vastaa("sulje");
         Paina(lomake, "Button_tallennaClick");
-        Odota();
+        Pumppaa();
 
         List<Kaynti> kaynnit = ServiceFactory.annaKayntiDAO().haeAsiakkaalla(a.Asiakas_id);
         Assert.Single(kaynnit);
@@ -250,17 +241,17 @@ public class CustomersVisitsTests : IDisposable
         VisitForm muokkaus = new VisitForm();
         muokkaus.MdiParent = paaikkuna;
         muokkaus.alustaVanha(k);
-        Odota();
+        Pumppaa();
         ((TextBox)Kentta(muokkaus, "text_hinta")).Text = "kymppi";
         apu.Viestit.Clear();
         Paina(muokkaus, "Button_tallennaClick");
-        Odota();
+        Pumppaa();
         Assert.Equal(49.5, ServiceFactory.annaKayntiDAO().annaKaynti(k.Kaynti_id).Kokonaishinta);
         Assert.Contains(Translator.Translate("Kaynti", "virheellinen_hinta"), apu.Viestit.Single());
         ((TextBox)Kentta(muokkaus, "text_hinta")).Text = "60,25";
         apu.Vastaa("tarkastele");
         Paina(muokkaus, "Button_tallennaClick");
-        Odota();
+        Pumppaa();
         Assert.Equal(60.25, ServiceFactory.annaKayntiDAO().annaKaynti(k.Kaynti_id).Kokonaishinta);
 
         // "tarkastele" opened the saved visit in a new window of the main window; delete it from there.
@@ -268,7 +259,7 @@ public class CustomersVisitsTests : IDisposable
         Assert.NotNull(avattu);
         apu.Vastaa("kylla");
         Paina(avattu, "Button_poistaClick");
-        Odota();
+        Pumppaa();
         Assert.Empty(ServiceFactory.annaKayntiDAO().haeAsiakkaalla(a.Asiakas_id));
         avattu.Close();
     }
@@ -288,20 +279,20 @@ public class CustomersVisitsTests : IDisposable
         DataGridView tulokset = (DataGridView)Kentta(haku, "dataGrid_kaynnit");
         ((TextBox)Kentta(haku, "text_hakusanat")).Text = "Hakutesti";
         Paina(haku, "Button_haeClick");
-        Odota();
+        Pumppaa();
         Assert.Equal(1, tulokset.Rows.Count);
         Assert.Contains("Asiakastesti", tulokset.Rows[0].Cells["hierojan_nimi"].Value.ToString());
 
         ((TextBox)Kentta(haku, "text_hakusanat")).Text = "Asiakastesti";
         Paina(haku, "Button_haeClick");
-        Odota();
+        Pumppaa();
         Assert.True(tulokset.Rows.Count >= 1);
 
         ((DateTimePicker)Kentta(haku, "date_loppu")).Value = DateTime.Now.AddDays(-2);
         ((DateTimePicker)Kentta(haku, "date_alku")).Value = DateTime.Now.AddDays(-9);
         ((TextBox)Kentta(haku, "text_hakusanat")).Text = "Hakutesti";
         Paina(haku, "Button_haeClick");
-        Odota();
+        Pumppaa();
         Assert.Equal(0, tulokset.Rows.Count);
         haku.Close();
     }
@@ -313,26 +304,26 @@ public class CustomersVisitsTests : IDisposable
         CustomerForm kortti = new CustomerForm();
         kortti.MdiParent = paaikkuna;
         kortti.OpenExistingCustomer(a);
-        Odota();
+        Pumppaa();
 
         Paina(kortti, "Button_lisaa_arvioClick");
-        Odota();
+        Pumppaa();
         EvaluationForm arvio = Avoin<EvaluationForm>();
         ((TextBox)Kentta(arvio, LicenseForm.BusinessGroup == 2 ? "text_tab_teksti1" : "text_teksti1")).Text = "Alaselkäkipu";
         Paina(arvio, "Button_tallennaClick");
-        Odota();
+        Pumppaa();
         Assert.Equal("Alaselkäkipu", ServiceFactory.CreateEvaluationDao().haeAsiakkaanArviot(a.Asiakas_id)[0].Teksti1);
         Assert.Equal("Alaselkäkipu", ((TextBox)Kentta(kortti, "boxi_arvioteksti1")).Text);
 
         Paina(kortti, "Button_lausunto_uusiClick");
-        Odota();
+        Pumppaa();
         StatementForm lausunto = Avoin<StatementForm>();
         PrintableRichTextBox teksti = (PrintableRichTextBox)Kentta(lausunto, "richTextBox1");
         teksti.Text = string.Join(" ", new string[3000]).Replace(" ", "sana ");
         typeof(StatementForm).GetField("tyontekija", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(lausunto, terapeutti);
         Assert.True(Tulosta(lausunto, "tulostaLausunto") > 1);
         Paina(lausunto, "Button_tallennaClick");
-        Odota();
+        Pumppaa();
         Assert.Single(ServiceFactory.GetLausuntoDao().haeAsiakkaanLausunnot(a.Asiakas_id));
         kortti.Close();
     }
@@ -346,17 +337,17 @@ public class CustomersVisitsTests : IDisposable
         CustomerForm kortti = new CustomerForm();
         kortti.MdiParent = paaikkuna;
         kortti.OpenExistingCustomer(a);
-        Odota();
+        Pumppaa();
 
         DispatchForm lahete = new DispatchForm(kortti, a, null);
         lahete.MdiParent = paaikkuna;
         lahete.Show();
         Paina(lahete, "Button_uusi_laakariClick");
-        Odota();
+        Pumppaa();
         LaakariForm laakari = Avoin<LaakariForm>();
         ((TextBox)Kentta(laakari, "text_nimi")).Text = "Lääkäri Lauri";
         Paina(laakari, "Button_tallennaClick");
-        Odota();
+        Pumppaa();
         ComboBox diagnoosit = (ComboBox)Kentta(lahete, "combo_diagnoosi");
         diagnoosit.SelectedIndex = diagnoosit.FindString("M54.5");
         Paina(lahete, "Button_lisaa_diagnoosiClick");
@@ -365,7 +356,7 @@ public class CustomersVisitsTests : IDisposable
         Paina(lahete, "Button_lisaa_toimenpideClick");
         ((TextBox)Kentta(lahete, "text_omavastuu")).Text = "5";
         Paina(lahete, "Button_tallennaClick");
-        Odota();
+        Pumppaa();
 
         Lahete tallennettu = ServiceFactory.GetReferralService().haeAsiakkaanLahetteet(a.Asiakas_id)[0];
         Assert.Equal("M54.5", tallennettu.Diagnoosit);
@@ -386,7 +377,7 @@ public class CustomersVisitsTests : IDisposable
         tehdyt.SetItemChecked(0, true);
         apu.Vastaa("sulje");
         Paina(kaynti, "Button_tallennaClick");
-        Odota();
+        Pumppaa();
 
         // The claim form lists it with the visit's cost; the deductible not yet paid (5) is
         // taken off the reimbursement basis (14) before the rate.
@@ -395,7 +386,7 @@ public class CustomersVisitsTests : IDisposable
         selvitys.Show();
         selvitys.liitaAsiakas(a);
         Paina(selvitys, "Button_listaaClick");
-        Odota();
+        Pumppaa();
         Assert.Equal(1, ((DataGridView)Kentta(selvitys, "dataGridView1")).Rows.Count);
         Assert.Equal("55,00", ((Label)Kentta(selvitys, "label_kustannusYhtMaara")).Text);
         Assert.Equal(((14 - 5) * (double)Settings.Korvausprosentti).ToString("f2"), ((Label)Kentta(selvitys, "label_korvausMaara")).Text);
@@ -412,14 +403,14 @@ public class CustomersVisitsTests : IDisposable
         AsiakasryhmaForm ryhmat = new AsiakasryhmaForm();
         ryhmat.MdiParent = paaikkuna;
         ryhmat.Show();
-        Odota();
+        Pumppaa();
         ((TextBox)Kentta(ryhmat, "text_nimi")).Text = "Urheilijat";
         Paina(ryhmat, "Button_lisaaClick");
         ListBox lista = (ListBox)Kentta(ryhmat, "listBox1");
         lista.SelectedIndex = lista.FindStringExact("Urheilijat");
         ((TextBox)Kentta(ryhmat, "text_nimi")).Text = "Kilpaurheilijat";
         Paina(ryhmat, "Button_tallennaClick");
-        Odota();
+        Pumppaa();
         Assert.Contains(ServiceFactory.GetCustomerGroupService().annaKaikki(), r => r.Nimi == "Kilpaurheilijat");
         Assert.DoesNotContain(ServiceFactory.GetCustomerGroupService().annaKaikki(), r => r.Nimi == "Urheilijat");
         ryhmat.Close();
@@ -431,10 +422,10 @@ public class CustomersVisitsTests : IDisposable
         Toimenpiteetlomake lomake = new Toimenpiteetlomake();
         lomake.MdiParent = paaikkuna;
         lomake.Show();
-        Odota();
+        Pumppaa();
         apu.Vastaa("kylla");
         Paina(lomake, "Button_tuoVakiotClick");
-        Odota();
+        Pumppaa();
         Assert.Contains(ServiceFactory.annaToimenpideDAO().annaKaikki(), t => t.Koodi == "FT05" && t.Korvaus == 8);
 
         ListBox lista = (ListBox)Kentta(lomake, "listBox1");
@@ -463,7 +454,7 @@ public class CustomersVisitsTests : IDisposable
         taulukko.EditingControl.Text = "Soita asiakkaalle";
         taulukko.EndEdit();
         Paina(muistio, "Button_tallennaClick");
-        Odota();
+        Pumppaa();
 
         DataTable luettu = ServiceFactory.annaMuistioDAO().lueMuistio();
         Assert.Contains(luettu.Rows.Cast<DataRow>(), r => ((MuistionSolu)r["Tehtävä"]).Arvo == "Soita asiakkaalle");
@@ -484,7 +475,7 @@ public class CustomersVisitsTests : IDisposable
         CustomerForm kortti = new CustomerForm();
         kortti.MdiParent = paaikkuna;
         kortti.OpenExistingCustomer(a);
-        Odota();
+        Pumppaa();
         ((CheckBox)Kentta(kortti, "check_tulosta_kaynnit")).Checked = true;
         ((CheckBox)Kentta(kortti, "check_kaynti_lisatiedot1")).Checked = true;
         Assert.True(Tulosta(kortti, "tulostaKorttiSivu") > 1);
@@ -507,7 +498,7 @@ public class CustomersVisitsTests : IDisposable
         CustomerForm kortti = new CustomerForm();
         kortti.MdiParent = paaikkuna;
         kortti.OpenExistingCustomer(a);
-        Odota();
+        Pumppaa();
         ((CheckBox)Kentta(kortti, "check_tulosta_kaynnit")).Checked = true;
         ((CheckBox)Kentta(kortti, "check_kaynti_lisatiedot1")).Checked = true;
         List<string> tekstit = InvoicingTests.sivunTekstit(InvoicingTests.tulostimelle(e => LomakeApu.Kutsu(kortti, "tulostaKorttiSivu", null, e)));
@@ -534,7 +525,7 @@ public class CustomersVisitsTests : IDisposable
         {
             ((TextBox)Kentta(haku, "boxi_hakuteksti")).Text = "Massatesti";
             Paina(haku, "Nappula_haeClick");
-            Odota();
+            Pumppaa();
         };
         hae();
         Assert.Equal(2, taulukko.Rows.Count);
@@ -562,7 +553,7 @@ public class CustomersVisitsTests : IDisposable
         // Invoicing the ticked customers makes one invoice of the unbilled line.
         apu.Vastaa("ei");
         Paina(haku, "Button_laskutaClick");
-        Odota();
+        Pumppaa();
         Assert.NotEqual(0, ServiceFactory.GetBillingTransactionService().haeAsiakkaalla(a1.Asiakas_id).Single().Lasku_id);
 
         // Bulk delete and restore of the ticked customers.
@@ -570,7 +561,7 @@ public class CustomersVisitsTests : IDisposable
         Paina(haku, "Button_valitse_kaikkiClick");
         apu.Vastaa("kylla");
         Paina(haku, "Button_poista_asiakkaatClick");
-        Odota();
+        Pumppaa();
         Assert.Equal(1, new CustomerDao().annaAsiakas(a2.Asiakas_id).Poistettu);
         ((CheckBox)Kentta(haku, "check_normaalit")).Checked = false;
         ((CheckBox)Kentta(haku, "check_poistetut")).Checked = true;
@@ -579,7 +570,7 @@ public class CustomersVisitsTests : IDisposable
         Paina(haku, "Button_valitse_kaikkiClick");
         apu.Vastaa("kylla");
         Paina(haku, "ButtonPalautaClick");
-        Odota();
+        Pumppaa();
         Assert.Equal(0, new CustomerDao().annaAsiakas(a2.Asiakas_id).Poistettu);
         haku.Close();
     }
@@ -595,7 +586,7 @@ public class CustomersVisitsTests : IDisposable
         CustomerForm kortti = new CustomerForm();
         kortti.MdiParent = paaikkuna;
         kortti.OpenExistingCustomer(a);
-        Odota();
+        Pumppaa();
         ((TextBox)Kentta(kortti, "boxi_puhelinnumero")).Text = "050 765 4321";
         apu.Vastaa("sulje");
         Paina(kortti, "Nappula_talletaClick");
@@ -609,7 +600,7 @@ public class CustomersVisitsTests : IDisposable
         CustomerForm kortti = new CustomerForm();
         kortti.MdiParent = paaikkuna;
         kortti.OpenExistingCustomer(a);
-        Odota();
+        Pumppaa();
         foreach (string hinta in new[] { "65", "50" })
         {
             apu.Vastaa("kylla", "sulje");
@@ -619,7 +610,7 @@ public class CustomersVisitsTests : IDisposable
             ((ComboBox)Kentta(uusi, "combo_palvelu")).SelectedIndex = 0;
             ((TextBox)Kentta(uusi, "text_hinta")).Text = hinta;
             Paina(uusi, "Button_tallennaClick");
-            Odota();
+            Pumppaa();
         }
         ListBox kaynnit = (ListBox)Kentta(kortti, "boxi_kaynnit");
         Assert.Equal(2, kaynnit.Items.Count);

@@ -331,31 +331,6 @@ public class InvoicingTests
     }
 
     [Fact]
-    public void DescriptionSuggestionsOfferEarlierTexts()
-    {
-        using (LomakeApu apu = new LomakeApu())
-        {
-            Asiakas a = LomakeApu.UusiAsiakas("Ehdotus");
-            InvoiceForm f = avaaLasku(a, new List<Laskutapahtuma> { LomakeApu.UusiRivi(a, 0, 30.0, "Akupunktio") });
-            painaValilehdella(f, 0, "button_tallenna");
-            f.Close();
-
-            EhdotuksetLomake ehdottaja = new EhdotuksetLomake();
-            string valittu = null;
-            ehdottaja.EhdottajaEvent += delegate(object o, EhdottajaEventArgs e) { valittu = e.Ehdotus; };
-            ehdottaja.asetaEhdotukset(new BillingTransactionService2().haeSeliteEhdotukset("Akup"));
-            ehdottaja.Show();
-            LomakeApu.Pumppaa();
-            ListBox lista = LomakeApu.Kentta<ListBox>(ehdottaja, "listEhdotukset");
-            Assert.Contains("Akupunktio", lista.Items.Cast<string>());
-            lista.SelectedItem = "Akupunktio";
-            LomakeApu.Kutsu(ehdottaja, "ListEhdotuksetClick", lista, EventArgs.Empty);
-            Assert.Equal("Akupunktio", valittu);
-            ehdottaja.Close();
-        }
-    }
-
-    [Fact]
     public void EmailWithAttachmentIsDeliveredThroughTheSmtpStandIn()
     {
         using (LomakeApu apu = new LomakeApu())

@@ -7,6 +7,7 @@ using System.Reflection;
 using System.Windows.Forms;
 using asiakashallinta;
 using Xunit;
+using static LomakeApu;
 
 // B1-B13: the booking calendar of one site, driven through its own menus, the booking form and
 // the booking search, against the local database. A site, two employees and a service are put
@@ -57,16 +58,6 @@ public class VarauksetTests : IDisposable
         ikkuna.Close();
         ikkuna.Dispose();
         apu.Dispose();
-    }
-
-    private static T Kentta<T>(object olio, string nimi)
-    {
-        return (T)olio.GetType().GetField(nimi, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(olio);
-    }
-
-    private static void Kutsu(object olio, string nimi, params object[] parametrit)
-    {
-        olio.GetType().GetMethod(nimi, BindingFlags.NonPublic | BindingFlags.Instance).Invoke(olio, parametrit);
     }
 
     private DataGridView Ruudukko
