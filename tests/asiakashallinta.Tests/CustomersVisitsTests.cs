@@ -501,7 +501,7 @@ public class CustomersVisitsTests : IDisposable
         Pumppaa();
         ((CheckBox)Kentta(kortti, "check_tulosta_kaynnit")).Checked = true;
         ((CheckBox)Kentta(kortti, "check_kaynti_lisatiedot1")).Checked = true;
-        List<string> tekstit = InvoicingTests.sivunTekstit(InvoicingTests.tulostimelle(e => LomakeApu.Kutsu(kortti, "tulostaKorttiSivu", null, e)));
+        List<string> tekstit = sivunTekstit(tulostimelle(e => Kutsu(kortti, "tulostaKorttiSivu", null, e)));
         Assert.Contains("Hoito tehty", tekstit);
         Assert.Contains("1", tekstit);
         kortti.Close();

@@ -5,8 +5,6 @@ using System.Drawing.Printing;
 using System.Diagnostics;
 using System.IO;
 using System.Linq;
-using System.Runtime.InteropServices;
-using System.Text.RegularExpressions;
 using System.Windows.Forms;
 using asiakashallinta;
 using Xunit;
@@ -168,38 +166,10 @@ public class InvoicingTests
             Asiakas a = LomakeApu.UusiAsiakas("Paperille");
             InvoiceForm f = avaaLasku(a, new List<Laskutapahtuma> { LomakeApu.UusiRivi(a, 0, 62.0, "Fysioterapia") });
             painaValilehdella(f, 0, "button_tallenna");
-            string ps = tulostimelle(e => LomakeApu.Kutsu(f, "tulostaLasku", null, e));
+            string ps = LomakeApu.tulostimelle(e => LomakeApu.Kutsu(f, "tulostaLasku", null, e));
             f.Close();
-            Assert.Contains(laskuAsiakkaalle(a).tulostaViitenumero(), sivunTekstit(ps));
+            Assert.Contains(laskuAsiakkaalle(a).tulostaViitenumero(), LomakeApu.sivunTekstit(ps));
         }
-    }
-
-    [DllImport("gdiplus.dll")]
-    static extern int GdipGetPostScriptGraphicsContext(string tiedosto, int leveys, int korkeus, double dpiX, double dpiY, ref IntPtr grafiikka);
-
-    /// <summary>
-    /// Draws one A4 page onto the surface that Mono's PrintDocument draws on for a CUPS printer
-    /// (libgdiplus's PostScript page, measured in points) and returns the PostScript file.
-    /// </summary>
-    public static string tulostimelle(Action<PrintPageEventArgs> piirra)
-    {
-        string ps = Path.GetTempFileName();
-        IntPtr kahva = IntPtr.Zero;
-        GdipGetPostScriptGraphicsContext(ps, 595, 841, 300, 300, ref kahva);
-        using (Graphics g = Graphics.FromHdc(kahva))
-            piirra(new PrintPageEventArgs(g, new Rectangle(100, 100, 627, 969), new Rectangle(0, 0, 827, 1169), new PageSettings()));
-        return ps;
-    }
-
-    /// <summary>
-    /// The texts on a printed page: each a TJ array of (glyphs) and kerning or one (string) Tj.
-    /// Text wholly off the page or clipped away is not written into the file.
-    /// </summary>
-    public static List<string> sivunTekstit(string ps)
-    {
-        return Regex.Matches(File.ReadAllText(ps), @"\[[^\]]*\]\s*TJ|\([^)]*\)\s*Tj").Cast<Match>()
-            .Select(m => string.Concat(Regex.Matches(m.Value, @"\(([^)]*)\)").Cast<Match>().Select(o => o.Groups[1].Value)))
-            .ToList();
     }
 
     static bool musteella(Bitmap kuva, Rectangle alue)

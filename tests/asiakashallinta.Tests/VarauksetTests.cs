@@ -459,7 +459,7 @@ public class VarauksetTests : IDisposable
             Assert.InRange(tulosta(new Rectangle(0, 50, 827, 10)), 2, 49);
         }
         // On the printer's own page the texts print too: the title and the slots.
-        List<string> tekstit = InvoicingTests.sivunTekstit(InvoicingTests.tulostimelle(e => Kutsu(nakyma, "MyPrintDocument_PrintPage", null, e)));
+        List<string> tekstit = sivunTekstit(tulostimelle(e => Kutsu(nakyma, "MyPrintDocument_PrintPage", null, e)));
         Assert.Contains(Klo("10:00"), tekstit);
     }
 
