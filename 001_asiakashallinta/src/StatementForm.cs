@@ -442,6 +442,7 @@ public class StatementForm : BrivavikForm
 	void tulostaLausunto(object sender, PrintPageEventArgs e)
 	{
 		Graphics g = e.Graphics;
+		AppUtilities.asetaTulostusyksikko(g);
 		//tekstin tulostus
 		checkPrint = richTextBox1.tulosta(checkPrint, richTextBox1.TextLength, e);
 		

@@ -6,6 +6,7 @@ using System.Drawing.Printing;
 using System.IO;
 using System.Linq;
 using System.Reflection;
+using System.Text.RegularExpressions;
 using System.Windows.Forms;
 using asiakashallinta;
 using Xunit;
@@ -319,9 +320,28 @@ public class CustomersVisitsTests : IDisposable
         Pumppaa();
         StatementForm lausunto = Avoin<StatementForm>();
         PrintableRichTextBox teksti = (PrintableRichTextBox)Kentta(lausunto, "richTextBox1");
-        teksti.Text = string.Join(" ", new string[3000]).Replace(" ", "sana ");
+        teksti.Text = string.Join("\n", Enumerable.Range(1, 81).Select(i => "rivi" + i + (i == 2 ? string.Concat(Enumerable.Repeat(" pitkä kappale", 40)) : "")));
+        teksti.Select(0, 5);
+        teksti.SelectionFont = new Font("Arial", 16, FontStyle.Bold);
         typeof(StatementForm).GetField("tyontekija", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(lausunto, terapeutti);
-        Assert.True(Tulosta(lausunto, "tulostaLausunto") > 1);
+        typeof(StatementForm).GetField("sivuNro", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(lausunto, 1);
+        // Every line prints once, over numbered pages, in the editor's fonts; the signature labels at the page's foot.
+        List<string> sivut = new List<string>();
+        for (bool lisaa = true; lisaa; )
+            sivut.Add(tulostimelle(e => { Kutsu(lausunto, "tulostaLausunto", null, e); lisaa = e.HasMorePages; }));
+        Assert.Equal(2, sivut.Count);
+        List<string> tekstit = sivut.SelectMany(p => sivunTekstit(p)).ToList();
+        Assert.All(Enumerable.Range(1, 81), i => Assert.Single(tekstit, t => Regex.IsMatch(t, "^rivi" + i + @"\b")));
+        Assert.Equal(new[] { "1", "2" }, tekstit.Where(t => t == "1" || t == "2"));
+        foreach (string nimi in new[] { "tulostus_paikka", "tulostus_hoitaja", "tulostus_paiva", "tulostus_allekirjoitus" })
+            Assert.Contains(Translator.Translate("Lausuntolomake", nimi), sivunTekstit(sivut[1]).Select(t => Regex.Replace(t, @"\\([0-7]{3})", m => ((char)Convert.ToInt32(m.Groups[1].Value, 8)).ToString())));
+        // The size each text prints in is in the last text matrix before it.
+        Dictionary<string, double> koko = new Dictionary<string, double>();
+        double tm = 0;
+        foreach (Match m in Regex.Matches(File.ReadAllText(sivut[0]), @"(\S+) 0 0 -\S+ \S+ \S+ Tm|\[[^\]]*\]\s*TJ|\([^)]*\)\s*Tj"))
+            if (m.Groups[1].Success) tm = double.Parse(m.Groups[1].Value, System.Globalization.CultureInfo.InvariantCulture);
+            else koko[string.Concat(Regex.Matches(m.Value, @"\(([^)]*)\)").Cast<Match>().Select(o => o.Groups[1].Value))] = tm;
+        Assert.True(koko["rivi1"] > 1.8 * koko["rivi3"]);
         Paina(lausunto, "Button_tallennaClick");
         Pumppaa();
         Assert.Single(ServiceFactory.GetLausuntoDao().haeAsiakkaanLausunnot(a.Asiakas_id));
