@@ -583,6 +583,7 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 	 */
 	public void printDoc_PrintPage(object sender, PrintPageEventArgs e) {
 		Graphics g = e.Graphics;
+		AppUtilities.asetaTulostusyksikko(g);
 		// Rows start below the divider at y 40. Each booking takes six lines of 20, or 120 units,
 		// so 8 bookings span 80 to 1040.
 		int yPosition = 80; // joka sivun alussa

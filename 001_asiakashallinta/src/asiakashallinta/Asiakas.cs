@@ -713,6 +713,7 @@ namespace asiakashallinta {
         public void printDoc_PrintPage(Object sender, PrintPageEventArgs e) {
 
             Graphics img = e.Graphics;
+            AppUtilities.asetaTulostusyksikko(img);
             int rivinKorkeus = 80;
             int valimatka = 20;
             Font otsikkofontti = new Font("Arial", 8, FontStyle.Bold);

@@ -109,14 +109,13 @@ namespace asiakashallinta
 			
 			tulostin.DrawImage(image, 0, 0, e.PageBounds.Width, e.PageBounds.Height);
 			
-			// Set the unit only after the background is drawn. DrawImage uses PageBounds in the
-			// default printer unit (hundredths of an inch) to fill the page. All text coordinates
-			// after this line are millimetres.
-			tulostin.PageUnit = GraphicsUnit.Millimeter;
+			// DrawImage uses PageBounds in hundredths of an inch to fill the page. The text
+			// coordinates below are millimetres, taken to hundredths of an inch by mm.
+			float mm = 100 / 25.4f;
 			
 			Lahete lahete = (Lahete)(comboBox_lahetteet.SelectedItem);
-			tulostin.DrawString(asiakas.Etunimi + " " + asiakas.Sukunimi, font, brush, 20, 63);
-			tulostin.DrawString(asiakas.Teksti5 + "" , font, brush, 157, 63);
+			tulostin.DrawString(asiakas.Etunimi + " " + asiakas.Sukunimi, font, brush, 20 * mm, 63 * mm);
+			tulostin.DrawString(asiakas.Teksti5 + "" , font, brush, 157 * mm, 63 * mm);
 			
 			//lähetteen lääkärin tiedot
 			if(lahete.Laakari_id != 0)
@@ -125,15 +124,15 @@ namespace asiakashallinta
 				Laakari v_lahete = laakarit.annaLaakari(lahete.Laakari_id);
 				
 				string lahete_sv_numero = v_lahete.Sv_numero;
-				tulostin.DrawString(lahete_sv_numero, font, brush, 20, 71);
+				tulostin.DrawString(lahete_sv_numero, font, brush, 20 * mm, 71 * mm);
 				
 				string lahete_laakariNimi = v_lahete.Nimi;
-				tulostin.DrawString(lahete_laakariNimi, font, brush, 55, 71);
+				tulostin.DrawString(lahete_laakariNimi, font, brush, 55 * mm, 71 * mm);
 			}
 			
 			//lähetteen päivämäärä
 			string lahete_date = lahete.Paivamaara.ToShortDateString();
-			tulostin.DrawString(lahete_date, font, brush, 149, 71);
+			tulostin.DrawString(lahete_date, font, brush, 149 * mm, 71 * mm);
 			
 			//asiakkaan tarkastusikä lähetteen päivänä henkilötunnuksesta (ppkkvv-, +, A)
 			string ika = "";
@@ -146,7 +145,7 @@ namespace asiakashallinta
 				if(lahete.Paivamaara.Date < syntynyt.AddYears(vuodet).Date) vuodet--;
 				ika = vuodet.ToString();
 			}
-			tulostin.DrawString(ika, font, brush, 172, 71);
+			tulostin.DrawString(ika, font, brush, 172 * mm, 71 * mm);
 						
 			//toimenpidetaulukon täyttäminen
 			int montakokorivia = 0;
@@ -167,28 +166,28 @@ namespace asiakashallinta
 				PalvelunToimenpide pTpide = rivi.Cells["toimenpide_olio"].Value as PalvelunToimenpide;
 				
 				//käynnin päivämäärä
-				tulostin.DrawString(pTpide.Aikatunniste.ToShortDateString(), font, brush, 20, tmrivinY);
+				tulostin.DrawString(pTpide.Aikatunniste.ToShortDateString(), font, brush, 20 * mm, tmrivinY * mm);
 				//koodi
-				tulostin.DrawString(pTpide.Koodi, font, brush, 45, tmrivinY);
+				tulostin.DrawString(pTpide.Koodi, font, brush, 45 * mm, tmrivinY * mm);
 				//nimi
-				tulostin.DrawString(pTpide.Nimi, font2, brush, 60, tmrivinY);				
+				tulostin.DrawString(pTpide.Nimi, font2, brush, 60 * mm, tmrivinY * mm);				
 				//kustannus
 				kustannusTeksti = ((double)(rivi.Cells["kustannus"].Value)).ToString("f2");
-				tulostin.DrawString(kustannusTeksti, font, brush, 163, tmrivinY);
+				tulostin.DrawString(kustannusTeksti, font, brush, 163 * mm, tmrivinY * mm);
 				//korvaus
 				korvausTeksti = (pTpide.Korvaus).ToString("f2");
-				tulostin.DrawString(korvausTeksti, font, brush, 186, tmrivinY);
+				tulostin.DrawString(korvausTeksti, font, brush, 186 * mm, tmrivinY * mm);
 				
                 tmrivinY = tmrivinY + 8.5f;
 				montakokorivia++;
 			}
 			
 			//kustannusten ja korvausten yhteismäärät
-			tulostin.DrawString(label_kustannusYhtMaara.Text, font, brush, 163, 235);
-			tulostin.DrawString(label_korvausYhtMaara.Text, font, brush, 186, 235);
+			tulostin.DrawString(label_kustannusYhtMaara.Text, font, brush, 163 * mm, 235 * mm);
+			tulostin.DrawString(label_korvausYhtMaara.Text, font, brush, 186 * mm, 235 * mm);
 			
-			tulostin.DrawString(label_omavastuuMaara.Text, font, brush, 163, 248);
-			tulostin.DrawString(label_korvausMaara.Text, font, brush, 186, 248);
+			tulostin.DrawString(label_omavastuuMaara.Text, font, brush, 163 * mm, 248 * mm);
+			tulostin.DrawString(label_korvausMaara.Text, font, brush, 186 * mm, 248 * mm);
 			
 		}
 
@@ -207,20 +206,20 @@ namespace asiakashallinta
 			
 			tulostin.DrawImage(image, 0, 0, e.PageBounds.Width, e.PageBounds.Height);
 			
-			tulostin.PageUnit = GraphicsUnit.Millimeter;
+			float mm = 100 / 25.4f;
 			
 			//asiakkaan henkilötunnus
-			tulostin.DrawString(asiakas.Teksti5,font, brush, 158, 74);
+			tulostin.DrawString(asiakas.Teksti5,font, brush, 158 * mm, 74 * mm);
 			
 			//asiakkaan nimi tulostetaan
 			string nimi = asiakas.Sukunimi + " " + asiakas.Etunimi;
-			tulostin.DrawString(nimi, font, brush, 43, 88);
+			tulostin.DrawString(nimi, font, brush, 43 * mm, 88 * mm);
 				
 			//osoite alkaa 96mm alkaen
 			string osoite = AppUtilities.GetStreetPart(asiakas.Osoite);
 			string kaupunki = AppUtilities.GetPostalAndCityPart(asiakas.Osoite);
 			
-			tulostin.DrawString(osoite, font, brush, 43, 96);
+			tulostin.DrawString(osoite, font, brush, 43 * mm, 96 * mm);
 			
 			// The postal part is split on spaces. The first word goes at 43 mm and the second at
 			// 87 mm, and any further words are not printed. With no space at all, nothing is
@@ -229,18 +228,18 @@ namespace asiakashallinta
 			{
 				string[] kaupunki_ja_postinumero = kaupunki.Split(' ');
 				
-				tulostin.DrawString(kaupunki_ja_postinumero[0], font, brush, 43, 105);
+				tulostin.DrawString(kaupunki_ja_postinumero[0], font, brush, 43 * mm, 105 * mm);
 				if(kaupunki_ja_postinumero.Length > 1)
 				{
-					tulostin.DrawString(kaupunki_ja_postinumero[1], font, brush, 87, 105);
+					tulostin.DrawString(kaupunki_ja_postinumero[1], font, brush, 87 * mm, 105 * mm);
 				}
 			}
 			
 			//puhelinnumero ja sähköposti
 			string puhelin = asiakas.Puhelinnumero;
 			string meili = asiakas.Sahkoposti;
-			tulostin.DrawString(puhelin, font, brush, 43, 113);
-			tulostin.DrawString(meili, font, brush, 87, 113);
+			tulostin.DrawString(puhelin, font, brush, 43 * mm, 113 * mm);
+			tulostin.DrawString(meili, font, brush, 87 * mm, 113 * mm);
 		}
 
 		/// <summary>
@@ -276,6 +275,7 @@ namespace asiakashallinta
 		private void TulostaFysioselvitys(object sender, PrintPageEventArgs e)
 
 		{
+			AppUtilities.asetaTulostusyksikko(e.Graphics);
 			// The claim is always two pages. Setting HasMorePages after page 1 makes PrintDocument
 			// raise PrintPage once more for page 2.
 			if(tulostusSivu == 1)

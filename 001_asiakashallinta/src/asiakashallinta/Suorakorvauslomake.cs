@@ -406,6 +406,7 @@ namespace asiakashallinta
         private void tulostaSuorakorvaus(object sender, System.Drawing.Printing.PrintPageEventArgs e)
         {
             Graphics g = e.Graphics;
+            AppUtilities.asetaTulostusyksikko(g);
             Font myFont = new Font("Arial", 10);
 
             BackupManager decXml = new BackupManager(salausavain);
