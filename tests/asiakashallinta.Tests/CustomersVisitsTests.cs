@@ -393,6 +393,11 @@ public class CustomersVisitsTests : IDisposable
         // The print button starts from page 1; the claim is always two pages.
         typeof(Fysioselvityslomake).GetField("tulostusSivu", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(selvitys, 1);
         Assert.Equal(2, Tulosta(selvitys, "TulostaFysioselvitys"));
+        // On the printer's page the name stands at its millimetres on the form (20 mm, 63 mm).
+        typeof(Fysioselvityslomake).GetField("tulostusSivu", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(selvitys, 1);
+        PointF nimi = tekstinPaikka(tulostimelle(e => Kutsu(selvitys, "TulostaFysioselvitys", null, e)), "Leena Lahetetty");
+        Assert.Equal(20 * 72 / 25.4, nimi.X, 0);
+        Assert.InRange(nimi.Y, 63 * 72 / 25.4, 68 * 72 / 25.4);
         selvitys.Close();
         kortti.Close();
     }

@@ -143,13 +143,14 @@ sealed class LomakeApu : IDisposable
     /// Draws one A4 page onto the surface that Mono's PrintDocument draws on for a CUPS printer
     /// (libgdiplus's PostScript page, measured in points) and returns the PostScript file.
     /// </summary>
-    public static string tulostimelle(Action<PrintPageEventArgs> piirra)
+    public static string tulostimelle(Action<PrintPageEventArgs> piirra, bool vaaka = false)
     {
         string ps = Path.GetTempFileName();
         IntPtr kahva = IntPtr.Zero;
-        GdipGetPostScriptGraphicsContext(ps, 595, 841, 300, 300, ref kahva);
+        Size a4 = vaaka ? new Size(1169, 827) : new Size(827, 1169);
+        GdipGetPostScriptGraphicsContext(ps, a4.Width * 72 / 100, a4.Height * 72 / 100, 300, 300, ref kahva);
         using (Graphics g = Graphics.FromHdc(kahva))
-            piirra(new PrintPageEventArgs(g, new Rectangle(100, 100, 627, 969), new Rectangle(0, 0, 827, 1169), new PageSettings()));
+            piirra(new PrintPageEventArgs(g, new Rectangle(100, 100, a4.Width - 200, a4.Height - 200), new Rectangle(Point.Empty, a4), new PageSettings()));
         return ps;
     }
 
@@ -162,6 +163,24 @@ sealed class LomakeApu : IDisposable
         return Regex.Matches(File.ReadAllText(ps), @"\[[^\]]*\]\s*TJ|\([^)]*\)\s*Tj").Cast<Match>()
             .Select(m => string.Concat(Regex.Matches(m.Value, @"\(([^)]*)\)").Cast<Match>().Select(o => o.Groups[1].Value)))
             .ToList();
+    }
+
+    /// <summary>
+    /// Where the first text of a printed page that starts with the given letters begins: the
+    /// left end of its baseline in points from the page's top left corner; (0, 0) when no such
+    /// text is on the page. Each Tm sets the text origin and font size, each Td moves it in ems.
+    /// </summary>
+    public static PointF tekstinPaikka(string ps, string alku)
+    {
+        float x = 0, y = 0, koko = 0;
+        Func<Group, float> luku = r => float.Parse(r.Value, System.Globalization.CultureInfo.InvariantCulture);
+        foreach (Match m in Regex.Matches(File.ReadAllText(ps), @"(\S+) 0 0 \S+ (\S+) (\S+) Tm|(\S+) (\S+) Td|\[[^\]]*\]\s*TJ|\([^)]*\)\s*Tj"))
+        {
+            if (m.Groups[1].Success) { koko = luku(m.Groups[1]); x = luku(m.Groups[2]); y = luku(m.Groups[3]); }
+            else if (m.Groups[4].Success) { x += koko * luku(m.Groups[4]); y -= koko * luku(m.Groups[5]); }
+            else if (string.Concat(Regex.Matches(m.Value, @"\(([^)]*)\)").Cast<Match>().Select(o => o.Groups[1].Value)).StartsWith(alku)) return new PointF(x, y);
+        }
+        return PointF.Empty;
     }
 
     public void Dispose()

@@ -174,17 +174,17 @@ public class StockKelaStatisticsTests
             Assert.Equal(4242, tallennettu.Tapahtuma_id);
             Assert.DoesNotContain(new SuorakorvausriviLokaaliDAO().annaOdottavat(), r => r.Suorakorvausrivi_id == odottava.Suorakorvausrivi_id);
 
-            // The demo refuses the print button; the page itself is drawn on the form image.
+            // The demo refuses the print button; its page handler prints onto the printer's
+            // landscape page: the page number and the account at their places on the form image.
             LomakeApu.Kentta<Button>(lomake, "button_tulosta").PerformClick();
             Assert.NotEmpty(apu.Viestit);
             typeof(Suorakorvauslomake).GetField("TulostusSivu", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(lomake, 1);
-            using (Bitmap sivu = new Bitmap(1169, 827))
-            using (Graphics g = Graphics.FromImage(sivu))
-            {
-                PrintPageEventArgs e = new PrintPageEventArgs(g, new Rectangle(20, 20, 1129, 787), new Rectangle(0, 0, 1169, 827), new PageSettings());
-                LomakeApu.Kutsu(lomake, "tulostaSuorakorvaus", null, e);
-                Assert.False(e.HasMorePages);
-            }
+            string ps = LomakeApu.tulostimelle(e => { LomakeApu.Kutsu(lomake, "tulostaSuorakorvaus", null, e); Assert.False(e.HasMorePages); }, true);
+            PointF sivu = LomakeApu.tekstinPaikka(ps, "1  /  1"), tili = LomakeApu.tekstinPaikka(ps, Settings.Account1Number);
+            Assert.Equal(0.72 * 1060, sivu.X, 0);
+            Assert.InRange(sivu.Y, 0.72 * 64, 0.72 * 80);
+            Assert.Equal(0.72 * 10, tili.X, 0);
+            Assert.InRange(tili.Y, 0.72 * 203, 0.72 * 219);
             lomake.Close();
         }
     }

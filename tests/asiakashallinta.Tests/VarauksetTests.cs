@@ -403,7 +403,7 @@ public class VarauksetTests : IDisposable
     {
         Asiakas asiakas = new Asiakas { Etunimi = "Hakija", Sukunimi = "Hakuniemi" };
         ServiceFactory.GetCustomerRepository().tallenna(asiakas);
-        Varaus v = Tallenna(tekija1, "15:00", "15:30", x => x.Asiakas_id = asiakas.Asiakas_id);
+        Varaus v = Tallenna(tekija1, "15:00", "15:30", x => { x.Asiakas_id = asiakas.Asiakas_id; x.Palvelu_id = palvelu.Palvelu_id; });
         OpenForms2 haku = new OpenForms2();
         haku.Show();
         Kentta<TextBox>(haku, "boxi_hakuteksti").Text = "hakunie";
@@ -414,6 +414,17 @@ public class VarauksetTests : IDisposable
         DataGridView tulos = Kentta<DataGridView>(haku, "dataGrid_varaus");
         Assert.Equal(v.Varaus_id, (int)tulos.Rows.Cast<DataGridViewRow>().Single().Cells["varaus_id"].Value);
         Assert.Equal("Tiina Terapeutti", tulos.Rows[0].Cells["tyontekijan_nimi"].Value);
+
+        // The licensed prints of the results and of the customer's bookings, on the printer's page:
+        // the page number at the right above the divider (y 40), the booking's first row below it.
+        asiakas.TulostaVaraukset();
+        foreach (string ps in new[] { tulostimelle(e => Kutsu(haku, "printDoc_PrintPage", null, e)), tulostimelle(e => asiakas.printDoc_PrintPage(null, e)) })
+        {
+            PointF sivu = tekstinPaikka(ps, Translator.Translate("Hakulomake", "tulostus_sivu").Trim());
+            Assert.Equal(0.72 * (827 - 80), sivu.X, 0);
+            Assert.InRange(sivu.Y, 0.72 * 20, 0.72 * 40);
+            Assert.InRange(tekstinPaikka(ps, Translator.Translate("Hakulomake", "tulostus_paiva")).Y, 0.72 * 80, 0.72 * 100);
+        }
 
         // The next day's range finds nothing.
         Kentta<DateTimePicker>(haku, "date_alku").Value = maanantai.AddDays(1);
