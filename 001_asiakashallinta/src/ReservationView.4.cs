@@ -483,6 +483,12 @@ public partial class ReservationView : UserControl
         pikavarausPalvelut.SelectedIndex = 0;
     }
 
+    private void PikaVarausValikkoClosed(object sender, ToolStripDropDownClosedEventArgs e)
+    {
+        // Opening the menu focused its text box; the keys go back to the grid.
+        dataGridView_Varaukset.Focus();
+    }
+
     private void DataGridView_TekijatCellMouseEnter(object sender, DataGridViewCellEventArgs e)
     {
         if (e.RowIndex >= 0 && e.ColumnIndex >= 0)

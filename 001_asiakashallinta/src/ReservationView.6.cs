@@ -24,7 +24,7 @@ public partial class ReservationView : UserControl
 		this.tekijaValikko = new System.Windows.Forms.ContextMenuStrip(this.components);
 		this.merkitsePoissaolevaksiToolStripMenuItem = new System.Windows.Forms.ToolStripMenuItem();
 		this.label_asiakaspalvelija = new System.Windows.Forms.Label();
-		this.dataGridView_Varaukset = new System.Windows.Forms.DataGridView();
+		this.dataGridView_Varaukset = new VarausRuudukko();
 		this.label_aika = new System.Windows.Forms.Label();
 		this.nappula_paivita = new System.Windows.Forms.Button();
 		this.dateTimePicker1 = new System.Windows.Forms.DateTimePicker();
@@ -678,6 +678,7 @@ public partial class ReservationView : UserControl
 		this.pikaVarausValikko.Name = "contextMenuStrip1";
 		this.pikaVarausValikko.Size = new System.Drawing.Size(261, 191);
 		this.pikaVarausValikko.Opening += new System.ComponentModel.CancelEventHandler(this.PikaVarausValikkoOpening);
+		this.pikaVarausValikko.Closed += new System.Windows.Forms.ToolStripDropDownClosedEventHandler(this.PikaVarausValikkoClosed);
 		// 
 		// toolStripSeparator5
 		// 

@@ -335,5 +335,17 @@ public partial class ReservationView : UserControl
         valitseKaikkiCellit(e);
     }
 
+    /// <summary>
+    /// Mono's grid moves the selection to the cell under any mouse button; the right button
+    /// leaves it, so that the booking menu acts on the selected slots.
+    /// </summary>
+    private class VarausRuudukko : DataGridView
+    {
+        protected override void OnMouseDown(MouseEventArgs e)
+        {
+            if (e.Button != MouseButtons.Right) base.OnMouseDown(e);
+        }
+    }
+
     #endregion
 }
