@@ -101,6 +101,35 @@ sealed class LomakeApu : IDisposable
         return ehto == null || ehto();
     }
 
+    [DllImport("libX11.so.6")]
+    static extern IntPtr XOpenDisplay(string nimi);
+    [DllImport("libX11.so.6")]
+    static extern int XCloseDisplay(IntPtr naytto);
+    [DllImport("libX11.so.6")]
+    static extern int XFlush(IntPtr naytto);
+    [DllImport("libX11.so.6")]
+    static extern byte XKeysymToKeycode(IntPtr naytto, IntPtr symboli);
+    [DllImport("libXtst.so.6")]
+    static extern int XTestFakeKeyEvent(IntPtr naytto, uint nappain, bool alas, IntPtr viive);
+
+    /// <summary>
+    /// Types small letters and spaces on the X keyboard as a user does: each key goes to the
+    /// control that has the program's keyboard focus, and the window loop runs after it.
+    /// </summary>
+    public static void Nappaile(string teksti)
+    {
+        IntPtr naytto = XOpenDisplay(null);
+        foreach (char merkki in teksti)
+        {
+            uint nappain = XKeysymToKeycode(naytto, (IntPtr)merkki);
+            XTestFakeKeyEvent(naytto, nappain, true, IntPtr.Zero);
+            XTestFakeKeyEvent(naytto, nappain, false, IntPtr.Zero);
+            XFlush(naytto);
+            Pumppaa();
+        }
+        XCloseDisplay(naytto);
+    }
+
     public static Asiakas UusiAsiakas(string sukunimi)
     {
         Asiakas a = new Asiakas();

@@ -508,6 +508,58 @@ public class VarauksetTests : IDisposable
     }
 
     [Fact]
+    public void PikavarauksetKirjoitetaanPerakkainEriAikoihin()
+    {
+        // Typed on the keyboard on one selected slot after another: two are booked from the menu,
+        // the next two closed as Escape closes it.
+        ContextMenuStrip valikko = Kentta<ContextMenuStrip>(nakyma, "pikaVarausValikko");
+        Kentta<ToolStripComboBox>(nakyma, "boxi_liitetaanko_korttiin").SelectedIndex = 0;
+        Ruudukko.Focus();
+        foreach (string aika in new[] { "08:00", "08:30", "09:30", "09:45" })
+        {
+            Valitse(tekija2, aika);
+            Nappaile("liisa laine");
+            Assert.True(valikko.Visible, aika);
+            Assert.Equal("Liisa laine", Kentta<ToolStripTextBox>(nakyma, "pikaVaraus").Text);
+            if (aika.StartsWith("09"))
+                valikko.Close(ToolStripDropDownCloseReason.Keyboard);
+            else
+            {
+                // A click on the item as the menu gets it.
+                Rectangle kohta = Kentta<ToolStripItem>(nakyma, "varaaPikavarausToolStripMenuItem").Bounds;
+                foreach (string tapahtuma in new[] { "OnMouseMove", "OnMouseDown", "OnMouseUp" })
+                    Kutsu(valikko, tapahtuma, new MouseEventArgs(MouseButtons.Left, 1, kohta.X + 5, kohta.Y + 5, 0));
+            }
+            Pumppaa();
+        }
+        Assert.Equal("laine", ServiceFactory.annaAsiakas(Solu(tekija2, "08:00").Asiakas_id).Sukunimi);
+        Assert.Equal("laine", ServiceFactory.annaAsiakas(Solu(tekija2, "08:30").Asiakas_id).Sukunimi);
+    }
+
+    [Fact]
+    public void OikeaPainikeJattaaValitutAjatValikolle()
+    {
+        // A right-click as the grid gets it, inside the selected slots.
+        Action<string> oikea = aika =>
+        {
+            Rectangle solu = Ruudukko.GetCellDisplayRectangle(Sarake(tekija2), Rivi(aika), false);
+            Kutsu(Ruudukko, "OnMouseDown", new MouseEventArgs(MouseButtons.Right, 1, solu.X + 5, solu.Y + 5, 0));
+        };
+        Valitse(tekija2, "11:00", "11:15", "11:30", "11:45");
+        oikea("11:30");
+        Valikosta("varausvalikko_varaa_ruokatauko");
+        Varaus tauko = Solu(tekija2, "11:30");
+        Assert.Equal(maanantai.AddHours(11), tauko.Aika_alkaa);
+        Assert.Equal(maanantai.AddHours(12), tauko.Aika_paattyy);
+
+        Valitse(tekija2, "14:00", "14:15");
+        oikea("14:00");
+        Valikosta("Varausvalikko_varaa_valittuihin");
+        Assert.Equal(Klo("14:00"), Kentta<ComboBox>(AvoinLomake(), "comboBox_alkaa").Text);
+        Assert.Equal(Klo("14:30"), Kentta<ComboBox>(AvoinLomake(), "comboBox_loppuu").Text);
+    }
+
+    [Fact]
     public void MaksetuksiMerkittyVarausVaritetaanMaksetuksi()
     {
         DateTime torstai = maanantai.AddDays(3);
