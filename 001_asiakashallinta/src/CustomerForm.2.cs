@@ -486,7 +486,7 @@ public partial class CustomerForm : BrivavikForm
 				Label[] otsikot = { label_teksti1, label_teksti2, label_teksti3, label_teksti4 };
 				for (int i = 0; i < boksit.Length; i++)
 				{
-					if (boksit[i].Visible && boksit[i].Text.Length > 0)
+					if (Translator.ContainsLanguage("Asiakaslomake", "label_teksti" + (i + 1)) && boksit[i].Text.Length > 0)
 					{
 						y += fontti.GetHeight(e.Graphics) / 2;
 						tulostaTeksti(e, otsikot[i].Text, lihava, ref y);
@@ -498,7 +498,7 @@ public partial class CustomerForm : BrivavikForm
 			{
 				Arvio arvio = asiakasarviot[list_arviot2.SelectedIndex];
 				y += fontti.GetHeight(e.Graphics);
-				tulostaTeksti(e, check_tulosta_arvio.Text + " " + list_arviot2.SelectedItem.ToString(), lihava, ref y);
+				tulostaTeksti(e, Translator.Translate("Arviolomake", "otsikko") + " " + list_arviot2.SelectedItem.ToString(), lihava, ref y);
 				tulostaTeksti(e, label_arvioteksti1.Text + " " + arvio.Teksti1, fontti, ref y);
 				tulostaTeksti(e, label_arvioteksti2.Text + " " + arvio.Teksti2, fontti, ref y);
 				tulostaTeksti(e, label_arvioteksti3.Text + " " + arvio.Teksti3, fontti, ref y);

@@ -493,16 +493,25 @@ public class CustomersVisitsTests : IDisposable
     public void CardPrintShowsItsLinesAndPageNumberOnThePrinter()
     {
         Asiakas a = TallennaAsiakas("Paula", "Paperinen", "");
+        a.Teksti1 = "Lateksiallergia";
+        new CustomerDao().paivita(a);
         ServiceFactory.annaKayntiDAO().tallenna(new Kaynti { Asiakas_id = a.Asiakas_id, Tyontekija_id = terapeutti.Tyontekija_id,
             Palvelu_id = palvelu.Palvelu_id, Paivamaara = DateTime.Now, Teksti1 = "Hoito tehty" });
+        ServiceFactory.CreateEvaluationDao().tallenna(new Arvio { Asiakas_id = a.Asiakas_id, Paivamaara = DateTime.Today, Teksti1 = "Alaselkäkipu" });
         CustomerForm kortti = new CustomerForm();
         kortti.MdiParent = paaikkuna;
         kortti.OpenExistingCustomer(a);
         Pumppaa();
-        ((CheckBox)Kentta(kortti, "check_tulosta_kaynnit")).Checked = true;
-        ((CheckBox)Kentta(kortti, "check_kaynti_lisatiedot1")).Checked = true;
+        // As the user prints: on the print tab, with the extra info and the evaluation ticked.
+        Kentta<TabControl>(kortti, "tabControl1").SelectedTab = Kentta<TabPage>(kortti, "tab_tulostus");
+        Pumppaa();
+        foreach (string tieto in new[] { "check_tulosta_kaynnit", "check_kaynti_lisatiedot1", "check_tulosta_lisatiedot", "check_tulosta_arvio" })
+            ((CheckBox)Kentta(kortti, tieto)).Checked = true;
+        Kentta<ListBox>(kortti, "list_arviot2").SelectedIndex = 0;
         List<string> tekstit = sivunTekstit(tulostimelle(e => Kutsu(kortti, "tulostaKorttiSivu", null, e)));
         Assert.Contains("Hoito tehty", tekstit);
+        Assert.Contains("Lateksiallergia", tekstit);
+        Assert.Contains("Arvio " + DateTime.Today.ToShortDateString(), tekstit);
         Assert.Contains("1", tekstit);
         kortti.Close();
     }
