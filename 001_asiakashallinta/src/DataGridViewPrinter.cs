@@ -79,8 +79,8 @@ public class DataGridViewPrinter
         }
 
         Font fontti = taulukko.DefaultCellStyle.Font ?? taulukko.Font;
-        float otsikonKorkeus = taulukko.ColumnHeadersVisible ? taulukko.ColumnHeadersHeight : 0;
-        if (taulukko.ColumnHeadersVisible)
+        // Sarakeotsikot tulostetaan, vaikka taulukko ei näyttäisi niitä: päivänäkymä kirjoittaa niihin työntekijöiden nimet.
+        float otsikonKorkeus = taulukko.ColumnHeadersHeight;
         {
             float x = x0;
             if (taulukko.RowHeadersVisible)
@@ -141,10 +141,12 @@ public class DataGridViewPrinter
     {
         using (Brush taustaSivellin = new SolidBrush(tausta))
         using (Brush tekstiSivellin = new SolidBrush(tekstinVari))
+        // Kuten ruudulla: liian pitkä teksti katkaistaan "…"-merkkiin eikä jatku solusta puoliksi näkyvälle riville.
+        using (StringFormat muoto = new StringFormat { Trimming = StringTrimming.EllipsisCharacter })
         {
             g.FillRectangle(taustaSivellin, x, y, w, h);
             g.DrawRectangle(Pens.Gray, x, y, w, h);
-            g.DrawString(teksti, fontti, tekstiSivellin, new RectangleF(x + 2, y + 2, w - 4, h - 4));
+            g.DrawString(teksti, fontti, tekstiSivellin, new RectangleF(x + 2, y + 2, w - 4, h - 4), muoto);
         }
     }
 

@@ -32,7 +32,8 @@ public class VarauksetTests : IDisposable
             ServiceFactory.GetToimipisteDAO().tallenna(paikka);
             ServiceFactory.Aukiolot().tallenna(new Aukiolo { Toimipiste_id = paikka.Toimipiste_id });
             tekija1 = new Tyontekija { Etunimi = "Tiina", Sukunimi = "Terapeutti", Toimipiste_id = paikka.Toimipiste_id };
-            tekija2 = new Tyontekija { Etunimi = "Pekka", Sukunimi = "Hieroja", Toimipiste_id = paikka.Toimipiste_id };
+            // A name longer than its column is wide (100 pixels).
+            tekija2 = new Tyontekija { Etunimi = "Pekka", Sukunimi = "Hierojamestari", Toimipiste_id = paikka.Toimipiste_id };
             ServiceFactory.GetEmployeeRepository().tallenna(tekija1);
             ServiceFactory.GetEmployeeRepository().tallenna(tekija2);
             palvelu = new Palvelu { Nimi = "Hieronta 60 min", Kesto = 60, Hinta = 50, Toimipiste_id = paikka.Toimipiste_id };
@@ -458,9 +459,13 @@ public class VarauksetTests : IDisposable
             // Margins that hold not even the title: each page still takes a row, and the print ends.
             Assert.InRange(tulosta(new Rectangle(0, 50, 827, 10)), 2, 49);
         }
-        // On the printer's own page the texts print too: the title and the slots.
+        // On the printer's own page the texts print too: the title, the slots, and over each column its
+        // employee, named by the print button (its dialog cancelled here); a name too long for its cell on one line.
+        Kutsu(nakyma, "Button_tulostaClick", null, EventArgs.Empty);
         List<string> tekstit = sivunTekstit(tulostimelle(e => Kutsu(nakyma, "MyPrintDocument_PrintPage", null, e)));
         Assert.Contains(Klo("10:00"), tekstit);
+        Assert.Contains("Tiina Terapeutti", tekstit);
+        Assert.Contains(tekstit, t => t.StartsWith("Pekka Hierojam"));
     }
 
     [Fact]
