@@ -82,11 +82,15 @@ public class CustomersVisitsTests : IDisposable
         return sivut;
     }
 
-    CustomerForm UusiKortti()
+    /// <summary>The customer card as the program opens it: a new one, or the given customer's.</summary>
+    CustomerForm Kortti(Asiakas a = null)
     {
         CustomerForm kortti = new CustomerForm();
         kortti.MdiParent = paaikkuna;
-        kortti.OpenNew();
+        if (a == null)
+            kortti.OpenNew();
+        else
+            kortti.OpenExistingCustomer(a);
         Pumppaa();
         return kortti;
     }
@@ -107,7 +111,7 @@ public class CustomersVisitsTests : IDisposable
     [Fact]
     public void NewCustomerIsSavedAndFoundAgainInTheSearch()
     {
-        CustomerForm kortti = UusiKortti();
+        CustomerForm kortti = Kortti();
         ((TextBox)Kentta(kortti, "boxi_etunimi")).Text = "Aino";
         ((TextBox)Kentta(kortti, "boxi_sukunimi")).Text = "Hakulainen";
         ((TextBox)Kentta(kortti, "boxi_puhelinnumero")).Text = "040 123 4567";
@@ -132,7 +136,7 @@ public class CustomersVisitsTests : IDisposable
     public void MissingNamesAndAUsedPersonalIdAreRefused()
     {
         TallennaAsiakas("Ville", "Vanha", "121270-111H");
-        CustomerForm kortti = UusiKortti();
+        CustomerForm kortti = Kortti();
         ((TextBox)Kentta(kortti, "boxi_sukunimi")).Text = "Nimeton";
         Paina(kortti, "Nappula_talletaClick");
         Pumppaa();
@@ -152,7 +156,7 @@ public class CustomersVisitsTests : IDisposable
     public void SuggestionsWhileTypingListSimilarCustomers()
     {
         TallennaAsiakas("Ennustettava", "Esimerkki", "");
-        CustomerForm kortti = UusiKortti();
+        CustomerForm kortti = Kortti();
         ((TextBox)Kentta(kortti, "boxi_etunimi")).Text = "Ennust";
         Pumppaa();
         ListBox ehdotukset = (ListBox)Kentta(kortti, "boxi_asiakaslista");
@@ -171,19 +175,13 @@ public class CustomersVisitsTests : IDisposable
     public void CustomerIsDeletedAndRestoredFromTheCard()
     {
         Asiakas a = TallennaAsiakas("Poistuva", "Poistola", "");
-        CustomerForm kortti = new CustomerForm();
-        kortti.MdiParent = paaikkuna;
-        kortti.OpenExistingCustomer(a);
-        Pumppaa();
+        CustomerForm kortti = Kortti(a);
         apu.Vastaa("kylla");
         Paina(kortti, "Nappula_poistaClick");
         Pumppaa();
         Assert.Equal(1, new CustomerDao().annaAsiakas(a.Asiakas_id).Poistettu);
 
-        kortti = new CustomerForm();
-        kortti.MdiParent = paaikkuna;
-        kortti.OpenExistingCustomer(new CustomerDao().annaAsiakas(a.Asiakas_id));
-        Pumppaa();
+        kortti = Kortti(new CustomerDao().annaAsiakas(a.Asiakas_id));
         Assert.Equal(Translator.Translate("Asiakaslomake", "button_palauta"), ((Button)Kentta(kortti, "nappula_tallenna")).Text);
         apu.Vastaa("sulje");
         Paina(kortti, "Nappula_talletaClick");
@@ -199,7 +197,7 @@ public class CustomersVisitsTests : IDisposable
             TallennaAsiakas("Demo", "Rajatesti", "");
         try
         {
-            CustomerForm kortti = UusiKortti();
+            CustomerForm kortti = Kortti();
             ((TextBox)Kentta(kortti, "boxi_etunimi")).Text = "Yksi";
             ((TextBox)Kentta(kortti, "boxi_sukunimi")).Text = "Liikaa";
             // The limit is told in a plain MessageBox, which the helper closes.
@@ -302,10 +300,7 @@ public class CustomersVisitsTests : IDisposable
     public void EvaluationAndStatementAreSavedFromTheCardAndTheStatementPrints()
     {
         Asiakas a = TallennaAsiakas("Arvo", "Arvioitava", "");
-        CustomerForm kortti = new CustomerForm();
-        kortti.MdiParent = paaikkuna;
-        kortti.OpenExistingCustomer(a);
-        Pumppaa();
+        CustomerForm kortti = Kortti(a);
 
         Paina(kortti, "Button_lisaa_arvioClick");
         Pumppaa();
@@ -334,14 +329,9 @@ public class CustomersVisitsTests : IDisposable
         Assert.All(Enumerable.Range(1, 81), i => Assert.Single(tekstit, t => Regex.IsMatch(t, "^rivi" + i + @"\b")));
         Assert.Equal(new[] { "1", "2" }, tekstit.Where(t => t == "1" || t == "2"));
         foreach (string nimi in new[] { "tulostus_paikka", "tulostus_hoitaja", "tulostus_paiva", "tulostus_allekirjoitus" })
-            Assert.Contains(Translator.Translate("Lausuntolomake", nimi), sivunTekstit(sivut[1]).Select(t => Regex.Replace(t, @"\\([0-7]{3})", m => ((char)Convert.ToInt32(m.Groups[1].Value, 8)).ToString())));
-        // The size each text prints in is in the last text matrix before it.
-        Dictionary<string, double> koko = new Dictionary<string, double>();
-        double tm = 0;
-        foreach (Match m in Regex.Matches(File.ReadAllText(sivut[0]), @"(\S+) 0 0 -\S+ \S+ \S+ Tm|\[[^\]]*\]\s*TJ|\([^)]*\)\s*Tj"))
-            if (m.Groups[1].Success) tm = double.Parse(m.Groups[1].Value, System.Globalization.CultureInfo.InvariantCulture);
-            else koko[string.Concat(Regex.Matches(m.Value, @"\(([^)]*)\)").Cast<Match>().Select(o => o.Groups[1].Value))] = tm;
-        Assert.True(koko["rivi1"] > 1.8 * koko["rivi3"]);
+            Assert.Contains(Translator.Translate("Lausuntolomake", nimi), sivunTekstit(sivut[1]));
+        Func<string, float> koko = teksti => sivunTekstitPaikoin(sivut[0]).First(t => t.Item1 == teksti).Item3;
+        Assert.True(koko("rivi1") > 1.8 * koko("rivi3"));
         Paina(lausunto, "Button_tallennaClick");
         Pumppaa();
         Assert.Single(ServiceFactory.GetLausuntoDao().haeAsiakkaanLausunnot(a.Asiakas_id));
@@ -354,10 +344,7 @@ public class CustomersVisitsTests : IDisposable
         Asiakas a = TallennaAsiakas("Leena", "Lahetetty", "");
         Toimenpide t = new Toimenpide(); t.Koodi = "FT02"; t.Nimi = "Fysioterapia 45 min"; t.Korvaus = 14;
         ServiceFactory.annaToimenpideDAO().tallenna(t);
-        CustomerForm kortti = new CustomerForm();
-        kortti.MdiParent = paaikkuna;
-        kortti.OpenExistingCustomer(a);
-        Pumppaa();
+        CustomerForm kortti = Kortti(a);
 
         DispatchForm lahete = new DispatchForm(kortti, a, null);
         lahete.MdiParent = paaikkuna;
@@ -497,10 +484,7 @@ public class CustomersVisitsTests : IDisposable
             k.Paivamaara = DateTime.Now.AddDays(-i); k.Teksti1 = "Hoito " + i;
             ServiceFactory.annaKayntiDAO().tallenna(k);
         }
-        CustomerForm kortti = new CustomerForm();
-        kortti.MdiParent = paaikkuna;
-        kortti.OpenExistingCustomer(a);
-        Pumppaa();
+        CustomerForm kortti = Kortti(a);
         ((CheckBox)Kentta(kortti, "check_tulosta_kaynnit")).Checked = true;
         ((CheckBox)Kentta(kortti, "check_kaynti_lisatiedot1")).Checked = true;
         Assert.True(Tulosta(kortti, "tulostaKorttiSivu") > 1);
@@ -523,10 +507,7 @@ public class CustomersVisitsTests : IDisposable
         ServiceFactory.annaKayntiDAO().tallenna(new Kaynti { Asiakas_id = a.Asiakas_id, Tyontekija_id = terapeutti.Tyontekija_id,
             Palvelu_id = palvelu.Palvelu_id, Paivamaara = DateTime.Now, Teksti1 = "Hoito tehty" });
         ServiceFactory.CreateEvaluationDao().tallenna(new Arvio { Asiakas_id = a.Asiakas_id, Paivamaara = DateTime.Today, Teksti1 = "Alaselkäkipu" });
-        CustomerForm kortti = new CustomerForm();
-        kortti.MdiParent = paaikkuna;
-        kortti.OpenExistingCustomer(a);
-        Pumppaa();
+        CustomerForm kortti = Kortti(a);
         // As the user prints: on the print tab, with the extra info and the evaluation ticked.
         Kentta<TabControl>(kortti, "tabControl1").SelectedTab = Kentta<TabPage>(kortti, "tab_tulostus");
         Pumppaa();
@@ -617,10 +598,7 @@ public class CustomersVisitsTests : IDisposable
         Asiakas a = TallennaAsiakas("Liisa", "Ryhmalainen", "");
         a.Luku2 = ryhma.Asiakasryhma_id;
         new CustomerDao().paivita(a);
-        CustomerForm kortti = new CustomerForm();
-        kortti.MdiParent = paaikkuna;
-        kortti.OpenExistingCustomer(a);
-        Pumppaa();
+        CustomerForm kortti = Kortti(a);
         ((TextBox)Kentta(kortti, "boxi_puhelinnumero")).Text = "050 765 4321";
         apu.Vastaa("sulje");
         Paina(kortti, "Nappula_talletaClick");
@@ -631,10 +609,7 @@ public class CustomersVisitsTests : IDisposable
     public void VisitsFromTheCardShowThereAndStayBilledAtTheirLastPrice()
     {
         Asiakas a = TallennaAsiakas("Veikko", "Veloitettava", "");
-        CustomerForm kortti = new CustomerForm();
-        kortti.MdiParent = paaikkuna;
-        kortti.OpenExistingCustomer(a);
-        Pumppaa();
+        CustomerForm kortti = Kortti(a);
         foreach (string hinta in new[] { "65", "50" })
         {
             apu.Vastaa("kylla", "sulje");

@@ -184,32 +184,46 @@ sealed class LomakeApu : IDisposable
     }
 
     /// <summary>
-    /// The texts on a printed page: each a TJ array of (glyphs) and kerning or one (string) Tj.
-    /// Text wholly off the page or clipped away is not written into the file.
+    /// The texts on a printed page: each a TJ array of (glyphs) and kerning or one (string) Tj,
+    /// its octal escapes read as Latin-1. Text wholly off the page or clipped away is not written
+    /// into the file.
     /// </summary>
     public static List<string> sivunTekstit(string ps)
     {
-        return Regex.Matches(File.ReadAllText(ps), @"\[[^\]]*\]\s*TJ|\([^)]*\)\s*Tj").Cast<Match>()
-            .Select(m => string.Concat(Regex.Matches(m.Value, @"\(([^)]*)\)").Cast<Match>().Select(o => o.Groups[1].Value)))
-            .ToList();
+        return sivunTekstitPaikoin(ps).Select(t => t.Item1).ToList();
     }
 
     /// <summary>
-    /// Where the first text of a printed page that starts with the given letters begins: the
-    /// left end of its baseline in points from the page's top left corner; (0, 0) when no such
-    /// text is on the page. Each Tm sets the text origin and font size, each Td moves it in ems.
+    /// Where the first text of a printed page that starts with the given letters begins; (0, 0)
+    /// when no such text is on the page.
     /// </summary>
     public static PointF tekstinPaikka(string ps, string alku)
     {
+        return sivunTekstitPaikoin(ps).Where(t => t.Item1.StartsWith(alku)).Select(t => t.Item2).FirstOrDefault();
+    }
+
+    /// <summary>
+    /// The texts of a printed page, each with the left end of its baseline in points from the
+    /// page's top left corner and its font size in points. Each Tm sets the text origin and font
+    /// size, each Td moves it in ems.
+    /// </summary>
+    public static List<Tuple<string, PointF, float>> sivunTekstitPaikoin(string ps)
+    {
+        List<Tuple<string, PointF, float>> tekstit = new List<Tuple<string, PointF, float>>();
         float x = 0, y = 0, koko = 0;
         Func<Group, float> luku = r => float.Parse(r.Value, System.Globalization.CultureInfo.InvariantCulture);
         foreach (Match m in Regex.Matches(File.ReadAllText(ps), @"(\S+) 0 0 \S+ (\S+) (\S+) Tm|(\S+) (\S+) Td|\[[^\]]*\]\s*TJ|\([^)]*\)\s*Tj"))
         {
             if (m.Groups[1].Success) { koko = luku(m.Groups[1]); x = luku(m.Groups[2]); y = luku(m.Groups[3]); }
             else if (m.Groups[4].Success) { x += koko * luku(m.Groups[4]); y -= koko * luku(m.Groups[5]); }
-            else if (string.Concat(Regex.Matches(m.Value, @"\(([^)]*)\)").Cast<Match>().Select(o => o.Groups[1].Value)).StartsWith(alku)) return new PointF(x, y);
+            else
+            {
+                string teksti = string.Concat(Regex.Matches(m.Value, @"\(([^)]*)\)").Cast<Match>().Select(o => o.Groups[1].Value));
+                teksti = Regex.Replace(teksti, @"\\([0-7]{3})", o => ((char)Convert.ToInt32(o.Groups[1].Value, 8)).ToString());
+                tekstit.Add(Tuple.Create(teksti, new PointF(x, y), koko));
+            }
         }
-        return PointF.Empty;
+        return tekstit;
     }
 
     public void Dispose()
