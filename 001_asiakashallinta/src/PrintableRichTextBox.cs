@@ -46,8 +46,13 @@ public class PrintableRichTextBox : RichTextBox
 				int sana = j;
 				while (sana < loppu && teksti[sana] != '\n' && teksti[sana] != ' ')
 					sana++;
-				if (j > alku && piirra(alku, sana, -1, e) > e.MarginBounds.Width)
+				if (piirra(alku, sana, -1, e) > e.MarginBounds.Width)
+				{
+					// Marginaaleja leveämpi sana katkaistaan riveille merkki kerrallaan.
+					if (j == alku)
+						for (j = alku + 1; piirra(alku, j + 1, -1, e) <= e.MarginBounds.Width; j++) ;
 					break;
+				}
 				while (sana < loppu && teksti[sana] == ' ')
 					sana++;
 				j = sana;

@@ -192,8 +192,9 @@ public class StatementForm : BrivavikForm
 		yhteisetAlustukset();
 		
 		dateTimePicker1.Value = laus.Paivamaara;
-		// Statements are stored as RTF, so formatting survives a save and reload.
-		richTextBox1.Rtf = laus.Isoteksti1;
+		// Statements are stored as RTF, so formatting survives a save and reload. Mono drops the
+		// fonts of RTF given before the form loads, so the text is set on Load.
+		Load += delegate { richTextBox1.Rtf = laus.Isoteksti1; };
 		// Selects the stored employee. If that employee is deleted or missing, nothing is
 		// selected, and save and print return early.
 		for (int i = 0; i < tekijat.Count; i++)

@@ -339,6 +339,66 @@ public class CustomersVisitsTests : IDisposable
     }
 
     [Fact]
+    public void SavedStatementReopensWithItsFontsAndKeepsThemWhenSavedAgain()
+    {
+        Asiakas a = TallennaAsiakas("Fontti", "Lausuttava", "");
+        CustomerForm kortti = Kortti(a);
+        Paina(kortti, "Button_lausunto_uusiClick");
+        Pumppaa();
+        PrintableRichTextBox teksti = (PrintableRichTextBox)Kentta(Avoin<StatementForm>(), "richTextBox1");
+        teksti.Text = "Otsikko\nkursiivi";
+        teksti.Select(0, 7);
+        teksti.SelectionFont = new Font("DejaVu Serif", 18, FontStyle.Bold);
+        teksti.Select(8, 8);
+        teksti.SelectionFont = new Font("DejaVu Sans", 10, FontStyle.Italic);
+        Paina(Avoin<StatementForm>(), "Button_tallennaClick");
+        Pumppaa();
+        // Avaa lausunto shows the fonts; saving from there, untouched, stores them again.
+        for (int kerta = 0; kerta < 2; kerta++)
+        {
+            Paina(kortti, "Button_lausunto_avaaClick");
+            Pumppaa();
+            teksti = (PrintableRichTextBox)Kentta(Avoin<StatementForm>(), "richTextBox1");
+            teksti.Select(0, 1);
+            Assert.Equal(new Font("DejaVu Serif", 18, FontStyle.Bold), teksti.SelectionFont);
+            teksti.Select(8, 1);
+            Assert.Equal(new Font("DejaVu Sans", 10, FontStyle.Italic), teksti.SelectionFont);
+            Paina(Avoin<StatementForm>(), "Button_tallennaClick");
+            Pumppaa();
+        }
+        Assert.Contains(@"\fs36\b Otsikko", ServiceFactory.GetLausuntoDao().haeAsiakkaanLausunnot(a.Asiakas_id)[0].Isoteksti1);
+        kortti.Close();
+    }
+
+    [Fact]
+    public void AStatementWordWiderThanTheLinePrintsWholeOverLinesWithinTheMargins()
+    {
+        CustomerForm kortti = Kortti(TallennaAsiakas("Pitka", "Osoite", ""));
+        Paina(kortti, "Button_lausunto_uusiClick");
+        Pumppaa();
+        StatementForm lausunto = Avoin<StatementForm>();
+        string osoite = "https://" + string.Concat(Enumerable.Repeat("esimerkki/", 14)) + "loppu";
+        PrintableRichTextBox teksti = (PrintableRichTextBox)Kentta(lausunto, "richTextBox1");
+        teksti.Text = "Katso " + osoite;
+        teksti.Select(6, 1);
+        FontFamily perhe = teksti.SelectionFont.FontFamily;
+        typeof(StatementForm).GetField("tyontekija", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(lausunto, terapeutti);
+        List<Tuple<string, PointF, float>> rivit = sivunTekstitPaikoin(tulostimelle(e => Kutsu(lausunto, "tulostaLausunto", null, e)))
+            .SkipWhile(t => t.Item1 != "Katso ").Skip(1).TakeWhile(t => osoite.Contains(t.Item1)).ToList();
+        Assert.Equal(osoite, string.Concat(rivit.Select(t => t.Item1)));
+        Assert.True(rivit.Count > 1);
+        // Each piece starts at the left margin (72 pt) and ends inside the right one (523 pt).
+        using (Bitmap kuva = new Bitmap(1, 1))
+        using (Graphics g = Graphics.FromImage(kuva))
+            foreach (Tuple<string, PointF, float> t in rivit)
+            {
+                Assert.Equal(72, t.Item2.X, 0);
+                Assert.InRange(t.Item2.X + g.MeasureString(t.Item1, new Font(perhe, t.Item3), PointF.Empty, StringFormat.GenericTypographic).Width * 72 / g.DpiX, 72, 523);
+            }
+        kortti.Close();
+    }
+
+    [Fact]
     public void ReferralWithItsDoctorFeedsTheVisitAndTheClaimForm()
     {
         Asiakas a = TallennaAsiakas("Leena", "Lahetetty", "");
