@@ -50,7 +50,11 @@ public class PrintableRichTextBox : RichTextBox
 				{
 					// Marginaaleja leveämpi sana katkaistaan riveille merkki kerrallaan.
 					if (j == alku)
-						for (j = alku + 1; piirra(alku, j + 1, -1, e) <= e.MarginBounds.Width; j++) ;
+					{
+						j = alku + 1;
+						while (piirra(alku, j + 1, -1, e) <= e.MarginBounds.Width)
+							j++;
+					}
 					break;
 				}
 				while (sana < loppu && teksti[sana] == ' ')

@@ -95,6 +95,14 @@ public class CustomersVisitsTests : IDisposable
         return kortti;
     }
 
+    /// <summary>A new statement opened from the card's Lausunnot tab.</summary>
+    static StatementForm UusiLausunto(CustomerForm kortti)
+    {
+        Paina(kortti, "Button_lausunto_uusiClick");
+        Pumppaa();
+        return Avoin<StatementForm>();
+    }
+
     Asiakas TallennaAsiakas(string etunimi, string sukunimi, string hetu)
     {
         Asiakas a = new Asiakas();
@@ -311,10 +319,8 @@ public class CustomersVisitsTests : IDisposable
         Assert.Equal("Alaselkäkipu", ServiceFactory.CreateEvaluationDao().haeAsiakkaanArviot(a.Asiakas_id)[0].Teksti1);
         Assert.Equal("Alaselkäkipu", ((TextBox)Kentta(kortti, "boxi_arvioteksti1")).Text);
 
-        Paina(kortti, "Button_lausunto_uusiClick");
-        Pumppaa();
-        StatementForm lausunto = Avoin<StatementForm>();
-        PrintableRichTextBox teksti = (PrintableRichTextBox)Kentta(lausunto, "richTextBox1");
+        StatementForm lausunto = UusiLausunto(kortti);
+        PrintableRichTextBox teksti = Kentta<PrintableRichTextBox>(lausunto, "richTextBox1");
         teksti.Text = string.Join("\n", Enumerable.Range(1, 81).Select(i => "rivi" + i + (i == 2 ? string.Concat(Enumerable.Repeat(" pitkä kappale", 40)) : "")));
         teksti.Select(0, 5);
         teksti.SelectionFont = new Font("Arial", 16, FontStyle.Bold);
@@ -343,27 +349,27 @@ public class CustomersVisitsTests : IDisposable
     {
         Asiakas a = TallennaAsiakas("Fontti", "Lausuttava", "");
         CustomerForm kortti = Kortti(a);
-        Paina(kortti, "Button_lausunto_uusiClick");
-        Pumppaa();
-        PrintableRichTextBox teksti = (PrintableRichTextBox)Kentta(Avoin<StatementForm>(), "richTextBox1");
+        StatementForm lausunto = UusiLausunto(kortti);
+        PrintableRichTextBox teksti = Kentta<PrintableRichTextBox>(lausunto, "richTextBox1");
         teksti.Text = "Otsikko\nkursiivi";
         teksti.Select(0, 7);
         teksti.SelectionFont = new Font("DejaVu Serif", 18, FontStyle.Bold);
         teksti.Select(8, 8);
         teksti.SelectionFont = new Font("DejaVu Sans", 10, FontStyle.Italic);
-        Paina(Avoin<StatementForm>(), "Button_tallennaClick");
+        Paina(lausunto, "Button_tallennaClick");
         Pumppaa();
         // Avaa lausunto shows the fonts; saving from there, untouched, stores them again.
         for (int kerta = 0; kerta < 2; kerta++)
         {
             Paina(kortti, "Button_lausunto_avaaClick");
             Pumppaa();
-            teksti = (PrintableRichTextBox)Kentta(Avoin<StatementForm>(), "richTextBox1");
+            lausunto = Avoin<StatementForm>();
+            teksti = Kentta<PrintableRichTextBox>(lausunto, "richTextBox1");
             teksti.Select(0, 1);
             Assert.Equal(new Font("DejaVu Serif", 18, FontStyle.Bold), teksti.SelectionFont);
             teksti.Select(8, 1);
             Assert.Equal(new Font("DejaVu Sans", 10, FontStyle.Italic), teksti.SelectionFont);
-            Paina(Avoin<StatementForm>(), "Button_tallennaClick");
+            Paina(lausunto, "Button_tallennaClick");
             Pumppaa();
         }
         Assert.Contains(@"\fs36\b Otsikko", ServiceFactory.GetLausuntoDao().haeAsiakkaanLausunnot(a.Asiakas_id)[0].Isoteksti1);
@@ -374,11 +380,9 @@ public class CustomersVisitsTests : IDisposable
     public void AStatementWordWiderThanTheLinePrintsWholeOverLinesWithinTheMargins()
     {
         CustomerForm kortti = Kortti(TallennaAsiakas("Pitka", "Osoite", ""));
-        Paina(kortti, "Button_lausunto_uusiClick");
-        Pumppaa();
-        StatementForm lausunto = Avoin<StatementForm>();
+        StatementForm lausunto = UusiLausunto(kortti);
         string osoite = "https://" + string.Concat(Enumerable.Repeat("esimerkki/", 14)) + "loppu";
-        PrintableRichTextBox teksti = (PrintableRichTextBox)Kentta(lausunto, "richTextBox1");
+        PrintableRichTextBox teksti = Kentta<PrintableRichTextBox>(lausunto, "richTextBox1");
         teksti.Text = "Katso " + osoite;
         teksti.Select(6, 1);
         FontFamily perhe = teksti.SelectionFont.FontFamily;
