@@ -44,6 +44,10 @@ public class CustomerFormPresenter {
     /// Lähetetiedot-lomake, johon asiakkaan valinta liittyy.
     /// </summary>
     private DispatchForm lahetelomake;
+    /// <summary>
+    /// Onnistuiko viimeisin asiakkaan päivitys tietokantaan.
+    /// </summary>
+    private bool tallennusOnnistui;
 
     /// <summary>
     /// Used for a blank new customer with no linked form, so a save ends with the saved notice and
@@ -232,20 +236,21 @@ public class CustomerFormPresenter {
             // The update runs before any linked form receives the customer, so the linked form
             // only gets a customer that was stored.
             aDAO.paivita(asiakas);
+            tallennusOnnistui = true;
 
             lomake.HideSearchStatus();
 
             // Only the first linked form in this order receives the customer. The constructors set
             // at most one of them, so the order only matters if that changes.
-            if (liittyy != null) {
+            if (!onkoPoisto && liittyy != null) {
                 liittyy.SetCustomer(asiakas);
 
                 lomake.Close();
-            } else if (myyntilomake != null) {
+            } else if (!onkoPoisto && myyntilomake != null) {
                 myyntilomake.SetCustomer(asiakas);
 
                 lomake.Close();
-            } else if (laskulomake != null) {
+            } else if (!onkoPoisto && laskulomake != null) {
                 // The invoice form gets either the payer or the customer, never both, according to
                 // the flag given at construction.
                 if (lasku_maksaja) {
@@ -255,12 +260,12 @@ public class CustomerFormPresenter {
                 }
 
                 lomake.Close();
-            } else if (lahetelomake != null) {
+            } else if (!onkoPoisto && lahetelomake != null) {
                 // The dispatch form always receives the customer as payer.
                 lahetelomake.SetPayer(asiakas);
 
                 lomake.Close();
-            } else if (fysioselvityslomake != null) {
+            } else if (!onkoPoisto && fysioselvityslomake != null) {
                 fysioselvityslomake.liitaAsiakas(asiakas);
 
                 lomake.Close();
@@ -302,7 +307,12 @@ public class CustomerFormPresenter {
             // Deletion is a flag saved through the normal update path, not a removal of the row.
             asiakas.Poistettu = 1;
 
+            tallennusOnnistui = false;
             SaveCustomer(asiakas, true);
+
+            if (!tallennusOnnistui) {
+                return;
+            }
 
             // The search form may not be open, so its list is updated only when an instance
             // exists.
