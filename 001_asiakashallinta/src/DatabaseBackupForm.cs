@@ -45,7 +45,7 @@ public class DatabaseBackupForm : BrivavikForm
         string alkuosa = "asiakashallinta_varmistus_";
         // The date part uses the current culture's short date format, so the default name differs
         // between locales.
-        String tiedostonimi = alkuosa + System.DateTime.Now.ToShortDateString();
+        String tiedostonimi = alkuosa + string.Join("_", System.DateTime.Now.ToShortDateString().Split(Path.GetInvalidFileNameChars()));
 
         /* Sqlite varmistustiedoston oletusnimeksi asetetaan .db */
         if (Settings.SecurityLevel == 0)
@@ -175,16 +175,21 @@ public class DatabaseBackupForm : BrivavikForm
             else
             {
                 // A relative name resolves against the current working directory.
-                // A leftover file with this name makes the copy throw.
+                // A leftover file with this name is overwritten by the copy.
                 string temp = "database_temp.db";
-                System.IO.File.Copy(lahde, temp);
+                System.IO.File.Copy(lahde, temp, true);
 
-                /* Tietokannasta tehdään väliaikainen kopio, joka salataan varmistustiedostoon. */
-                BackupManager salaaja = new BackupManager(Settings.AltUserId + Settings.AltPassword);
-                salaaja.EncryptFile(temp, kohde);
-
-                // Poistetaan väliaikainen tiedosto.
-                System.IO.File.Delete(temp);
+                try
+                {
+                    /* Tietokannasta tehdään väliaikainen kopio, joka salataan varmistustiedostoon. */
+                    BackupManager salaaja = new BackupManager(Settings.AltUserId + Settings.AltPassword);
+                    salaaja.EncryptFile(temp, kohde);
+                }
+                finally
+                {
+                    // Poistetaan väliaikainen tiedosto.
+                    System.IO.File.Delete(temp);
+                }
             }
 
 
