@@ -1,6 +1,7 @@
 using System;
 using System.Collections.Generic;
 using System.Drawing;
+using System.Globalization;
 using System.Windows.Forms;
 using asiakashallinta;
 using Utils.MessageBoxExLib;
@@ -175,12 +176,12 @@ public partial class InvoiceForm : BrivavikForm {
 		DataGridViewRow dgvr = dataGridView1.Rows[e.RowIndex];
 
 		try {
-			// Dots are swapped for commas before parsing, so typed input reads the same whatever
+			// Commas are swapped for dots before invariant parsing, so typed input reads the same whatever
 			// decimal separator the user enters; a value that still fails to parse skips the whole
 			// update through the empty catch.
-			double vklhinta = Convert.ToDouble(Convert.ToString(dgvr.Cells["column_veroton_kplhinta"].Value).Replace('.', ','));
-			double kklhinta = Convert.ToDouble(Convert.ToString(dgvr.Cells["column_verollinen_kplhinta"].Value).Replace('.', ','));
-			double maara = Convert.ToDouble(Convert.ToString(dgvr.Cells["column_maara"].Value).Replace('.', ','));
+			double vklhinta = Convert.ToDouble(Convert.ToString(dgvr.Cells["column_veroton_kplhinta"].Value).Replace(',', '.'), CultureInfo.InvariantCulture);
+			double kklhinta = Convert.ToDouble(Convert.ToString(dgvr.Cells["column_verollinen_kplhinta"].Value).Replace(',', '.'), CultureInfo.InvariantCulture);
+			double maara = Convert.ToDouble(Convert.ToString(dgvr.Cells["column_maara"].Value).Replace(',', '.'), CultureInfo.InvariantCulture);
 			int alv = Convert.ToInt32(dgvr.Cells["column_alv"].Value);
 			int ale = Convert.ToInt32(dgvr.Cells["column_ale_prosentti"].Value);
 
