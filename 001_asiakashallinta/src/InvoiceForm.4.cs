@@ -175,7 +175,7 @@ public partial class InvoiceForm : BrivavikForm
 			teksti += Translator.Translate("Laskulomake","lisatiedot2_vahinkopaiva")+l.Maksu_paiva.ToShortDateString()+"\r\n";
 			teksti += Translator.Translate("Laskulomake","lisatiedot2_vahinkonumero")+l.Vahinko_nro+"\r\n";
 			teksti += Translator.Translate("Laskulomake","lisatiedot2_vakuutusnumero")+l.Vakuutus_nro+"\r\n";
-			Asiakas a = combo_asiakas.Items[combo_asiakas.SelectedIndex] as Asiakas;
+			Asiakas a = combo_asiakas.SelectedItem as Asiakas;
 			// Without an Asiakas the customer name and the Teksti5 line are left out.
 			if (a != null) {
 				teksti += Translator.Translate("Laskulomake","lisatiedot2_asiakas_nimi")+a.ToString()+"\r\n";
@@ -283,6 +283,7 @@ public partial class InvoiceForm : BrivavikForm
 	void DataGridView1EditingControlShowing(object sender, DataGridViewEditingControlShowingEventArgs e)
 	{
 		DataGridViewTextBoxEditingControl dgc = (DataGridViewTextBoxEditingControl)e.Control;
+		dgc.KeyUp -= new KeyEventHandler(this.DataGridView1EditingControlKeyUp);
 		dgc.KeyUp += new KeyEventHandler(this.DataGridView1EditingControlKeyUp);
 	}
 	
