@@ -345,9 +345,10 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 	 */
 	public void poistaPoistettu(Varaus varaus) {
 		// Rows.Find needs a primary key on varaus_id in the bound table. It returns null if the
-		// booking is not listed.
-		DataRow rivi = dataGridiin.Rows.Find(varaus.Varaus_id);
-		dataGridiin.Rows.Remove(rivi);
+		// booking is not listed, and before the first search there is no table at all.
+		DataRow rivi = dataGridiin == null ? null : dataGridiin.Rows.Find(varaus.Varaus_id);
+		if (rivi != null)
+			dataGridiin.Rows.Remove(rivi);
 
 		// poistuu rivin valituksi vuoksi nappuloita ei sammu
 		// joten tehdään se tässä
@@ -615,7 +616,7 @@ public partial class OpenForms2 : BrivavikForm, ILocalizedForm {
 			DateTime aika_paattyy = (DateTime)dataGrid_varaus.Rows[tulostettujaYhteensa].Cells[dataGrid_varaus.Columns["aika_paattyy"].Index].Value;
 			string toimipiste = (string)dataGrid_varaus.Rows[tulostettujaYhteensa].Cells[dataGrid_varaus.Columns["toimipiste"].Index].Value;
 			string tyontekija = (string)dataGrid_varaus.Rows[tulostettujaYhteensa].Cells[dataGrid_varaus.Columns["tyontekijan_nimi"].Index].Value;
-			string asiakas = (string)dataGrid_varaus.Rows[tulostettujaYhteensa].Cells[dataGrid_varaus.Columns["asiakas"].Index].Value;
+			string asiakas = Convert.ToString(dataGrid_varaus.Rows[tulostettujaYhteensa].Cells[dataGrid_varaus.Columns["asiakas"].Index].Value);
 			string palvelu = (string)dataGrid_varaus.Rows[tulostettujaYhteensa].Cells[dataGrid_varaus.Columns["palvelu"].Index].Value;
             
 			// muotoillaan aika stringiksi aikavälin pituuden mukaan
