@@ -91,8 +91,8 @@ public class PoissaoloDao : AbsenceRepository{
     }
 
     /// <summary>
-    /// Matches Alkaa exactly against the given DateTime, so an absence is found only when it starts
-    /// at that exact moment, time of day included.
+    /// Returns the absences whose Alkaa falls on the calendar day of the given DateTime, whatever
+    /// the time of day.
     /// </summary>
     public List<Poissaolo> haePaivanPoissaolot(DateTime paivamaara)
     {
@@ -118,8 +118,9 @@ public class PoissaoloDao : AbsenceRepository{
                 }
             }
             IQuery q = istunto.CreateQuery(
-             "from asiakashallinta.Poissaolo as poissaolo where poissaolo.Alkaa  = ?");
-            q.SetParameter(0, paivamaara, NHibernate.NHibernateUtil.DateTime);
+             "from asiakashallinta.Poissaolo as poissaolo where poissaolo.Alkaa >= ? and poissaolo.Alkaa < ?");
+            q.SetParameter(0, paivamaara.Date, NHibernate.NHibernateUtil.DateTime);
+            q.SetParameter(1, paivamaara.Date.AddDays(1), NHibernate.NHibernateUtil.DateTime);
             poissaolotLista = q.List();
             transaktio.Commit();
         }
