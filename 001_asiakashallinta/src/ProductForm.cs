@@ -52,6 +52,7 @@ public partial class ProductForm : BrivavikForm {
 		catch(Exception ex)
 		{
 			SaleService.ShowError(ex);
+			tuote_lista = new List<Tuote>();
 		}
 		
 		// The index advances only when nothing is removed, because Remove shifts the next item
