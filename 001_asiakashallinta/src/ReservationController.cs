@@ -386,6 +386,7 @@ public class ReservationController
                 {
                     this.lomake.tietoaEiHaeta();
                 }
+                return;
             }
         }
         else
