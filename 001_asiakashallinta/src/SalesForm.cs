@@ -161,6 +161,12 @@ public class SalesForm : BrivavikForm
 		catch (Exception e)
 		{
 			SaleService.ShowError(e);
+			if(tuotteet == null)
+				tuotteet = new List<Tuote>();
+			if(varastot == null)
+				varastot = new List<Varasto>();
+			if(tyontekijat == null)
+				tyontekijat = new List<Tyontekija>();
 		}
 		
 		// Poistetaan lista joltakin poistetut tyontekijat:
@@ -197,7 +203,7 @@ public class SalesForm : BrivavikForm
             {
                 // Non-physical products get an empty stock row at every location, so they can be
                 // sold anywhere without a stored row.
-                if (tuote.Aineellinen != 1)
+                if (tuote.Aineellinen != 1 && tuote.Poistettu != 1)
                 {
                     Varasto v = Varasto.haeVarasto(tp.Toimipiste_id, tuote.Tuote_id, varastot);
                     if (v == null)
