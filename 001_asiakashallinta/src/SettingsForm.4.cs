@@ -428,6 +428,7 @@ public partial class SettingsForm : Form
 			}
 		} 
 		
+		try {
 		System.IO.FileInfo fileInfo = null;
 
 		if(open.ShowDialog()==DialogResult.OK)
@@ -487,9 +488,11 @@ public partial class SettingsForm : Form
 			}
 		} 
 		
+		} finally {
 		if (puskuri != null) {
 			puskuri.FlushEnabled = true;
 		}	
+		}
 		
 		showLogo();
 				
