@@ -376,15 +376,27 @@ public class TableGateway
         else
             transaction = trans;
 
-        using (var command = sqlite_conn.CreateCommand())
+        try
         {
-            command.Transaction = transaction;
-            command.CommandText = sql.ToString();
-            command.ExecuteNonQuery();
-        }
+            using (var command = sqlite_conn.CreateCommand())
+            {
+                command.Transaction = transaction;
+                command.CommandText = sql.ToString();
+                command.ExecuteNonQuery();
+            }
 
-        if (trans == null)
-            transaction.Commit();
+            if (trans == null)
+                transaction.Commit();
+        }
+        catch (Exception)
+        {
+            if (trans == null)
+            {
+                transaction.Dispose();
+                ReleaseConnection();
+            }
+            throw;
+        }
 
         if (trans == null)
         {
@@ -406,11 +418,20 @@ public class TableGateway
         List<int> palautus = new List<int>();
 
         SQLiteTransaction trans = sqlite_conn.BeginTransaction();
-        foreach (DataRow rivi in taulu.Rows)
+        try
         {
-            palautus.Add(Update(rivi, trans));
+            foreach (DataRow rivi in taulu.Rows)
+            {
+                palautus.Add(Update(rivi, trans));
+            }
+            trans.Commit();
         }
-        trans.Commit();
+        catch (Exception)
+        {
+            trans.Dispose();
+            ReleaseConnection();
+            throw;
+        }
         ReleaseConnection();
         return palautus;
     }
@@ -506,6 +527,7 @@ public class TableGateway
             {
                 if (trans == null)
                 {
+                    transaction.Dispose();
                     ReleaseConnection();
                 }
                 if (returnPrimaryKeyAs >= 0 && sqliteEx.ResultCode == SQLiteErrorCode.Constraint)
@@ -541,6 +563,8 @@ public class TableGateway
     {
         int lkm = 0;
         varaaYhteys();
+        try
+        {
         SQLiteCommand mycommand = sqlite_conn.CreateCommand();
         
         string primarykeyColumn = table.PrimaryKey.GetValue(0).ToString();
@@ -553,7 +577,11 @@ public class TableGateway
         
         if (!reader.IsClosed)
             reader.Close();
-        ReleaseConnection();
+        }
+        finally
+        {
+            ReleaseConnection();
+        }
         
         return lkm;
 
