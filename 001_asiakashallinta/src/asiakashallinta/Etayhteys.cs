@@ -211,10 +211,10 @@ namespace asiakashallinta
         /// <param name="data">Datalähetykset byte -tavuna</param>
         private static void KasitteleData(Byte[] data)
         {
-            // The whole buffer is decoded, so the unused tail turns into NUL characters after the
-            // message; a message that fills the buffer can be cut in the middle of a multi-byte
+            // The whole buffer is decoded and the NUL characters of the unused tail are trimmed
+            // off; a message that fills the buffer can be cut in the middle of a multi-byte
             // UTF-8 character.
-            string xmlString = Encoding.UTF8.GetString(data);
+            string xmlString = Encoding.UTF8.GetString(data).TrimEnd('\0');
             string komentokoodi = "";
             Asiakas asiakastiedot = new Asiakas();
 
