@@ -218,10 +218,10 @@ namespace asiakashallinta
             {
                 if (hinta != null && hinta.Trim().Length > 0)
                 {
-                    // A dot becomes a comma, e.g. "12.50" turns into "12,50". Double.Parse then
-                    // reads it with the current culture, so this gives 12.5 under a comma-decimal
-                    // culture.
-                    hinta = hinta.Replace(".", ",");
+                    // A dot or comma becomes the current culture's decimal separator, e.g. "12.50"
+                    // turns into "12,50" under a comma-decimal culture. Double.Parse then reads it
+                    // with the current culture, so this gives 12.5.
+                    hinta = hinta.Replace(".", ",").Replace(",", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator);
 
                     kokonaishinta = Double.Parse(hinta);
                 }
