@@ -120,6 +120,9 @@ namespace asiakashallinta {
                 tapahtumat = tdao.annaKaikki();
                 suoritukset = mdao.annaKaikki();
             } catch (Exception e) {
+                laskut = new List<Lasku>();
+                tapahtumat = new List<Laskutapahtuma>();
+                suoritukset = new List<Maksusuoritus>();
                 log.Error(e.ToString());
                 Huomiolomake huomiolomake = new Huomiolomake(e);
                 huomiolomake.ShowDialog();
