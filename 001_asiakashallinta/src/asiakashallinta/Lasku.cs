@@ -1855,7 +1855,7 @@ namespace asiakashallinta
 
         /// <summary>
         /// The file name has the form Lasku_&lt;number&gt;_&lt;name&gt;_&lt;yyyyMMdd&gt;. Spaces
-        /// become underscores, but other characters in the name are kept as they are.
+        /// and characters not allowed in file names become underscores.
         /// </summary>
         public String annaLaskunTiedostonimi()
         {
@@ -1898,6 +1898,10 @@ namespace asiakashallinta
                 else
                 {
                     asiakasNimi = sahkopostinSaaja.Sukunimi + "_" + sahkopostinSaaja.Etunimi;
+                }
+                foreach (char c in Path.GetInvalidFileNameChars())
+                {
+                    asiakasNimi = asiakasNimi.Replace(c, '_');
                 }
 
                 nimi = "Lasku_" +
