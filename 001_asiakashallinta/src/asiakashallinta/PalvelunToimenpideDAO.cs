@@ -65,13 +65,12 @@ namespace asiakashallinta
                 foreach (Lisapalvelu lp in kaikkiLisapalvelut)
                 {
                     // Tapahtuma_id 0 is excluded, so services without an event are never matched.
-                    // The event type is not checked here, unlike the queries.
-                    if (lp.Tapahtuma_id != 0 && lp.Tapahtuma_id == asiakkaanKaynti.Kaynti_id)
+                    // The event type and deletion of the service are checked here, as in the queries.
+                    if (lp.Tapahtuma_id != 0 && lp.Tapahtuma_id == asiakkaanKaynti.Kaynti_id && lp.Tapahtuma_tyyppi == 1 && lp.Poistettu != 1)
                     {
                         foreach (PalvelunToimenpide pt in kaikkiPTpiteet)
                         {
-                            // An action linked through an extra service is added without checking
-                            // whether that service is deleted.
+                            // An action linked through an undeleted extra service of the visit is added.
                             if (pt.Lisapalvelu_id == lp.Lisapalvelu_id && pt.Poistettu == 0)
                             {
                                 palvelunToimenpiteet.Add(pt);
@@ -81,10 +80,10 @@ namespace asiakashallinta
                 }
 
                 // Direct links to the visit are added after the service-based ones; an action
-                // matching both ways appears twice.
+                // matching both ways appears only once.
                 foreach (PalvelunToimenpide pt in kaikkiPTpiteet)
                 {
-                    if (pt.Kaynti_id == asiakkaanKaynti.Kaynti_id && pt.Poistettu == 0)
+                    if (pt.Kaynti_id == asiakkaanKaynti.Kaynti_id && pt.Poistettu == 0 && !palvelunToimenpiteet.Contains(pt))
                     {
                         palvelunToimenpiteet.Add(pt);
                     }
@@ -94,8 +93,7 @@ namespace asiakashallinta
         }
 
         /// <summary>
-        /// Same set as the in-memory method for a single visit, but done in one query, and deleted
-        /// extra services are excluded here.
+        /// Same set as the in-memory method for a single visit, but done in one query.
         /// </summary>
         public List<PalvelunToimenpide> annaKaynninPalvelunToimenpiteet(int kaynti_id)
         {
