@@ -56,7 +56,7 @@ namespace asiakashallinta
             //Haetaan ensin käynnin lisäpalvelut toimenpiteineen
             foreach (Kaynti k in asiakkaanKaynnit){
                 foreach (Lisapalvelu lp in lisapalvelut){
-                    if (lp.Tapahtuma_id != 0 && lp.Tapahtuma_id == k.Kaynti_id){
+                    if (lp.Tapahtuma_id != 0 && lp.Tapahtuma_id == k.Kaynti_id && lp.Tapahtuma_tyyppi == 1 && lp.Poistettu != 1){
                         foreach (PalvelunToimenpide tpide in palvelunToimenpiteet){
                             if (tpide.Lisapalvelu_id == lp.Lisapalvelu_id && tpide.Poistettu == 0){
                                 asiakkaanToimenpiteetHistoria.Add(tpide);
@@ -66,7 +66,7 @@ namespace asiakashallinta
                 }
                 //Haetaan nyt käyntiin suoraan liitetyt toimenpiteet
                 foreach (PalvelunToimenpide tpide in palvelunToimenpiteet){
-                    if (tpide.Kaynti_id == k.Kaynti_id && tpide.Poistettu == 0){
+                    if (tpide.Kaynti_id == k.Kaynti_id && tpide.Poistettu == 0 && !asiakkaanToimenpiteetHistoria.Contains(tpide)){
                         asiakkaanToimenpiteetHistoria.Add(tpide);
                     }
                 }
