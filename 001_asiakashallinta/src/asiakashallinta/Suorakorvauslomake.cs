@@ -416,9 +416,10 @@ namespace asiakashallinta
             ms.Position = 0;
 
             Image image = Image.FromStream(ms);
-            ms.Close();
 
             g.DrawImage(image, 0, 0, e.PageBounds.Width - 30, e.PageBounds.Height);
+            image.Dispose();
+            ms.Close();
 
             int SivujaYhteensa;
             // One page for up to 19 rows and two pages above that, shown as "page / pages" at the
