@@ -85,7 +85,11 @@ namespace asiakashallinta
 			double korvaus = 0;			
 			if (textBox_korvaus.Text.Trim().Length > 0)
 			{
-				korvaus = Convert.ToDouble(textBox_korvaus.Text.Trim());
+				if (!double.TryParse(textBox_korvaus.Text.Trim(), out korvaus))
+				{
+					textBox_korvaus.Focus();
+					return;
+				}
 			}
 			
 			if (nimi.Length == 0)
@@ -210,7 +214,11 @@ namespace asiakashallinta
 			double korvaus = 0;
 			if (textBox_korvaus.Text.Trim().Length > 0)
 			{
-				korvaus = Convert.ToDouble(textBox_korvaus.Text.Trim());
+				if (!double.TryParse(textBox_korvaus.Text.Trim(), out korvaus))
+				{
+					textBox_korvaus.Focus();
+					return;
+				}
 			}
 			if (nimi.Length == 0)
 			{
