@@ -278,7 +278,7 @@ public partial class DispatchForm : BrivavikForm
 		int kayntiMaara = 0;
 		double omavastuu = 0;
 		if ((text_kaynti_maara.Text.Trim().Length > 0 && !int.TryParse(text_kaynti_maara.Text.Trim(), out kayntiMaara))
-			|| (text_omavastuu.Text.Trim().Length > 0 && !double.TryParse(text_omavastuu.Text.Trim().Replace(".", ","), out omavastuu)))
+			|| (text_omavastuu.Text.Trim().Length > 0 && !double.TryParse(text_omavastuu.Text.Trim().Replace(".", ",").Replace(",", System.Globalization.CultureInfo.CurrentCulture.NumberFormat.NumberDecimalSeparator), out omavastuu)))
 		{
 			MessageBoxEx virhe = ServiceFactory.CreateMessageBox();
 			virhe.Caption = Translator.Translate("Lahetelomake", "virhe_otsikko");
