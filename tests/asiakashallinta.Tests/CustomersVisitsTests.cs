@@ -509,6 +509,11 @@ public class CustomersVisitsTests : IDisposable
         ((TextBox)Kentta(lomake, "textBox_korvaus")).Text = "9,5";
         Paina(lomake, "Button_tallennaClick");
         Assert.Contains(ServiceFactory.annaToimenpideDAO().annaKaikki(), t => t.Koodi == "FT05" && t.Korvaus == 9.5);
+
+        // A sum that is not a number is not saved.
+        ((TextBox)Kentta(lomake, "textBox_korvaus")).Text = "9,5 €";
+        Paina(lomake, "Button_tallennaClick");
+        Assert.Contains(ServiceFactory.annaToimenpideDAO().annaKaikki(), t => t.Koodi == "FT05" && t.Korvaus == 9.5);
         lomake.Close();
     }
 

@@ -83,6 +83,17 @@ public class PaikallinenTietokantaTests
         Assert.Equal("Muutettu", paivitetty.Nimi);
         Assert.True(paivitetty.Aikatunniste >= ennen);
         Assert.Single(dao.haeUudemmat(paivitetty.Aikatunniste.AddSeconds(-1)), x => x.Toimipiste_id == a.Toimipiste_id);
+
+        // A row that already has the server's id is saved again over itself, and the saves after it
+        // are still there once the connection closes, as at the program's end.
+        Toimipiste palvelimelta = new Toimipiste { Toimipiste_id = 5, Nimi = "Palvelimelta" };
+        dao.tallenna(palvelimelta);
+        palvelimelta.Nimi = "Päivitetty";
+        dao.tallenna(palvelimelta);
+        dao.tallenna(new Toimipiste { Nimi = "Seuraava" });
+        TableGateway.CloseConnection();
+        Assert.Equal("Päivitetty", dao.annaKaikki().Single(x => x.Toimipiste_id == 5).Nimi);
+        Assert.Contains(dao.annaKaikki(), x => x.Nimi == "Seuraava");
     }
 
     [Fact]

@@ -125,6 +125,15 @@ public class StockKelaStatisticsTests
             Assert.Equal(myynti.Varastotapa_id, rivi.Tapahtuma_id);
             Assert.Equal(20.0, rivi.Hinta, 3);
 
+            // A service (not a physical product) that is marked deleted is not offered for sale.
+            Tuote poistettu = new Tuote { Nimi = "Poistettu" + t.Nimi, Aineellinen = 0, Poistettu = 1 };
+            new TuoteLokaaliDAO().tallenna(poistettu);
+            SalesForm kassa = new SalesForm(new List<Toimipiste> { tp }, null);
+            kassa.Show();
+            LomakeApu.Pumppaa();
+            Assert.Equal(-1, LomakeApu.Kentta<ComboBox>(kassa, "comboTuote").FindStringExact(poistettu.Nimi));
+            kassa.Close();
+
             StockTransactionsForm loki = new StockTransactionsForm();
             loki.Show();
             LomakeApu.Pumppaa();

@@ -432,6 +432,24 @@ public class VarauksetTests : IDisposable
         Kentta<DateTimePicker>(haku, "date_loppu").Value = maanantai.AddDays(1);
         Kentta<Button>(haku, "nappula_hae").PerformClick();
         Assert.Empty(tulos.Rows.Cast<DataGridViewRow>());
+
+        // A booking without a customer is found by its day and printed like the others.
+        Varaus ilman = Tallenna(tekija1, "16:00", "16:30", x => { x.Aika_alkaa = x.Aika_alkaa.AddDays(21); x.Aika_paattyy = x.Aika_paattyy.AddDays(21); x.Palvelu_id = palvelu.Palvelu_id; });
+        Kentta<TextBox>(haku, "boxi_hakuteksti").Text = "";
+        Kentta<DateTimePicker>(haku, "date_alku").Value = maanantai.AddDays(21);
+        Kentta<DateTimePicker>(haku, "date_loppu").Value = maanantai.AddDays(21);
+        Kentta<Button>(haku, "nappula_hae").PerformClick();
+        Assert.Equal(ilman.Varaus_id, (int)tulos.Rows.Cast<DataGridViewRow>().Single().Cells["varaus_id"].Value);
+        typeof(OpenForms2).GetField("tulostettujaYhteensa", BindingFlags.NonPublic | BindingFlags.Instance).SetValue(haku, 0);
+        Assert.Contains(sivunTekstit(tulostimelle(e => Kutsu(haku, "printDoc_PrintPage", null, e))), s => s.EndsWith(Klo("16:30")));
+
+        // Deleting in the calendar a booking that the search does not list leaves the list as it is.
+        AppContext.Instance.Refresh();
+        Valitse(tekija1, "15:00");
+        apu.Vastaa("kylla");
+        Valikosta("Varausvalikko_poista");
+        Assert.Equal(1, Lue(v.Varaus_id).Poistettu);
+        Assert.Single(tulos.Rows.Cast<DataGridViewRow>());
         haku.Close();
     }
 
