@@ -191,7 +191,9 @@ public class FileTransferTests : IDisposable
         ft.RunningActionsChanged += (s, e) => { lock (changes) changes.Add((FileTransfer.RunningActionsChangedEventArgs)e); };
 
         ActionUploadBlocks upload = ft.uploadBlocks(fileId);
-        Assert.Contains(upload, ft.getRunningActions());
+        // The live list, read under the lock that the client takes when it adds or removes an action.
+        lock (ft.getRunningActions())
+            Assert.Contains(upload, ft.getRunningActions());
         ft.cancelRunningActions(true);
         Assert.Equal((int)Errors.ActionCancelled, upload.GetActionResults().ErrorCode);
         for (int i = 0; i < 100 && ft.getNumberOfRunningActions() > 0; i++)
