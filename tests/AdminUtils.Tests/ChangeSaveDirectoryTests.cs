@@ -4,7 +4,7 @@ using System.IO;
 using Microsoft.Win32;
 using Xunit;
 
-// A1: AdminUtils.exe change_save_directory 0|1|2, run as the administrator (root) would run it.
+// AdminUtils.exe change_save_directory 0|1|2, run as the administrator (root) would run it.
 public class ChangeSaveDirectoryTests
 {
     static readonly string BinDir = AppDomain.CurrentDomain.BaseDirectory.TrimEnd('/', '\\');

@@ -9,7 +9,7 @@ using FileTransferServer;
 using Xunit;
 using Errors = FileTransferCommon.FileTransferException.ErrorCodes;
 
-// F1: the FileTransfer client against the stand-in server on a free loopback port.
+// The FileTransfer client against the stand-in server on a free loopback port.
 public class FileTransferTests : IDisposable
 {
     const int BlockSize = 1000;

@@ -2,7 +2,7 @@ using System.Drawing;
 using System.IO;
 using Xunit;
 
-// The storage under S2: asetukset.cxml written by Settings.Save and read back by Settings.Load;
+// The settings' storage: asetukset.cxml written by Settings.Save and read back by Settings.Load;
 // and the texts of lang/.
 public class AsetuksetJaKaannoksetTests
 {

@@ -5,7 +5,7 @@ using System.Windows.Forms;
 using asiakashallinta;
 using Xunit;
 
-// I8-I10: a statement read from a CSV file or from KTO records, its payments matched to invoices
+// A statement read from a CSV file or from KTO records, its payments matched to invoices
 // and saved.
 public class BankStatementTests
 {

@@ -13,7 +13,7 @@ using Xunit;
 using static LomakeApu;
 
 /// <summary>
-/// Customers, visits and clinical records (jobs C1-C12) on the local database: the forms are
+/// Customers, visits and clinical records on the local database: the forms are
 /// driven through their own handlers with their controls filled in, and every MessageBoxEx
 /// dialog is answered by a timer that presses the named button.
 /// </summary>

@@ -9,7 +9,7 @@ using System.Windows.Forms;
 using asiakashallinta;
 using Xunit;
 
-// I1-I7 and S10: the invoice form, payments, reminders, deletion, printing, the ledger with its
+// The invoice form, payments, reminders, deletion, printing, the ledger with its
 // summary, and e-mail, on the local database.
 public class InvoicingTests
 {

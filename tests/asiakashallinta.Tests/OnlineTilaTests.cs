@@ -5,7 +5,7 @@ using asiakashallinta;
 using MySql.Data.MySqlClient;
 using Xunit;
 
-// S11, online mode, which the licence allows only for licensed installs: these tests begin
+// Online mode, which the licence allows only for licensed installs: these tests begin
 // behind that check and select online mode themselves, against the MariaDB that .ci/run starts
 // on this machine (database asiakashallinta_testi, schema tietokanta/mariadb.sql).
 public class OnlineTilaTests : IDisposable

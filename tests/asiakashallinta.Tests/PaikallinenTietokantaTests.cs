@@ -4,7 +4,7 @@ using System.Linq;
 using asiakashallinta;
 using Xunit;
 
-// S12 and issue 3: the local database, created on first use, through the classes that
+// The local database, created on first use, through the classes that
 // ServiceFactory hands out in demo (offline) mode.
 public class PaikallinenTietokantaTests
 {

@@ -9,7 +9,7 @@ using asiakashallinta;
 using Xunit;
 
 // Start, licence, login, settings, backup, error report, remote listener, update check and the
-// staff forms (jobs S1-S9, T1-T4), driven as a user drives them.
+// staff forms, driven as a user drives them.
 
 public class StartTests : IDisposable
 {

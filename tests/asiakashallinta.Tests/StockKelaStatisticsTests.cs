@@ -7,7 +7,7 @@ using System.Windows.Forms;
 using asiakashallinta;
 using Xunit;
 
-// K1-K6: products, stock entry, selling, reversal, Kela direct-reimbursement claims and statistics.
+// Products, stock entry, selling, reversal, Kela direct-reimbursement claims and statistics.
 public class StockKelaStatisticsTests
 {
     static Tuote uusiTuote(string nimi, string hinta)

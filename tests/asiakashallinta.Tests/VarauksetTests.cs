@@ -9,7 +9,7 @@ using asiakashallinta;
 using Xunit;
 using static LomakeApu;
 
-// B1-B13: the booking calendar of one site, driven through its own menus, the booking form and
+// The booking calendar of one site, driven through its own menus, the booking form and
 // the booking search, against the local database. A site, two employees and a service are put
 // into the database as input.
 public class VarauksetTests : IDisposable
