@@ -462,9 +462,7 @@ public partial class InvoiceForm : BrivavikForm
 		  string tilinro                          = "";
 		  if(combo_tilinro.SelectedIndex >= 0)
 		  {
-		  	string tmp                          = Convert.ToString(combo_tilinro.Items[combo_tilinro.SelectedIndex]).Trim();
-		  	tilinro                             = tmp;
-		  	if(tmp.Equals("")) tilinro          = "";
+		  	tilinro                             = Convert.ToString(combo_tilinro.Items[combo_tilinro.SelectedIndex]).Trim();
 		  } 
 
 		  // An invoice without lines is not saved.

@@ -386,16 +386,16 @@ namespace asiakashallinta
                 Viitenumero = "";
             }
             String v = Viitenumero.Trim();
-            String v18 = "";
+            String ryhmitelty = "";
             for (int i = 1; i <= v.Length; i++)
             {
-                v18 = v18.Insert(0, v.Substring(v.Length - i, 1));
+                ryhmitelty = ryhmitelty.Insert(0, v.Substring(v.Length - i, 1));
                 if ((i % 5) == 0)
                 {
-                    v18 = v18.Insert(0, " ");
+                    ryhmitelty = ryhmitelty.Insert(0, " ");
                 }
             }
-            return v18;
+            return ryhmitelty;
         }
 
         /// <summary>
