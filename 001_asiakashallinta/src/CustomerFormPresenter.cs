@@ -44,10 +44,6 @@ public class CustomerFormPresenter {
     /// Lähetetiedot-lomake, johon asiakkaan valinta liittyy.
     /// </summary>
     private DispatchForm lahetelomake;
-    /// <summary>
-    /// Onnistuiko viimeisin asiakkaan päivitys tietokantaan.
-    /// </summary>
-    private bool tallennusOnnistui;
 
     /// <summary>
     /// Used for a blank new customer with no linked form, so a save ends with the saved notice and
@@ -214,7 +210,8 @@ public class CustomerFormPresenter {
     /// </summary>
     /// <param name="asiakas">Asiakas jonka tiedot tallennetaan.</param>
     /// <param name="onkoPoisto">Onko asiakas poistettu.</param>
-    public void SaveCustomer(Asiakas asiakas, bool onkoPoisto) {
+    /// <returns>Tallentuiko asiakas tietokantaan.</returns>
+    public bool SaveCustomer(Asiakas asiakas, bool onkoPoisto) {
         // Validation is skipped when marking a deletion, so a customer whose fields no longer
         // validate can still be flagged deleted.
         if (!onkoPoisto && !asiakas.validoi()) {
@@ -225,7 +222,7 @@ public class CustomerFormPresenter {
 
             virheilmoitus.Show();
 
-            return;
+            return false;
         }
 
         lomake.ShowSearchStatus();
@@ -236,21 +233,23 @@ public class CustomerFormPresenter {
             // The update runs before any linked form receives the customer, so the linked form
             // only gets a customer that was stored.
             aDAO.paivita(asiakas);
-            tallennusOnnistui = true;
 
             lomake.HideSearchStatus();
 
-            // Only the first linked form in this order receives the customer. The constructors set
-            // at most one of them, so the order only matters if that changes.
-            if (!onkoPoisto && liittyy != null) {
+            // A deleted customer only closes the form. Otherwise only the first linked form in this
+            // order receives the customer. The constructors set at most one of them, so the order
+            // only matters if that changes.
+            if (onkoPoisto) {
+                lomake.Close();
+            } else if (liittyy != null) {
                 liittyy.SetCustomer(asiakas);
 
                 lomake.Close();
-            } else if (!onkoPoisto && myyntilomake != null) {
+            } else if (myyntilomake != null) {
                 myyntilomake.SetCustomer(asiakas);
 
                 lomake.Close();
-            } else if (!onkoPoisto && laskulomake != null) {
+            } else if (laskulomake != null) {
                 // The invoice form gets either the payer or the customer, never both, according to
                 // the flag given at construction.
                 if (lasku_maksaja) {
@@ -260,16 +259,14 @@ public class CustomerFormPresenter {
                 }
 
                 lomake.Close();
-            } else if (!onkoPoisto && lahetelomake != null) {
+            } else if (lahetelomake != null) {
                 // The dispatch form always receives the customer as payer.
                 lahetelomake.SetPayer(asiakas);
 
                 lomake.Close();
-            } else if (!onkoPoisto && fysioselvityslomake != null) {
+            } else if (fysioselvityslomake != null) {
                 fysioselvityslomake.liitaAsiakas(asiakas);
 
-                lomake.Close();
-            } else if (onkoPoisto) {
                 lomake.Close();
             } else {
                 Utils.MessageBoxExLib.MessageBoxEx tallennusilmoitus = ServiceFactory.CreateSavedNoticeBox();
@@ -281,6 +278,7 @@ public class CustomerFormPresenter {
 
                 teeToimintaValinta(vastaus, asiakas);
             }
+            return true;
         } catch (Exception e) {
             // On failure the form stays open with its entered data, so the user can retry the
             // save.
@@ -288,6 +286,7 @@ public class CustomerFormPresenter {
             Huomiolomake huomioLomake = new Huomiolomake(e);
             huomioLomake.ShowDialog();
             lomake.HideSearchStatus();
+            return false;
         }
     }
 
@@ -307,10 +306,7 @@ public class CustomerFormPresenter {
             // Deletion is a flag saved through the normal update path, not a removal of the row.
             asiakas.Poistettu = 1;
 
-            tallennusOnnistui = false;
-            SaveCustomer(asiakas, true);
-
-            if (!tallennusOnnistui) {
+            if (!SaveCustomer(asiakas, true)) {
                 return;
             }
 

@@ -429,69 +429,69 @@ public partial class SettingsForm : Form
 		} 
 		
 		try {
-		System.IO.FileInfo fileInfo = null;
+			System.IO.FileInfo fileInfo = null;
 
-		if(open.ShowDialog()==DialogResult.OK)
-		{
-			fileInfo = new System.IO.FileInfo(@open.FileName);
-		}
-		if (fileInfo != null) {
-			// Files picked through the all files filter are ignored unless their name ends in gif,
-			// jpg or png, ignoring case. The current logo is still reloaded afterwards.
-			if (fileInfo.Name.EndsWith(".gif", StringComparison.OrdinalIgnoreCase)  || fileInfo.Name.EndsWith(".jpg", StringComparison.OrdinalIgnoreCase)  || fileInfo.Name.EndsWith(".png", StringComparison.OrdinalIgnoreCase) ) {
-				// Image.FromFile keeps its file locked until the image is disposed, so the logo is
-				// released before the deletes below, which would otherwise fail silently.
-				pictureBox1.Image = null;
-				if (yrityksenLogo != null) {
-					yrityksenLogo.Dispose();
-					yrityksenLogo = null;
-				}
-			
-				// All three extensions are removed before saving, because showLogo prefers gif,
-				// then png, then jpg, and a leftover file of another type would be shown instead
-				// of the new one.
-				try {
-					System.IO.File.Delete("logo.gif");
-				} catch (Exception) {
-				}
-				 try {
-					System.IO.File.Delete("logo.jpg");
-				} catch (Exception) {
-				}	
-				 try {
-					System.IO.File.Delete("logo.png");
-				} catch (Exception) {
-				}	
-				// The image is loaded from a local copy, so the user's own file is never held
-				// locked by Image.FromFile.
-				try {
-					System.IO.File.Copy(fileInfo.FullName, "tmp" + fileInfo.Extension);
-				} catch (Exception) 
-				{
-				}
-			
-				Image ori = Image.FromFile("tmp" + fileInfo.Extension);
-            	Image thumb = resizeImage(ori, new Size(200, 100));
-            	// The logo keeps the extension of the chosen file, so at most one logo.* exists
-            	// after this.
-            	thumb.Save("logo" + fileInfo.Extension);
-				// ori must be disposed before tmp is deleted, or its file lock makes the delete
-				// fail.
-				ori.Dispose();
-				thumb.Dispose();
-				try {
-					System.IO.File.Delete("tmp" + fileInfo.Extension);
-				} catch (Exception) 
-				{
-				}
-			
+			if(open.ShowDialog()==DialogResult.OK)
+			{
+				fileInfo = new System.IO.FileInfo(@open.FileName);
 			}
-		} 
+			if (fileInfo != null) {
+				// Files picked through the all files filter are ignored unless their name ends in gif,
+				// jpg or png, ignoring case. The current logo is still reloaded afterwards.
+				if (fileInfo.Name.EndsWith(".gif", StringComparison.OrdinalIgnoreCase)  || fileInfo.Name.EndsWith(".jpg", StringComparison.OrdinalIgnoreCase)  || fileInfo.Name.EndsWith(".png", StringComparison.OrdinalIgnoreCase) ) {
+					// Image.FromFile keeps its file locked until the image is disposed, so the logo is
+					// released before the deletes below, which would otherwise fail silently.
+					pictureBox1.Image = null;
+					if (yrityksenLogo != null) {
+						yrityksenLogo.Dispose();
+						yrityksenLogo = null;
+					}
+			
+					// All three extensions are removed before saving, because showLogo prefers gif,
+					// then png, then jpg, and a leftover file of another type would be shown instead
+					// of the new one.
+					try {
+						System.IO.File.Delete("logo.gif");
+					} catch (Exception) {
+					}
+					 try {
+						System.IO.File.Delete("logo.jpg");
+					} catch (Exception) {
+					}	
+					 try {
+						System.IO.File.Delete("logo.png");
+					} catch (Exception) {
+					}	
+					// The image is loaded from a local copy, so the user's own file is never held
+					// locked by Image.FromFile.
+					try {
+						System.IO.File.Copy(fileInfo.FullName, "tmp" + fileInfo.Extension);
+					} catch (Exception) 
+					{
+					}
+			
+					Image ori = Image.FromFile("tmp" + fileInfo.Extension);
+	            	Image thumb = resizeImage(ori, new Size(200, 100));
+	            	// The logo keeps the extension of the chosen file, so at most one logo.* exists
+	            	// after this.
+	            	thumb.Save("logo" + fileInfo.Extension);
+					// ori must be disposed before tmp is deleted, or its file lock makes the delete
+					// fail.
+					ori.Dispose();
+					thumb.Dispose();
+					try {
+						System.IO.File.Delete("tmp" + fileInfo.Extension);
+					} catch (Exception) 
+					{
+					}
+			
+				}
+			} 
 		
 		} finally {
-		if (puskuri != null) {
-			puskuri.FlushEnabled = true;
-		}	
+			if (puskuri != null) {
+				puskuri.FlushEnabled = true;
+			}	
 		}
 		
 		showLogo();

@@ -565,18 +565,18 @@ public class TableGateway
         varaaYhteys();
         try
         {
-        SQLiteCommand mycommand = sqlite_conn.CreateCommand();
+            SQLiteCommand mycommand = sqlite_conn.CreateCommand();
         
-        string primarykeyColumn = table.PrimaryKey.GetValue(0).ToString();
+            string primarykeyColumn = table.PrimaryKey.GetValue(0).ToString();
         
-        mycommand.CommandText = "SELECT count(" + primarykeyColumn + ") as num FROM " + table.TableName + ";";
+            mycommand.CommandText = "SELECT count(" + primarykeyColumn + ") as num FROM " + table.TableName + ";";
       
-        SQLiteDataReader reader = mycommand.ExecuteReader();
-        if (reader.Read())
-            lkm = Convert.ToInt32(reader["num"]);
+            SQLiteDataReader reader = mycommand.ExecuteReader();
+            if (reader.Read())
+                lkm = Convert.ToInt32(reader["num"]);
         
-        if (!reader.IsClosed)
-            reader.Close();
+            if (!reader.IsClosed)
+                reader.Close();
         }
         finally
         {
