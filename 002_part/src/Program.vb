@@ -22,11 +22,11 @@ Friend NotInheritable Class Program
 	
 	Public Shared Sub WriteLog(ByVal txt As String)
 		Try
-			Dim aFile As FileStream = New FileStream("update_log.txt", FileMode.Append)
-			Dim sw As TextWriter = New StreamWriter(aFile)
-			sw.WriteLine(DateTime.Now.ToString("dd.MM.yyyy HH:mm:ss.fff") + " " + txt)
-			sw.Close()
-			aFile.Close()
+			Using aFile As FileStream = New FileStream("update_log.txt", FileMode.Append)
+				Using sw As TextWriter = New StreamWriter(aFile)
+					sw.WriteLine(DateTime.Now.ToString("dd.MM.yyyy HH:mm:ss.fff") + " " + txt)
+				End Using
+			End Using
 		Catch
 		End Try
 	End Sub
