@@ -39,7 +39,7 @@ Public Class UpdateDownloader
 		For Each rivi As String In Me.korjauksien_lista
 			palautus += counter.ToString() + " - " + rivi + vbLf
 			counter += 1
-			If (counter > 25) Then
+			If (counter > 25) AndAlso (counter <= Me.korjauksien_lista.Count) Then
 				palautus += "(luettelo katkaistu pituuden vuoksi)"
 				Exit For
 			End If
@@ -174,6 +174,7 @@ Public Class UpdateDownloader
 			Return False
 		End If
 		Dim value As Int32 = CInt(ndp.GetValue("Install", 0))
+		ndp.Close()
 		If value = 1 Then
 			Return True
 		End If
