@@ -36,7 +36,12 @@ Public Class Pankki
         ' references listed in args(4).
         If args(2) = "tilit" Then
             ' "tilit" needs at least six comma-separated fields in args(3), and "tiliote" needs
-            ' four. A shorter list throws here, outside any Try, so the caller gets no signal.
+            ' four. A shorter list gets the empty failure signal.
+            If (kayttaja.Length < 6) Then
+                PikaLoki("Ei parametreja.")
+                LaitaSanoma()
+                Return ' not enough args
+            End If
             Lataa_tiliote(kayttaja(0), kayttaja(1), kayttaja(2), kayttaja(3), kayttaja(4), kayttaja(5))
             PalautaVastaus()
         ElseIf args(2) = "tiliote" Then
@@ -47,6 +52,11 @@ Public Class Pankki
             End If
             Dim tiliote_params As String = args(4)
             Dim tiliote As String() = tiliote_params.Split(","c)
+            If (kayttaja.Length < 4) Then
+                PikaLoki("Ei parametreja.")
+                LaitaSanoma()
+                Return ' not enough args
+            End If
             Lataa_tiedostopalvelusta(kayttaja(0), kayttaja(1), kayttaja(2), kayttaja(3), tiliote)
             PalautaVastaus()
         Else
