@@ -40,7 +40,7 @@ public class UpdateChecker : FtpClient {
         foreach (string line in uudistukset) {
             val += String.Format("{0} - {1}", jarj, line) + "\n";
             jarj++;
-            if (jarj > 25) {// Paljon muutoksia, katkaistaan ettei tule maton kokoinen popup
+            if (jarj > 25 && jarj <= uudistukset.Count) {// Paljon muutoksia, katkaistaan ettei tule maton kokoinen popup
                 val += "(luettelo katkaistu pituuden vuoksi)";
                 break;
             }
@@ -173,6 +173,7 @@ public class UpdateChecker : FtpClient {
             return false;
         } else {
             int valueAsInt = (int)ndpKey.GetValue("Install", 0);
+            ndpKey.Close();
 
             if (valueAsInt == 1) {
                 return true;
