@@ -101,11 +101,11 @@ Public Class Pankki
     Private Shared Sub PikaLoki(ByVal sanoma As String)
         Try
             ' The relative path puts the log in the current working directory.
-            Dim Log As New System.IO.FileStream("pankki_log.txt", System.IO.FileMode.Append)
-            ' The "s" format gives a sortable local timestamp with no offset.
-            Dim sanoma2 As Byte() = System.Text.Encoding.UTF8.GetBytes(System.DateTime.Now.ToString("s") + ": " + sanoma + vbNewLine)
-            Log.Write(sanoma2, 0, sanoma2.Length)
-            Log.Close()
+            Using Log As New System.IO.FileStream("pankki_log.txt", System.IO.FileMode.Append)
+                ' The "s" format gives a sortable local timestamp with no offset.
+                Dim sanoma2 As Byte() = System.Text.Encoding.UTF8.GetBytes(System.DateTime.Now.ToString("s") + ": " + sanoma + vbNewLine)
+                Log.Write(sanoma2, 0, sanoma2.Length)
+            End Using
         Catch e As Exception
         End Try
     End Sub
