@@ -152,6 +152,15 @@ Public Class PankkiyhteysTests
 	End Sub
 
 	<Fact>
+	Public Sub TooFewUserFieldsSendTheEmptySignal()
+		For Each args As String In {" tilit ua,asiakas,pankki,TITO,ALL", " tiliote ua,asiakas,pankki tiliote_2026_01.txt"}
+			Dim log As String = Nothing
+			Assert.Empty(RunAndReceive(Serial & args, False, log))
+			Assert.Contains("Ei parametreja.", log)
+		Next
+	End Sub
+
+	<Fact>
 	Public Sub UnknownCertificateSendsTheEmptySignal()
 		Dim log As String = Nothing
 		Dim reply As Byte() = RunAndReceive("00ff00ff tilit ua,asiakas,pankki,TITO,ALL,2026-01-01:2026-01-31", False, log)
