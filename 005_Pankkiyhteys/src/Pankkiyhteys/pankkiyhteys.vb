@@ -45,18 +45,13 @@ Public Class Pankki
             Lataa_tiliote(kayttaja(0), kayttaja(1), kayttaja(2), kayttaja(3), kayttaja(4), kayttaja(5))
             PalautaVastaus()
         ElseIf args(2) = "tiliote" Then
-            If (args.Length < 5) Then
+            If (args.Length < 5) OrElse (kayttaja.Length < 4) Then
                 PikaLoki("Ei parametreja.")
                 LaitaSanoma()
                 Return ' not enough args
             End If
             Dim tiliote_params As String = args(4)
             Dim tiliote As String() = tiliote_params.Split(","c)
-            If (kayttaja.Length < 4) Then
-                PikaLoki("Ei parametreja.")
-                LaitaSanoma()
-                Return ' not enough args
-            End If
             Lataa_tiedostopalvelusta(kayttaja(0), kayttaja(1), kayttaja(2), kayttaja(3), tiliote)
             PalautaVastaus()
         Else
