@@ -63,9 +63,9 @@ public class ArvioDao : EvaluationDao {
 				.SetParameter(0, asiakas_id, NHibernateUtil.Int32).List();
 			tx.Commit();
 		} catch (Exception e) {
-			ServiceFactory.ResetSession();
 			if (tx != null)
 				tx.Rollback();
+			ServiceFactory.ResetSession();
 			throw e;
 		} finally {
 			ServiceFactory.CloseSession();

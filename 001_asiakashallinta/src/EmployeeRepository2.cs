@@ -58,10 +58,10 @@ public class EmployeeRepository2 : EmployeeRepository {
             transaction.Commit();
         }
         catch (Exception e) {
-            ServiceFactory.ResetSession();
             if (transaction != null) {
                 transaction.Rollback();
             }
+            ServiceFactory.ResetSession();
             ServiceFactory.CloseSession();
             throw e;
         }

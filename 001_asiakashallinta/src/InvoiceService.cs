@@ -78,12 +78,11 @@ public class InvoiceService : InvoiceRepository
         }
         catch (Exception ex)
         {
-            // The session is closed before Rollback, so Rollback runs against a closed session.
-            ServiceFactory.ResetSession();
             if (transaction != null)
             {
                 transaction.Rollback();
             }
+            ServiceFactory.ResetSession();
             throw ex;
         }
         finally
@@ -149,11 +148,11 @@ public class InvoiceService : InvoiceRepository
         }
         catch (Exception ex)
         {
-            ServiceFactory.ResetSession();
             if (transaction != null)
             {
                 transaction.Rollback();
             }
+            ServiceFactory.ResetSession();
             throw ex;
         }
         finally

@@ -71,11 +71,11 @@ public class KayntiDAO : IKayntiDAO
         }
         catch (Exception e)
         {
-            // The connection is dropped before the rollback is tried; the exception is then
+            // The connection is dropped after the rollback is tried; the exception is then
             // rethrown to the caller.
-            ServiceFactory.ResetSession();
             if (tx != null)
                 tx.Rollback();
+            ServiceFactory.ResetSession();
             throw e;
         }
         finally
@@ -146,9 +146,9 @@ public class KayntiDAO : IKayntiDAO
         }
         catch (Exception e)
         {
-            ServiceFactory.ResetSession();
             if (tx != null)
                 tx.Rollback();
+            ServiceFactory.ResetSession();
             throw e;
         }
         finally
@@ -196,9 +196,9 @@ public class KayntiDAO : IKayntiDAO
         }
         catch (Exception e)
         {
-            ServiceFactory.ResetSession();
             if (tx != null)
                 tx.Rollback();
+            ServiceFactory.ResetSession();
             throw e;
         }
         finally

@@ -66,11 +66,11 @@ public class LisapalveluDAO : IAdditionalServiceManager
         }
         catch (Exception e)
         {
-            // Disconnects, rolls back if a transaction began and rethrows; the session is closed
+            // Rolls back if a transaction began, disconnects and rethrows; the session is closed
             // in finally either way.
-            ServiceFactory.ResetSession();
             if (tx != null)
                 tx.Rollback();
+            ServiceFactory.ResetSession();
             throw e;
         }
         finally

@@ -65,13 +65,13 @@ public class PoissaoloDao : AbsenceRepository{
         }
         catch (Exception e)
         {            
-            // The session factory is renewed before the rollback, and the exception is thrown
+            // The session factory is renewed after the rollback, and the exception is thrown
             // again for the caller to handle.
-            ServiceFactory.ResetSession();
             if (transaktio != null)
             {
                 transaktio.Rollback();
             }            
+            ServiceFactory.ResetSession();
             throw e;
         }
         finally
@@ -126,11 +126,11 @@ public class PoissaoloDao : AbsenceRepository{
         }
         catch (Exception e)
         {            
-            ServiceFactory.ResetSession();
             if (transaktio != null)
             {
                 transaktio.Rollback();
             }            
+            ServiceFactory.ResetSession();
             throw e;
         }
         finally
@@ -184,11 +184,11 @@ public class PoissaoloDao : AbsenceRepository{
         }
         catch (Exception e)
         {            
-            ServiceFactory.ResetSession();
             if (transaktio != null)
             {
                 transaktio.Rollback();
             }            
+            ServiceFactory.ResetSession();
             throw e;
         }
         finally

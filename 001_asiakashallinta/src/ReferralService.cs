@@ -90,10 +90,10 @@ public class ReferralService : IReferralService
         }
         catch (Exception e)
         {
-            // The session is reset before the rollback so that the next call starts from a new
+            // The session is reset after the rollback so that the next call starts from a new
             // session.
-            ServiceFactory.ResetSession();
             if (transaction != null) transaction.Rollback();
+            ServiceFactory.ResetSession();
             throw e;
         }
         finally

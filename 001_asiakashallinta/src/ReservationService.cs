@@ -53,10 +53,10 @@ public class ReservationService : ReservationRepository {
         } catch (Exception e) {
             // The rollback happens only if a transaction was started. The session is closed in
             // finally whether the query succeeds or fails.
-            ServiceFactory.ResetSession();
             if(trans!=null) {
                 trans.Rollback();
             }
+            ServiceFactory.ResetSession();
             throw e;
         } finally {
             ServiceFactory.CloseSession();
@@ -99,10 +99,10 @@ public class ReservationService : ReservationRepository {
                 varaukset.Add(v);
             }
         } catch (Exception e) {
-            ServiceFactory.ResetSession();
             if(trans!=null) {
                 trans.Rollback();
             }
+            ServiceFactory.ResetSession();
             throw e;
         } finally {
             ServiceFactory.CloseSession();
@@ -152,10 +152,10 @@ public class ReservationService : ReservationRepository {
                 varaukset.Add(v);
             }
         } catch (Exception e) {
-            ServiceFactory.ResetSession();
             if(trans!=null) {
                 trans.Rollback();
             }
+            ServiceFactory.ResetSession();
             throw e;
         } finally {
             ServiceFactory.CloseSession();

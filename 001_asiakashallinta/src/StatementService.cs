@@ -77,12 +77,12 @@ public class StatementService : ILausuntoDAO
         }
         catch (Exception ex)
         {
-            // The session is closed before Rollback and the error is rethrown.
-            ServiceFactory.ResetSession();
+            // The session is closed after Rollback and the error is rethrown.
             if (transaction != null)
             {
                 transaction.Rollback();
             }
+            ServiceFactory.ResetSession();
             throw ex;
         }
         finally

@@ -83,11 +83,11 @@ namespace asiakashallinta
             {
                 // Every failure throws away the whole session factory, not just the session. The
                 // next CurrentSession call has to build a new one.
-                ServiceFactory.ResetSession();
                 if ( transaction != null )
                 {
                     transaction.Rollback();
                 }
+                ServiceFactory.ResetSession();
                 throw e;
             }
             finally
@@ -166,11 +166,11 @@ namespace asiakashallinta
             }
             catch ( Exception e )
             {
-                ServiceFactory.ResetSession();
                 if ( transaction != null )
                 {
                     transaction.Rollback();
                 }
+                ServiceFactory.ResetSession();
                 throw e;
             }
             finally
@@ -317,11 +317,11 @@ namespace asiakashallinta
             }
             catch ( Exception e )
             {
-                ServiceFactory.ResetSession();
                 if ( transaction != null )
                 {
                     transaction.Rollback();
                 }
+                ServiceFactory.ResetSession();
                 throw e;
             }
             finally

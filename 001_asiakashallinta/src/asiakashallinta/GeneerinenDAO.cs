@@ -49,9 +49,9 @@ namespace asiakashallinta
 			} 
 			catch (Exception e) 
 			{
-				ServiceFactory.ResetSession ();
 				if (tx != null)
 					tx.Rollback ();
+				ServiceFactory.ResetSession ();
 				
 				throw e;
 			} 
@@ -131,9 +131,9 @@ namespace asiakashallinta
 			} 
 			catch (Exception e) 
 			{
-				ServiceFactory.ResetSession ();
 				if (tx != null)
 					tx.Rollback ();
+				ServiceFactory.ResetSession ();
 				
 				throw e;
 			} 
@@ -178,9 +178,9 @@ namespace asiakashallinta
 			} 
 			catch (Exception e) 
 			{
-				ServiceFactory.ResetSession ();
 				if (tx != null)
 					tx.Rollback ();
+				ServiceFactory.ResetSession ();
 				throw e;
 			} 
 			finally 
@@ -223,9 +223,9 @@ namespace asiakashallinta
 			}
 			catch(Exception e)
 			{
-				ServiceFactory.ResetSession ();
 				if (tx != null)
 					tx.Rollback ();
+				ServiceFactory.ResetSession ();
 				throw e;
 			}
 			finally
@@ -276,9 +276,9 @@ namespace asiakashallinta
 			} 
 			catch (Exception e) 
 			{
-				ServiceFactory.ResetSession ();
 				if (tx != null)
 					tx.Rollback ();
+				ServiceFactory.ResetSession ();
 				throw e;
 			} 
 			finally 
@@ -323,9 +323,9 @@ namespace asiakashallinta
 			}
 			catch(Exception e)
 			{
-				ServiceFactory.ResetSession ();
 				if (tx != null)
 					tx.Rollback ();
+				ServiceFactory.ResetSession ();
 				throw e;
 			}
 			finally

@@ -72,11 +72,11 @@ namespace asiakashallinta
             }
             catch (Exception ex)
             {
-                ServiceFactory.ResetSession();
                 if (transaction != null)
                 {
                     transaction.Rollback();
                 }
+                ServiceFactory.ResetSession();
                 throw ex;
             }
             finally
@@ -146,12 +146,12 @@ namespace asiakashallinta
             }
             catch (Exception ex)
             {
-                // The session is closed before Rollback and the error is rethrown.
-                ServiceFactory.ResetSession();
+                // The session is closed after Rollback and the error is rethrown.
                 if (transaction != null)
                 {
                     transaction.Rollback();
                 }
+                ServiceFactory.ResetSession();
                 throw ex;
             }
             finally

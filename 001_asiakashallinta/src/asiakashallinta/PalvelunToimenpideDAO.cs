@@ -129,9 +129,9 @@ namespace asiakashallinta
             }
             catch (Exception e)
             {
-                ServiceFactory.ResetSession();
                 if (tx != null)
                     tx.Rollback();
+                ServiceFactory.ResetSession();
                 throw e;
             }
             finally

@@ -82,11 +82,11 @@ namespace asiakashallinta
                     suorakorvausrivit.Add(rivi);
             }
             catch (Exception e) { 
-                // The session is aborted before the rollback; the exception is then rethrown to
+                // The session is aborted after the rollback; the exception is then rethrown to
                 // the caller, so nothing is shown to the user here.
-                ServiceFactory.ResetSession();
                 if (transaction != null)
                     transaction.Rollback();
+                ServiceFactory.ResetSession();
                 throw e;
             }
             finally
@@ -135,9 +135,9 @@ namespace asiakashallinta
             }
             catch (Exception e)
             {
-                ServiceFactory.ResetSession();
                 if (transaction != null)
                     transaction.Rollback();
+                ServiceFactory.ResetSession();
                 throw e;
             }
             finally
@@ -188,9 +188,9 @@ namespace asiakashallinta
             }
             catch (Exception e)
             {
-                ServiceFactory.ResetSession();
                 if (transaction != null)
                     transaction.Rollback();
+                ServiceFactory.ResetSession();
                 throw e;
             }
             finally
