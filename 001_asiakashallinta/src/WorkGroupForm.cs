@@ -25,7 +25,7 @@ public class WorkGroupForm : asiakashallinta.BrivavikForm, ILocalizedForm
     /// Kept in the order given by JarjestaTyovuorovaihtoehdot. New options are inserted at the
     /// front.
     /// </summary>
-    List<asiakashallinta.Tyovuorovaihtoehto> vehdot = null;
+    List<asiakashallinta.Tyovuorovaihtoehto> vehdot = new List<asiakashallinta.Tyovuorovaihtoehto>();
     /// <summary>
     /// False only while list values are being loaded into the group-tab controls, so their change
     /// handlers skip saving.
