@@ -311,13 +311,18 @@ public partial class ReservationView : UserControl
                 ldao.paivita(lasku);
             }
 
-            // Id 0 means the transaction has never been saved. Only such a transaction is linked
-            // and saved, so an existing one keeps its invoice.
+            // Id 0 means the transaction has never been saved: it is linked and saved. A saved one
+            // that is on no live invoice is linked to the new one; one on a live invoice keeps it.
             if (lt.Laskutapahtuma_id == 0)
             {
                 lt.Lasku_id = lasku.Lasku_id;
                 ltdao.tallenna(lt);
                 tapahtumat.Add(lt);
+            }
+            else if (lt.Lasku_id != lasku.Lasku_id)
+            {
+                lt.Lasku_id = lasku.Lasku_id;
+                ltdao.paivita(lt);
             }
 
             List<Maksusuoritus> maksut = mdao.haeLaskulla(lasku.Lasku_id);
@@ -783,11 +788,12 @@ public partial class ReservationView : UserControl
                 if (Settings.WeekView)
                 {
                     bool lisaYksi = false;
-                    // Whether the break runs past midnight is recorded before the dates are moved,
-                    // so the extra day can be added again afterwards.
+                    // Whether the break runs past midnight is recorded and the extra day taken off
+                    // before the dates are moved, so it can be added again afterwards.
                     if (alku.Day != loppu.Day)
                     {
                         lisaYksi = true;
+                        loppu = loppu.AddDays(-1);
                     }
 
                     // In week view the picker may show any day of the week. Both times are moved
