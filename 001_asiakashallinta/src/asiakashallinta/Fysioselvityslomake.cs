@@ -100,7 +100,6 @@ namespace asiakashallinta
 			// salausavain.
 			MemoryStream purettu = salain.PuraMuistiin(lomakeTiedostoSivu1);			
 			Image image = Image.FromStream(purettu);
-			purettu.Close();
 			
 			Graphics tulostin = e.Graphics;
 			Font font = new Font(FontFamily.GenericSansSerif,4,FontStyle.Regular,GraphicsUnit.Millimeter);
@@ -108,6 +107,7 @@ namespace asiakashallinta
 			Brush brush = Brushes.Black;
 			
 			tulostin.DrawImage(image, 0, 0, e.PageBounds.Width, e.PageBounds.Height);
+			purettu.Close();
 			
 			// DrawImage uses PageBounds in hundredths of an inch to fill the page. The text
 			// coordinates below are millimetres, taken to hundredths of an inch by mm.
