@@ -652,6 +652,9 @@ public class TableGateway
             }
             catch (Exception)
             {
+                trans.Dispose();
+                ReleaseConnection();
+                throw;
             }
         }
         trans.Commit();
