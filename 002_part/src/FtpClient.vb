@@ -28,7 +28,7 @@ Public Class FtpClient
 		' isännällä.
 		'''''''''''''''''''''''''''''''''''''''''''''''''
 		sockControl = New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
-		Dim remoteEndPoint As New IPEndPoint(Dns.GetHostEntry(ftp_osoite).AddressList(0), 21)
+		Dim remoteEndPoint As New IPEndPoint(Dns.GetHostAddresses(ftp_osoite)(0), 21)
 		
 		'-------------------------------------------------
 		'Sokettiserveri voi kuunnella määrättyä porttia. 
@@ -266,7 +266,7 @@ Public Class FtpClient
 		Dim port As Integer = (parts(4) << 8) + parts(5)
 		
 		Dim dataSocket As New Socket(AddressFamily.InterNetwork, SocketType.Stream, ProtocolType.Tcp)
-		Dim remoteEndPoint As New IPEndPoint(Dns.GetHostEntry(serverAddress).AddressList(0), port)
+		Dim remoteEndPoint As New IPEndPoint(IPAddress.Parse(serverAddress), port)
 		
 		Try
 			dataSocket.Connect(remoteEndPoint)
