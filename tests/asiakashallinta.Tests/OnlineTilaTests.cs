@@ -13,6 +13,11 @@ public class OnlineTilaTests : IDisposable
     public OnlineTilaTests()
     {
         Testiymparisto.Alusta();
+        Verkkoon();
+    }
+
+    private static void Verkkoon()
+    {
         Settings.Server = "127.0.0.1";
         Settings.Database = "asiakashallinta_testi";
         Settings.UserId = "asiakashallinta";
@@ -129,6 +134,50 @@ public class OnlineTilaTests : IDisposable
         }
         Assert.True(uusi.Toimipiste_id > 0);
         Assert.Contains(dao.annaKaikki(), x => x.Toimipiste_id == uusi.Toimipiste_id);
+    }
+
+    /// <summary>Runs sql on the test database as the server's own user.</summary>
+    private static void Palvelimella(string sql)
+    {
+        using (MySqlConnection yllapito = new MySqlConnection("Server=127.0.0.1;Database=asiakashallinta_testi;User ID=asiakashallinta;Password=testi;Pooling=false"))
+        {
+            yllapito.Open();
+            new MySqlCommand(sql, yllapito).ExecuteNonQuery();
+        }
+    }
+
+    [Fact]
+    public void PalvelimenVirheNakyySellaisenaan()
+    {
+        // The server refuses a query (its table is away for the moment): the caller gets that
+        // error, not one from rolling back on the session already dropped.
+        Palvelimella("RENAME TABLE laskut TO laskut_pois");
+        try
+        {
+            InvoiceRepository laskut = ServiceFactory.GetInvoiceRepository();
+            Assert.IsAssignableFrom<NHibernate.ADOException>(Record.Exception(() => laskut.haeHakusanalla("")));
+            Assert.IsAssignableFrom<NHibernate.ADOException>(Record.Exception(() => laskut.annaValilta("", DateTime.Today, DateTime.Today)));
+        }
+        finally
+        {
+            Palvelimella("RENAME TABLE laskut_pois TO laskut");
+        }
+
+        // The shift window shows the error and still opens when its groups can't be loaded.
+        using (LomakeApu apu = new LomakeApu())
+        {
+            Verkkoon();
+            Palvelimella("RENAME TABLE tyoryhmat TO tyoryhmat_pois");
+            try
+            {
+                using (WorkGroupForm lomake = new WorkGroupForm())
+                    Assert.Single(apu.Viestit);
+            }
+            finally
+            {
+                Palvelimella("RENAME TABLE tyoryhmat_pois TO tyoryhmat");
+            }
+        }
     }
 
     [Fact]

@@ -594,6 +594,31 @@ public class VarauksetTests : IDisposable
     }
 
     [Fact]
+    public void ViikkonakymanTaukoKeskiyohonPaattyySamanaYona()
+    {
+        // A site open until midnight on Mondays; its week view, with the picker on Sunday.
+        Toimipiste ilta = UusiToimipiste();
+        ServiceFactory.Aukiolot().tallenna(new Aukiolo { Toimipiste_id = ilta.Toimipiste_id, Ma_loppuu = new DateTime(2000, 1, 1, 23, 59, 59) });
+        Tyontekija yo = new Tyontekija { Etunimi = "Yrjö", Sukunimi = "Iltavuoro", Toimipiste_id = ilta.Toimipiste_id };
+        ServiceFactory.GetEmployeeRepository().tallenna(yo);
+        BranchHours.muodostaTiedot(true);
+        Settings.WeekView = true;
+        nakyma = new ReservationView(ilta.Toimipiste_id, AppContext.Instance);
+        ikkuna.Controls.Add(nakyma);
+        nakyma.BringToFront();
+        AppContext.Instance.ChangeDate(maanantai.AddDays(6));
+        Application.DoEvents();
+
+        // A quick break on Monday's last slot, 23:45, runs until the midnight that ends Monday.
+        Ruudukko.ClearSelection();
+        Ruudukko.Rows[Rivi("23:45")].Cells[0].Selected = true;
+        Valikosta("Varausvalikko_varaa_tauko");
+        Varaus tauko = Ruudukko.Rows[Rivi("23:45")].Cells[0].Value as Varaus;
+        Assert.Equal(maanantai.AddHours(23).AddMinutes(45), tauko.Aika_alkaa);
+        Assert.Equal(maanantai.AddDays(1), tauko.Aika_paattyy);
+    }
+
+    [Fact]
     public void MaksetuksiMerkittyVarausVaritetaanMaksetuksi()
     {
         DateTime torstai = maanantai.AddDays(3);
@@ -611,5 +636,23 @@ public class VarauksetTests : IDisposable
         Laskutapahtuma rivi = ServiceFactory.GetBillingTransactionService().annaKaikki().Single(t => t.Tyyppi == 3 && t.Tapahtuma_id == v.Varaus_id);
         Assert.Equal(palvelu.Hinta, ServiceFactory.annaMaksusuoritusDAO().haeLaskulla(rivi.Lasku_id).Sum(m => m.Summa));
         Assert.Equal(Settings.BackColorPaid.ToArgb(), Ruudukko.Rows[Rivi("09:00")].Cells[Sarake(tekija2)].Style.BackColor.ToArgb());
+
+        // Billed first, the invoice window closed unsaved, then marked paid: the booking's
+        // transaction goes onto the new invoice with the payment.
+        Varaus laskutettu = Tallenna(tekija2, "11:00", "12:00", x =>
+        {
+            x.Aika_alkaa = x.Aika_alkaa.AddDays(3);
+            x.Aika_paattyy = x.Aika_paattyy.AddDays(3);
+            x.Palvelu_id = palvelu.Palvelu_id;
+        });
+        AppContext.Instance.Refresh();
+        Valitse(tekija2, "11:00");
+        Valikosta("laskutaVarausToolStripMenuItem");
+        Application.OpenForms.OfType<InvoiceForm>().Single().Close();
+        Valikosta("merkitseMaksetuksiToolStripMenuItem");
+
+        rivi = ServiceFactory.GetBillingTransactionService().annaKaikki().Single(t => t.Tyyppi == 3 && t.Tapahtuma_id == laskutettu.Varaus_id);
+        Assert.NotEqual(0, rivi.Lasku_id);
+        Assert.Equal(palvelu.Hinta, ServiceFactory.annaMaksusuoritusDAO().haeLaskulla(rivi.Lasku_id).Sum(m => m.Summa));
     }
 }
