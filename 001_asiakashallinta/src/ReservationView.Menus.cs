@@ -702,7 +702,7 @@ public partial class ReservationView : UserControl
                 {
                     foreach (DataGridViewCell cl in dataGridView_Varaukset.Rows[pv].Cells)
                     {
-                        if (cl.Selected)
+                        if (cl.Selected && cl.Visible)
                         {
                             if (cl.ColumnIndex < f1)
                             {
@@ -714,8 +714,9 @@ public partial class ReservationView : UserControl
                             {
                                 f2 = cl.ColumnIndex;
                                 // The end time comes from the header one past the last selected
-                                // slot, so the break runs until the end of that slot. Selecting
-                                // the last slot therefore needs a header beyond it.
+                                // slot, so the break runs until the end of that slot. The hidden
+                                // last column, the closing time, is skipped above, so every slot
+                                // has a header beyond it.
                                 kaid2 = dataGridView_Varaukset.Columns[f2 + 1].HeaderText;
                             }
                         }
@@ -736,7 +737,7 @@ public partial class ReservationView : UserControl
                     foreach (DataGridViewRow rl in dataGridView_Varaukset.Rows)
                     {
                         DataGridViewCell cl = rl.Cells[pv];
-                        if (cl.Selected)
+                        if (cl.Selected && cl.Visible)
                         {
                             if (cl.RowIndex < f1)
                             {
@@ -749,7 +750,7 @@ public partial class ReservationView : UserControl
                                 f2 = cl.RowIndex;
                                 // The end time is read from the row header after the last selected
                                 // row, so selecting rows 4 to 6 ends the break at the time shown
-                                // on row 7.
+                                // on row 7. The hidden last row, the closing time, is skipped above.
                                 kaid2 = dataGridView_Varaukset.Rows[f2 + 1].HeaderCell.Value.ToString();
                             }
                         }
