@@ -594,6 +594,27 @@ public class VarauksetTests : IDisposable
     }
 
     [Fact]
+    public void TaukoKaikilleAjoilleKestaaAukiolonLoppuun()
+    {
+        // Every slot selected (Ctrl+A, which on Mono takes the hidden closing-time row or column
+        // too): one break for each employee, from opening to closing, in either layout.
+        foreach (bool vaaka in new[] { false, true })
+        {
+            DateTime perjantai = maanantai.AddDays(vaaka ? 11 : 4);
+            Settings.LandscapeView = vaaka;
+            AppContext.Instance.ChangeDate(perjantai);
+            Application.DoEvents();
+            Ruudukko.SelectAll();
+            Valikosta("Varausvalikko_varaa_tauko");
+            List<Varaus> tauot = Ruudukko.Rows.Cast<DataGridViewRow>().SelectMany(r => r.Cells.Cast<DataGridViewCell>())
+                .Select(c => c.Value as Varaus).Where(v => v != null).GroupBy(v => v.Varaus_id).Select(g => g.First()).ToList();
+            Assert.Equal(new[] { tekija1.Tyontekija_id, tekija2.Tyontekija_id }.OrderBy(i => i), tauot.Select(v => v.Tyontekija_id).OrderBy(i => i));
+            Assert.All(tauot, v => Assert.Equal(perjantai.AddHours(8), v.Aika_alkaa));
+            Assert.All(tauot, v => Assert.Equal(perjantai.AddHours(16), v.Aika_paattyy));
+        }
+    }
+
+    [Fact]
     public void ViikkonakymanTaukoKeskiyohonPaattyySamanaYona()
     {
         // A site open until midnight on Mondays; its week view, with the picker on Sunday.
