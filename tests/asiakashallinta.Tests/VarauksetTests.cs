@@ -644,12 +644,13 @@ public class VarauksetTests : IDisposable
     {
         DateTime torstai = maanantai.AddDays(3);
         AppContext.Instance.ChangeDate(torstai);
-        Varaus v = Tallenna(tekija2, "09:00", "10:00", x =>
+        Action<Varaus> torstainaHieronta = x =>
         {
             x.Aika_alkaa = x.Aika_alkaa.AddDays(3);
             x.Aika_paattyy = x.Aika_paattyy.AddDays(3);
             x.Palvelu_id = palvelu.Palvelu_id;
-        });
+        };
+        Varaus v = Tallenna(tekija2, "09:00", "10:00", torstainaHieronta);
         AppContext.Instance.Refresh();
         Valitse(tekija2, "09:00");
         Valikosta("merkitseMaksetuksiToolStripMenuItem");
@@ -660,12 +661,7 @@ public class VarauksetTests : IDisposable
 
         // Billed first, the invoice window closed unsaved, then marked paid: the booking's
         // transaction goes onto the new invoice with the payment.
-        Varaus laskutettu = Tallenna(tekija2, "11:00", "12:00", x =>
-        {
-            x.Aika_alkaa = x.Aika_alkaa.AddDays(3);
-            x.Aika_paattyy = x.Aika_paattyy.AddDays(3);
-            x.Palvelu_id = palvelu.Palvelu_id;
-        });
+        Varaus laskutettu = Tallenna(tekija2, "11:00", "12:00", torstainaHieronta);
         AppContext.Instance.Refresh();
         Valitse(tekija2, "11:00");
         Valikosta("laskutaVarausToolStripMenuItem");
