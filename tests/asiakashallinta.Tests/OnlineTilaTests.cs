@@ -166,6 +166,7 @@ public class OnlineTilaTests : IDisposable
         // The shift window shows the error and still opens when its groups can't be loaded.
         using (LomakeApu apu = new LomakeApu())
         {
+            // The helper starts the test anew, offline; online mode is chosen again.
             Verkkoon();
             Palvelimella("RENAME TABLE tyoryhmat TO tyoryhmat_pois");
             try
